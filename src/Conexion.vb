@@ -1,0 +1,25 @@
+Imports MySql.Data.MySqlConnection
+Imports MySql.Data.MySqlClient
+Imports System.Data
+Module Conexion
+    Public ConexionMySQL As MySqlConnection
+    Public ConexionCadena As String = "Server=db.example;Database=app_db;Uid=app_user;Pwd=<password>"
+    Public Comando As MySqlCommand
+    Public adaptador As MySqlDataAdapter
+    Public da As MySqlDataAdapter
+    Public ds As DataSet
+    ''' <summary>
+    ''' Each call builds a new connection and replaces ConexionMySQL. An exception from Open is
+    ''' caught here and does not reach the caller.
+    ''' </summary>
+    Public Sub AbrirConexion()
+        Try
+            ConexionMySQL = New MySqlConnection(ConexionCadena)
+            ConexionMySQL.Open()
+        Catch ex As Exception
+            Err.ToString()
+        End Try
+
+    End Sub
+
+End Module

@@ -1,0 +1,17 @@
+Imports System.Data.OleDb
+Module Funcionesbd
+    Public Conn As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=Datos.accdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
+    Public cmd As New OleDbCommand
+    Public dr As OleDbDataReader
+    Public SQL, Cli, Vencimiento As String
+    Public l As LoginClass
+    Public Tok, Sig As String
+    Sub Conectarse()
+        Conn.Open()
+        cmd.CommandType = CommandType.Text
+        cmd.Connection = Conn
+        cmd.CommandText = SQL
+        cmd.ExecuteNonQuery()
+        Conn.Close()
+    End Sub
+End Module
