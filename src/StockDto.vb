@@ -12,6 +12,8 @@ Public Class StockDto
 
     Public Property PrecioRalvaTix As Decimal
 
+    Public Property PrecioSkinHouse As Decimal
+
     ''' <summary>
     ''' Stock is Decimal, so fractional quantities fit; prices here are Decimal, unlike
     ''' ProductoCatalogoDto.

@@ -1,0 +1,159 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's forms on one UI thread with a message loop, as the program does, and closes
+''' the modal message boxes it opens (MsgBox, MessageBox.Show, InputBox), keeping their texts.
+''' Each test starts from a fresh database made from src/Datos.sql, in the test's own folder.
+''' </summary>
+Public NotInheritable Class Programa
+    Private Shared ancla As Control
+    ''' <summary>Texts of the message boxes closed so far.</summary>
+    Public Shared ReadOnly Mensajes As New List(Of String)
+    ''' <summary>Answers typed into the next InputBoxes; an empty queue cancels them.</summary>
+    Public Shared ReadOnly Respuestas As New Queue(Of String)
+    ''' <summary>The button pressed on message boxes that ask (Yes/No).</summary>
+    Public Shared Boton As DialogResult = DialogResult.Yes
+    Public Const Licencia As String = "C:\gs32.dll"
+
+    ''' <summary>Starts the UI thread on first use (not in a static constructor: the thread itself
+    ''' touches this class's fields).</summary>
+    Private Shared Sub Arrancar()
+        If ancla IsNot Nothing Then Exit Sub
+        Dim listo As New ManualResetEvent(False)
+        Dim hilo As New Thread(Sub()
+                                   ancla = New Control
+                                   Dim asa = ancla.Handle
+                                   Dim reloj As New System.Windows.Forms.Timer With {.Interval = 100}
+                                   AddHandler reloj.Tick, AddressOf CerrarDialogos
+                                   reloj.Start()
+                                   listo.Set()
+                                   Application.Run()
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.IsBackground = True
+        hilo.Start()
+        listo.WaitOne()
+    End Sub
+
+    Public Shared Function Ui(Of T)(f As Func(Of T)) As T
+        Arrancar()
+        Return CType(ancla.Invoke(f), T)
+    End Function
+
+    Public Shared Sub Ui(a As Action)
+        Arrancar()
+        ancla.Invoke(a)
+    End Sub
+
+    ''' <summary>Waits, with the UI thread running, until the condition holds.</summary>
+    Public Shared Function Esperar(condicion As Func(Of Boolean), Optional segundos As Integer = 30) As Boolean
+        Dim fin = Date.Now.AddSeconds(segundos)
+        Do
+            If Ui(condicion) Then Return True
+            Thread.Sleep(50)
+        Loop Until Date.Now > fin
+        Return False
+    End Function
+
+    Private Shared Sub CerrarDialogos(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim botones = f.Controls.OfType(Of Button).Count()
+            If f.GetType().Name = "MessageBoxForm" Then
+                SyncLock Mensajes
+                    Mensajes.Add(CStr(Campo(f, "msgbox_text")))
+                End SyncLock
+                f.DialogResult = If(botones = 1, DialogResult.OK, Boton)
+                f.Close()
+            ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any() Then
+                ' Mono's InputBox is a plain Form with a TextBox, OK and Cancel.
+                If Respuestas.Count > 0 Then
+                    f.Controls.OfType(Of TextBox).First().Text = Respuestas.Dequeue()
+                    f.DialogResult = DialogResult.OK
+                Else
+                    f.DialogResult = DialogResult.Cancel
+                End If
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Campo(o As Object, nombre As String) As Object
+        Return o.GetType().GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    ''' <summary>Texts of the boxes closed since the last call.</summary>
+    Public Shared Function Vistos() As String
+        SyncLock Mensajes
+            Dim texto = String.Join(" | ", Mensajes)
+            Mensajes.Clear()
+            Return texto
+        End SyncLock
+    End Function
+
+    ''' <summary>A fresh database from the schema that ships with the program, and the licence file
+    ''' the program checks for, both in the current folder where the program looks.</summary>
+    Public Shared Sub NuevaBase(Optional conLicencia As Boolean = True)
+        Ui(Sub()
+               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                   f.Close()
+               Next
+               Funcionesbd.Conn.Close()
+           End Sub)
+        Mono.Data.Sqlite.SqliteConnection.ClearAllPools()
+        File.Delete("Datos.accdb")
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=Datos.accdb")
+            cn.Open()
+            Using c = cn.CreateCommand()
+                c.CommandText = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Datos.sql"))
+                c.ExecuteNonQuery()
+            End Using
+        End Using
+        If conLicencia Then File.WriteAllText(Licencia, "") Else File.Delete(Licencia)
+        Vistos()
+    End Sub
+
+    ''' <summary>Runs SQL on the test database directly, to set up or check data.</summary>
+    Public Shared Function Consulta(sql As String) As DataTable
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=Datos.accdb")
+            Dim t As New DataTable
+            Using a As New Mono.Data.Sqlite.SqliteDataAdapter(sql, cn)
+                a.Fill(t)
+            End Using
+            Return t
+        End Using
+    End Function
+
+    Public Shared Function Valor(sql As String) As String
+        Dim t = Consulta(sql)
+        Return If(t.Rows.Count = 0, Nothing, t.Rows(0)(0).ToString())
+    End Function
+
+    ''' <summary>Starts the program at its login screen and logs in; returns the main window.</summary>
+    Public Shared Function Entrar(Optional usuario As String = "Admin", Optional clave As String = "admin") As MDIParent1
+        Dim login = Ui(Function()
+                           Dim f = Global.DrateZo.My.MyProject.Forms.LoginForm1
+                           f.Show()
+                           Return f
+                       End Function)
+        ' Load goes on asynchronously (the API check) until it has shown its warning.
+        Esperar(Function() Mensajes.Count > 0 OrElse login.IsDisposed, 60)
+        Vistos()
+        Ui(Sub()
+               login.UsernameTextBox.Text = usuario
+               login.PasswordTextBox.Text = clave
+               login.OK.PerformClick()
+           End Sub)
+        Esperar(Function() login.IsDisposed OrElse Mensajes.Count > 0, 10)
+        Return Ui(Function() Global.DrateZo.My.MyProject.Forms.MDIParent1)
+    End Function
+
+    ''' <summary>Opens a screen from the main window's menu and returns it.</summary>
+    Public Shared Function Abrir(Of T As Form)(principal As MDIParent1, item As Func(Of MDIParent1, ToolStripMenuItem)) As T
+        Return Ui(Function()
+                      item(principal).PerformClick()
+                      Return principal.MdiChildren.OfType(Of T).Last()
+                  End Function)
+    End Function
+End Class
