@@ -21,6 +21,11 @@ Public NotInheritable Class Programa
     ''' touches this class's fields).</summary>
     Private Shared Sub Arrancar()
         If ancla IsNot Nothing Then Exit Sub
+        ' The shop's regional settings, as LoginForm1 sets them: its Async Load loses the change at its
+        ' first Await, so the machine's culture is what the program runs in.
+        Dim cultura As New Globalization.CultureInfo("es-ES")
+        cultura.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = cultura
         Dim listo As New ManualResetEvent(False)
         Dim hilo As New Thread(Sub()
                                    ancla = New Control
