@@ -75,6 +75,12 @@ Public NotInheritable Class Programa
                     f.DialogResult = DialogResult.Cancel
                 End If
                 f.Close()
+            ElseIf f.GetType().Name = "DialogForm" AndAlso TypeOf Campo(f, "owner") Is FileDialog Then
+                ' Mono's file dialogs are forms too: the name in Archivo is typed and confirmed.
+                Dim d = Campo(f, "owner")
+                Dim c = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
+                CType(c("fileNameComboBox"), ComboBox).Text = Archivo
+                CType(c(If(Archivo Is Nothing, "cancelButton", "openSaveButton")), Button).PerformClick()
             End If
         Next
     End Sub
@@ -156,4 +162,12 @@ Public NotInheritable Class Programa
                       Return principal.MdiChildren.OfType(Of T).Last()
                   End Function)
     End Function
+
+    ''' <summary>The full path typed into the next Open/Save file dialogs; Nothing cancels them.</summary>
+    Public Shared Archivo As String
+
+    ''' <summary>Raises a control's event as the user would (e.g. "KeyPress", "CellClick"), through its On... method.</summary>
+    Public Shared Sub Lanzar(c As Control, evento As String, e As EventArgs)
+        Ui(Sub() c.GetType().GetMethod("On" & evento, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e}))
+    End Sub
 End Class
