@@ -15,7 +15,7 @@ Public Class DepositoStockPruebas
         Assert.Equal("10", Programa.Ui(Function() f.Cantidad.Text))
         Dim archivo = Path.GetFullPath("DepositoStock.xlsx")
         File.Delete(archivo)
-        StockAyuda.GuardarComo(archivo)
+        Programa.Archivo = archivo
         Programa.Ui(Sub() f.Button8.PerformClick())
         Assert.Equal("Archivo exportado correctamente en: " & archivo, Programa.Vistos())
         Using libro As New ClosedXML.Excel.XLWorkbook(archivo)

@@ -122,6 +122,7 @@ Public NotInheritable Class Programa
             End Using
         End Using
         If conLicencia Then File.WriteAllText(Licencia, "") Else File.Delete(Licencia)
+        Archivo = Nothing
         Vistos()
     End Sub
 

@@ -1,7 +1,6 @@
 Imports System.Reflection
 
-''' <summary>What a user does on the stock screens that a plain property cannot: typing a code and
-''' pressing Enter, and choosing a file in a SaveFileDialog (under Mono a form of its own).</summary>
+''' <summary>Typing a code and pressing Enter on the stock screens, and their test data.</summary>
 Public Module StockAyuda
     Private Const Oculto As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
@@ -9,24 +8,6 @@ Public Module StockAyuda
     Public Sub Teclear(caja As TextBox, texto As String)
         caja.Text = texto
         GetType(Control).GetMethod("OnKeyPress", Oculto).Invoke(caja, {New KeyPressEventArgs(ChrW(13))})
-    End Sub
-
-    ''' <summary>Answers the next SaveFileDialog with this file, as typing it and pressing Save.</summary>
-    Public Sub GuardarComo(archivo As String)
-        Programa.Ui(Sub()
-                        Dim reloj As New Timer With {.Interval = 100}
-                        AddHandler reloj.Tick,
-                            Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    Dim d = TryCast(f.GetType().GetField("owner", Oculto)?.GetValue(f), FileDialog)
-                                    If d Is Nothing OrElse Not f.Visible Then Continue For
-                                    reloj.Stop()
-                                    CType(GetType(FileDialog).GetField("fileNameComboBox", Oculto).GetValue(d), ComboBox).Text = archivo
-                                    CType(GetType(FileDialog).GetField("openSaveButton", Oculto).GetValue(d), Button).PerformClick()
-                                Next
-                            End Sub
-                        reloj.Start()
-                    End Sub)
     End Sub
 
     ''' <summary>A product in the shop (Productos), stock-controlled.</summary>

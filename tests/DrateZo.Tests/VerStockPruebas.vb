@@ -24,7 +24,7 @@ Public Class VerStockPruebas
         Assert.Equal("12 $ 2550", Programa.Ui(Function() f.Cantidad.Text & " " & f.PrecioProf.Text))
         Dim archivo = Path.GetFullPath("VerStock.xlsx")
         File.Delete(archivo)
-        StockAyuda.GuardarComo(archivo)
+        Programa.Archivo = archivo
         Programa.Ui(Sub() f.Button8.PerformClick())
         Assert.Equal("Archivo exportado correctamente en: " & archivo, Programa.Vistos())
         Using libro As New ClosedXML.Excel.XLWorkbook(archivo)
