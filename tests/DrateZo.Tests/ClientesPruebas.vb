@@ -1,13 +1,35 @@
 ''' <summary>Clicks that open a modal dialog: the click is posted, the dialog is returned once shown.</summary>
 Module Dialogos
     Function Modal(Of T As Form)(boton As Button) As T
+        Dim antes = Programa.Ui(Function() Application.OpenForms.OfType(Of T).ToList())
         Programa.Ui(Sub() boton.BeginInvoke(New Action(AddressOf boton.PerformClick)))
         Dim f As T = Nothing
         Assert.True(Programa.Esperar(Function()
-                                         f = Application.OpenForms.OfType(Of T).FirstOrDefault()
+                                         f = Application.OpenForms.OfType(Of T).Except(antes).FirstOrDefault()
                                          Return f IsNot Nothing AndAlso f.Visible
                                      End Function, 10))
         Return f
+    End Function
+
+    ''' <summary>The customer's card, opened from the Clientes list (searched by name) with Ver.</summary>
+    Function Ficha(nombre As String) As ClienteVer
+        Dim lista = Programa.Abrir(Of Clientes)(Entrar(), Function(m) m.ClientesMenuItem)
+        Programa.Ui(Sub() lista.TextBox1.Text = nombre)
+        Return Modal(Of ClienteVer)(lista.Button3)
+    End Function
+
+    ''' <summary>Raises a control's event as the user's action would (OnCellDoubleClick, OnLostFocus).</summary>
+    Sub Lanzar(c As Control, metodo As String, e As EventArgs)
+        Programa.Ui(Sub() c.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e}))
+    End Sub
+
+    ''' <summary>Logs in; the test thread takes the culture LoginForm1 sets (es-ES, dd/MM/yyyy), which flows
+    ''' into the UI calls (its own setting, in an Async Load, is undone at the first Await).</summary>
+    Function Entrar() As MDIParent1
+        Dim c As New Globalization.CultureInfo("es-ES")
+        c.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
+        Threading.Thread.CurrentThread.CurrentCulture = c
+        Return Programa.Entrar()
     End Function
 
     Sub Cliente(cod As String, nombre As String, Optional saldo As String = "NULL", Optional mail As String = "")
@@ -16,6 +38,18 @@ Module Dialogos
     End Sub
 End Module
 
+''' <summary>Closes the dialogs a test leaves open, innermost first (each one's loop must end before the next).</summary>
+Public MustInherit Class ConDialogos
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Assert.True(Programa.Esperar(Function()
+                                         Dim abiertos = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                         abiertos.LastOrDefault()?.Close()
+                                         Return abiertos.Count = 0
+                                     End Function, 10))
+    End Sub
+End Class
+
 <Collection("Programa")>
 Public Class ClientesPruebas
 
@@ -23,7 +57,7 @@ Public Class ClientesPruebas
     Sub BuscaYEligeUnCliente()
         Programa.NuevaBase()
         Cliente("7", "Ana Perez") : Cliente("8", "Bruno Diaz")
-        Dim f = Programa.Abrir(Of Clientes)(Programa.Entrar(), Function(m) m.ClientesMenuItem)
+        Dim f = Programa.Abrir(Of Clientes)(Entrar(), Function(m) m.ClientesMenuItem)
         Programa.Ui(Sub()
                         Assert.Equal(2, f.DataGridView1.Rows.Count)
                         f.TextBox1.Text = "bruno"
@@ -37,9 +71,10 @@ End Class
 
 <Collection("Programa")>
 Public Class ClienteIngPruebas
+    Inherits ConDialogos
 
     Private Function Ingreso() As ClienteIng
-        Dim lista = Programa.Abrir(Of Clientes)(Programa.Entrar(), Function(m) m.ClientesMenuItem)
+        Dim lista = Programa.Abrir(Of Clientes)(Entrar(), Function(m) m.ClientesMenuItem)
         Return Modal(Of ClienteIng)(lista.Button2)
     End Function
 
@@ -67,5 +102,107 @@ Public Class ClienteIngPruebas
         Programa.Ui(Sub() f.Button7.PerformClick())
         Assert.Contains("verifique codigo de cliente y descripcion", Programa.Vistos())
         Assert.Equal("0", Programa.Valor("select count(*) from Clientes"))
+    End Sub
+End Class
+
+<Collection("Programa")>
+Public Class ClienteVerPruebas
+    Inherits ConDialogos
+
+    <Fact>
+    Sub MuestraActualizaAbreCursosYElimina()
+        Programa.NuevaBase()
+        Cliente("7", "Ana Perez")
+        Programa.Consulta("insert into Productos (IdProducto, Descripcion, ControlaStock) values ('P1', 'Crema', 'SI'), ('S1', 'Corte', 'NO');
+            insert into Ventas (IdVenta, Fecha, IdProducto, Descripcion, Cantidad, PrecioVta, TipoVenta, Cliente) values
+              (1, '2024-05-02', 'P1', 'Crema', 2, 100, 'Contado', '7'), (1, '2024-05-02', 'S1', 'Corte', 1, 50, 'Contado', '7');
+            insert into PagoVentas (IdVenta, Fecha, TotalFinal) values (1, '2024-05-02', 250)")
+        Dim f = Ficha("Ana")
+        Programa.Ui(Sub()
+                        Assert.Equal("Ana Perez|DNI7|5|6", String.Join("|", f.Descripcion.Text, f.Documento.Text, f.DiaNac.Text, f.MesNac.Text))
+                        Assert.Equal(2, f.DataGridView2.Rows.Count)
+                        Assert.Equal("2|1", f.TextBox1.Text & "|" & f.TextBox2.Text)
+                        f.Descripcion.Text = "Ana Perez Lopez"
+                        f.Telefono.Text = "4444"
+                        f.Button7.PerformClick()
+                    End Sub)
+        Assert.Contains("Se actualizo correctamente", Programa.Vistos())
+        Assert.Equal("Ana Perez Lopez|4444|5", Programa.Valor("select DescCliente||'|'||Telefono||'|'||DiaNacimiento from Clientes"))
+        Dim cursos = Modal(Of ClienteCursos)(f.Button8)
+        Programa.Ui(Sub()
+                        Assert.Equal("7|Ana Perez Lopez", cursos.CodCliente.Text & "|" & cursos.Descripcion.Text)
+                        cursos.btnCerrar.PerformClick()
+                    End Sub)
+        Assert.True(Programa.Esperar(Function() Not cursos.Visible))
+        Programa.Ui(Sub() f.Button1.PerformClick())
+        Assert.Contains("El cliente fue eliminido correctamente", Programa.Vistos())
+        Assert.Equal("0", Programa.Valor("select count(*) from Clientes"))
+        Assert.True(Programa.Esperar(Function() Not f.Visible))
+    End Sub
+
+    <Fact>
+    Sub SinDescripcionAvisa()
+        Programa.NuevaBase()
+        Cliente("7", "Ana Perez")
+        Dim f = Ficha("Ana")
+        Programa.Ui(Sub()
+                        f.Descripcion.Text = ""
+                        f.Button7.PerformClick()
+                    End Sub)
+        Assert.Contains("No puede dejar descripción en blanco", Programa.Vistos())
+        Assert.Equal("Ana Perez", Programa.Valor("select DescCliente from Clientes"))
+    End Sub
+End Class
+
+<Collection("Programa")>
+Public Class ClienteCursosPruebas
+    Inherits ConDialogos
+
+    Private Function Cursos(Optional datos As String = "select 1") As ClienteCursos
+        Programa.NuevaBase()
+        Cliente("7", "Ana Perez")
+        Programa.Consulta(datos)
+        Return Modal(Of ClienteCursos)(Ficha("Ana").Button8)
+    End Function
+
+    <Fact>
+    Sub AgregaRangoEItemEditaYBorra()
+        Dim f = Cursos()
+        Programa.Ui(Sub()
+                        f.FecDesde.Value = #8/10/2024# : f.FecHasta.Value = #10/10/2024# : f.FecDia.Value = #1/15/2024#
+                        f.txtCurso.Text = "Yoga" : f.txtImporteCurso.Text = "1500"
+                        f.btnAgregarRango.PerformClick()
+                        f.cbItem.Text = "Matricula" : f.txtImporteItem.Text = "800" : f.FecVencimiento.Value = #7/1/2024#
+                        f.btnAgregarItem.PerformClick()
+                        Assert.Equal(4, f.DataGridView1.Rows.Count)
+                    End Sub)
+        Assert.Equal("Yoga Cuota 1 Mes 8/2024 2024-08-15 1500|Yoga Cuota 3 Mes 10/2024 2024-10-15 1500|Matricula 2024-07-01 800",
+                     String.Join("|", Programa.Consulta("select Descripcion||' '||FechaVenc||' '||printf('%g', Total) from ClientesCursos where Id in (1, 3, 4) order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
+        Lanzar(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 1))
+        Programa.Ui(Sub()
+                        f.editTxtImporte.Text = "2000"
+                        f.editTxtBonif.Text = "10"
+                    End Sub)
+        Lanzar(f.editTxtBonif, "OnLostFocus", EventArgs.Empty)
+        Programa.Ui(Sub() f.editBtnActualizar.PerformClick())
+        Assert.Contains("Actualizado Correctamente", Programa.Vistos())
+        Assert.Equal("2000|10|1800|NO", Programa.Valor("select printf('%g|%g|%g|', Importe, Bonificacion, Total)||Pago from ClientesCursos where Id = 2"))
+        Lanzar(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 3))
+        Programa.Ui(Sub() f.editBtnEliminar.PerformClick())
+        Assert.Contains("El item fue eliminido correctamente", Programa.Vistos())
+        Assert.Equal("1,2,3", Programa.Valor("select group_concat(Id) from ClientesCursos"))
+    End Sub
+
+    <Fact>
+    Sub AvisaItemSinDescripcionYNoEditaLoPagado()
+        Dim f = Cursos("insert into ClientesCursos (CodCliente, Descripcion, FechaVenc, Importe, Bonificacion, Total, Pago) values ('7', 'Junio', '2024-06-15', 900, 0, 900, 'SI')")
+        Programa.Ui(Sub()
+                        f.txtImporteItem.Text = "800"
+                        f.btnAgregarItem.PerformClick()
+                    End Sub)
+        Lanzar(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
+        Assert.Equal("La descripcion del item no puede estar vacía | Error no se puede editar un item ya pago", Programa.Vistos())
+        Assert.Equal("1", Programa.Valor("select count(*) from ClientesCursos"))
+        Assert.False(Programa.Ui(Function() f.GroupEditar.Visible))
     End Sub
 End Class
