@@ -20,13 +20,16 @@ if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq >&2 && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >&2
 fi
 
-# 3. CA + server certificate (made once).
+# 3. CA + server certificate (made once). Each checkout's CA has its own name (Mono's store keeps
+# one certificate per subject) and its own file in the system store, so checkouts on one machine
+# do not replace each other's trusted CA.
 mkdir -p "$CA_DIR"
-if [ ! -s "$CA_DIR/server.pfx" ]; then
+CA_ID=$(printf '%s' "$CA_DIR" | md5sum | cut -c1-8)
+if [ ! -s "$CA_DIR/server.pfx" ] || ! openssl x509 -in "$CA_DIR/ca.crt" -noout -subject | grep -q "$CA_ID"; then
   (
     cd "$CA_DIR"
     openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -sha256 -keyout ca.key -out ca.crt \
-      -subj "/CN=DrateZo stand-in CA" \
+      -subj "/CN=DrateZo stand-in CA $CA_ID" \
       -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign" 2>/dev/null
     san=$(printf 'DNS:%s,' "${NAMES[@]}")"DNS:localhost,IP:127.0.0.1"
     openssl req -newkey rsa:2048 -nodes -sha256 -keyout server.key -out server.csr -subj "/CN=${NAMES[0]}" 2>/dev/null
@@ -41,8 +44,8 @@ if [ ! -s "$CA_DIR/server.pfx" ]; then
 fi
 
 # 4. Trust the CA system-wide; ca-certificates-mono's hook runs cert-sync into Mono's store.
-if ! cmp -s "$CA_DIR/ca.crt" /usr/local/share/ca-certificates/dratezo-standin-ca.crt; then
-  cp "$CA_DIR/ca.crt" /usr/local/share/ca-certificates/dratezo-standin-ca.crt
+if ! cmp -s "$CA_DIR/ca.crt" "/usr/local/share/ca-certificates/dratezo-standin-ca-$CA_ID.crt"; then
+  cp "$CA_DIR/ca.crt" "/usr/local/share/ca-certificates/dratezo-standin-ca-$CA_ID.crt"
   update-ca-certificates >&2
 fi
 # Make sure Mono's store has it even if the hook did not run (cert-sync is idempotent).
