@@ -206,3 +206,101 @@ Public Class ClienteCursosPruebas
         Assert.False(Programa.Ui(Function() f.GroupEditar.Visible))
     End Sub
 End Class
+
+<Collection("Programa")>
+Public Class ClientesCCPruebas
+
+    Private Function Cuentas() As ClientesCC
+        Programa.NuevaBase()
+        Cliente("7", "Ana Perez", "1500") : Cliente("8", "Bruno Diaz", "0")
+        Programa.Consulta("insert into ClientesCC values ('7', 3, '2024-05-02', 'INGRESO', 1500, 'Admin')")
+        Dim f = Programa.Abrir(Of ClientesCC)(Entrar(), Function(m) m.ClientesCCMenuItem)
+        Assert.Equal(1, Programa.Ui(Function() f.DataGridView2.Rows.Count))
+        Lanzar(f.DataGridView2, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+        Return f
+    End Function
+
+    <Fact>
+    Sub RegistraUnPago()
+        Dim f = Cuentas()
+        Assert.Equal("1500|1|7", Programa.Ui(Function() f.TxtSaldo.Text & "|" & f.DataGridView1.Rows.Count & "|" & f.LblCodClie.Text))
+        Programa.Respuestas.Enqueue("400")
+        Programa.Ui(Sub() f.Button2.PerformClick())
+        Assert.Contains("Se Guardó Correctamente", Programa.Vistos())
+        Dim hoy = Date.Today.ToString("yyyy-MM-dd")
+        Assert.Equal("1100", Programa.Valor("select printf('%g', Saldo) from Clientes where CodCliente = '7'"))
+        Assert.Equal($"{hoy} 400 Admin", Programa.Valor("select Fecha||' '||printf('%g', Importe)||' '||Usuario from ClientesCC where TipoMovimiento = 'EGRESO' and CodCliente = '7'"))
+        Assert.Equal($"{hoy} Pago en CC CodCliente: 7 Efectivo 400 0 NO Admin", Programa.Valor("select Fecha||' '||Descripcion||' '||TipoCaja||' '||printf('%g %g ', Ingreso, Egreso)||Cierre||' '||Usuario from Caja"))
+        Assert.Equal(2, Programa.Ui(Function() f.DataGridView1.Rows.Count))
+    End Sub
+
+    <Fact>
+    Sub ImporteNoNumericoAvisa()
+        Dim f = Cuentas()
+        Programa.Respuestas.Enqueue("cien")
+        Programa.Ui(Sub() f.Button2.PerformClick())
+        Assert.Equal("Error el importe debe ser numérico mayor que 0", Programa.Vistos())
+        Assert.Equal("1500", Programa.Valor("select printf('%g', Saldo) from Clientes where CodCliente = '7'"))
+    End Sub
+End Class
+
+<Collection("Programa")>
+Public Class CorreoPruebas
+    Inherits ConDialogos
+
+    Private Function Envio(para As String) As ClienteVer
+        Programa.NuevaBase()
+        Cliente("7", "Ana Perez", mail:=para)
+        Programa.Consulta("update Parametros set mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda Drate'")
+        Dim f = Ficha("Ana")
+        Programa.Ui(Sub()
+                        f.Button2.PerformClick()
+                        f.Asunto.Text = "Promo de mayo"
+                        f.Men.Text = "Hola Ana, te esperamos"
+                    End Sub)
+        Return f
+    End Function
+
+    <Fact>
+    Sub EnviaElMailConLaImagen()
+        Dim imagen = IO.Path.GetFullPath("logo.png")
+        Using b As New Drawing.Bitmap(4, 4)
+            b.Save(imagen, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim carpeta = IO.Path.GetFullPath("correo")
+        If IO.Directory.Exists(carpeta) Then IO.Directory.Delete(carpeta, True)
+        Dim servidor As New SmtpServer.SmtpStandIn(587, SmtpServer.SmtpStandIn.DefaultPfx(), "tienda@gmail.com", "secreta", carpeta)
+        servidor.Start()
+        Try
+            Dim f = Envio("ana@example.com")
+            Programa.Ui(Sub()
+                            Assert.Equal("ana@example.com", f.Para.Text)
+                            f.CheckBox1.Checked = True
+                            f.Ruta.Text = imagen ' what the file dialog (Button5) puts there
+                            f.Button6.PerformClick()
+                        End Sub)
+            Assert.Equal("El mensaje fue enviado correctamente. ", Programa.Vistos())
+        Finally
+            servidor.Stop()
+        End Try
+        Dim eml = IO.File.ReadAllText(Assert.Single(servidor.Messages))
+        Assert.Contains("Subject: Promo de mayo", eml)
+        Assert.Contains("ana@example.com", eml)
+        Assert.Contains("<h1>Hola Ana, te esperamos</h1>", eml)
+        Assert.Contains("content-ID: <logo>", eml, StringComparison.OrdinalIgnoreCase)
+        Assert.Contains(Convert.ToBase64String(IO.File.ReadAllBytes(imagen)), eml.Replace(vbCrLf, ""))
+    End Sub
+
+    <Fact>
+    Sub DireccionEquivocadaAvisa()
+        Dim f = Envio("ana.example.com")
+        Dim esperado = ""
+        Try
+            Dim m As New Net.Mail.MailAddress("ana.example.com")
+        Catch ex As FormatException
+            esperado = ex.Message
+        End Try
+        Programa.Ui(Sub() f.Button6.PerformClick())
+        Assert.Equal(esperado, Programa.Vistos())
+    End Sub
+End Class
