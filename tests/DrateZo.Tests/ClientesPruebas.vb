@@ -23,8 +23,8 @@ Module Dialogos
         Programa.Ui(Sub() c.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e}))
     End Sub
 
-    ''' <summary>Logs in; the test thread takes the culture LoginForm1 sets (es-ES, dd/MM/yyyy), which flows
-    ''' into the UI calls (its own setting, in an Async Load, is undone at the first Await).</summary>
+    ''' <summary>Logs in. Programa.Ui runs the handlers in the calling thread's culture (Control.Invoke carries
+    ''' its execution context), so the test thread takes the one LoginForm1 sets: es-ES, dd/MM/yyyy.</summary>
     Function Entrar() As MDIParent1
         Dim c As New Globalization.CultureInfo("es-ES")
         c.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
