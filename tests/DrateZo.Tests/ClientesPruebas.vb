@@ -13,23 +13,9 @@ Module Dialogos
 
     ''' <summary>The customer's card, opened from the Clientes list (searched by name) with Ver.</summary>
     Function Ficha(nombre As String) As ClienteVer
-        Dim lista = Programa.Abrir(Of Clientes)(Entrar(), Function(m) m.ClientesMenuItem)
+        Dim lista = Programa.Abrir(Of Clientes)(Programa.Entrar(), Function(m) m.ClientesMenuItem)
         Programa.Ui(Sub() lista.TextBox1.Text = nombre)
         Return Modal(Of ClienteVer)(lista.Button3)
-    End Function
-
-    ''' <summary>Raises a control's event as the user's action would (OnCellDoubleClick, OnLostFocus).</summary>
-    Sub Lanzar(c As Control, metodo As String, e As EventArgs)
-        Programa.Ui(Sub() c.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e}))
-    End Sub
-
-    ''' <summary>Logs in. Programa.Ui runs the handlers in the calling thread's culture (Control.Invoke carries
-    ''' its execution context), so the test thread takes the one LoginForm1 sets: es-ES, dd/MM/yyyy.</summary>
-    Function Entrar() As MDIParent1
-        Dim c As New Globalization.CultureInfo("es-ES")
-        c.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
-        Threading.Thread.CurrentThread.CurrentCulture = c
-        Return Programa.Entrar()
     End Function
 
     Sub Cliente(cod As String, nombre As String, Optional saldo As String = "NULL", Optional mail As String = "")
@@ -38,18 +24,6 @@ Module Dialogos
     End Sub
 End Module
 
-''' <summary>Closes the dialogs a test leaves open, innermost first (each one's loop must end before the next).</summary>
-Public MustInherit Class ConDialogos
-    Implements IDisposable
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Assert.True(Programa.Esperar(Function()
-                                         Dim abiertos = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                         abiertos.LastOrDefault()?.Close()
-                                         Return abiertos.Count = 0
-                                     End Function, 10))
-    End Sub
-End Class
-
 <Collection("Programa")>
 Public Class ClientesPruebas
 
@@ -57,7 +31,7 @@ Public Class ClientesPruebas
     Sub BuscaYEligeUnCliente()
         Programa.NuevaBase()
         Cliente("7", "Ana Perez") : Cliente("8", "Bruno Diaz")
-        Dim f = Programa.Abrir(Of Clientes)(Entrar(), Function(m) m.ClientesMenuItem)
+        Dim f = Programa.Abrir(Of Clientes)(Programa.Entrar(), Function(m) m.ClientesMenuItem)
         Programa.Ui(Sub()
                         Assert.Equal(2, f.DataGridView1.Rows.Count)
                         f.TextBox1.Text = "bruno"
@@ -71,10 +45,9 @@ End Class
 
 <Collection("Programa")>
 Public Class ClienteIngPruebas
-    Inherits ConDialogos
 
     Private Function Ingreso() As ClienteIng
-        Dim lista = Programa.Abrir(Of Clientes)(Entrar(), Function(m) m.ClientesMenuItem)
+        Dim lista = Programa.Abrir(Of Clientes)(Programa.Entrar(), Function(m) m.ClientesMenuItem)
         Return Modal(Of ClienteIng)(lista.Button2)
     End Function
 
@@ -107,7 +80,6 @@ End Class
 
 <Collection("Programa")>
 Public Class ClienteVerPruebas
-    Inherits ConDialogos
 
     <Fact>
     Sub MuestraActualizaAbreCursosYElimina()
@@ -156,7 +128,6 @@ End Class
 
 <Collection("Programa")>
 Public Class ClienteCursosPruebas
-    Inherits ConDialogos
 
     Private Function Cursos(Optional datos As String = "select 1") As ClienteCursos
         Programa.NuevaBase()
@@ -178,16 +149,16 @@ Public Class ClienteCursosPruebas
                     End Sub)
         Assert.Equal("Yoga Cuota 1 Mes 8/2024 2024-08-15 1500|Yoga Cuota 3 Mes 10/2024 2024-10-15 1500|Matricula 2024-07-01 800",
                      String.Join("|", Programa.Consulta("select Descripcion||' '||FechaVenc||' '||printf('%g', Total) from ClientesCursos where Id in (1, 3, 4) order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
-        Lanzar(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 1))
+        Programa.Lanzar(f.DataGridView1, "CellDoubleClick", New DataGridViewCellEventArgs(0, 1))
         Programa.Ui(Sub()
                         f.editTxtImporte.Text = "2000"
                         f.editTxtBonif.Text = "10"
                     End Sub)
-        Lanzar(f.editTxtBonif, "OnLostFocus", EventArgs.Empty)
+        Programa.Lanzar(f.editTxtBonif, "LostFocus", EventArgs.Empty)
         Programa.Ui(Sub() f.editBtnActualizar.PerformClick())
         Assert.Contains("Actualizado Correctamente", Programa.Vistos())
         Assert.Equal("2000|10|1800|NO", Programa.Valor("select printf('%g|%g|%g|', Importe, Bonificacion, Total)||Pago from ClientesCursos where Id = 2"))
-        Lanzar(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 3))
+        Programa.Lanzar(f.DataGridView1, "CellDoubleClick", New DataGridViewCellEventArgs(0, 3))
         Programa.Ui(Sub() f.editBtnEliminar.PerformClick())
         Assert.Contains("El item fue eliminido correctamente", Programa.Vistos())
         Assert.Equal("1,2,3", Programa.Valor("select group_concat(Id) from ClientesCursos"))
@@ -200,7 +171,7 @@ Public Class ClienteCursosPruebas
                         f.txtImporteItem.Text = "800"
                         f.btnAgregarItem.PerformClick()
                     End Sub)
-        Lanzar(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
+        Programa.Lanzar(f.DataGridView1, "CellDoubleClick", New DataGridViewCellEventArgs(0, 0))
         Assert.Equal("La descripcion del item no puede estar vacía | Error no se puede editar un item ya pago", Programa.Vistos())
         Assert.Equal("1", Programa.Valor("select count(*) from ClientesCursos"))
         Assert.False(Programa.Ui(Function() f.GroupEditar.Visible))
@@ -214,9 +185,9 @@ Public Class ClientesCCPruebas
         Programa.NuevaBase()
         Cliente("7", "Ana Perez", "1500") : Cliente("8", "Bruno Diaz", "0")
         Programa.Consulta("insert into ClientesCC values ('7', 3, '2024-05-02', 'INGRESO', 1500, 'Admin')")
-        Dim f = Programa.Abrir(Of ClientesCC)(Entrar(), Function(m) m.ClientesCCMenuItem)
+        Dim f = Programa.Abrir(Of ClientesCC)(Programa.Entrar(), Function(m) m.ClientesCCMenuItem)
         Assert.Equal(1, Programa.Ui(Function() f.DataGridView2.Rows.Count))
-        Lanzar(f.DataGridView2, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+        Programa.Lanzar(f.DataGridView2, "CellDoubleClick", New DataGridViewCellEventArgs(1, 0))
         Return f
     End Function
 
@@ -246,7 +217,6 @@ End Class
 
 <Collection("Programa")>
 Public Class CorreoPruebas
-    Inherits ConDialogos
 
     Private Function Envio(para As String) As ClienteVer
         Programa.NuevaBase()

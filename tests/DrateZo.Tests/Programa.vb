@@ -106,6 +106,12 @@ Public NotInheritable Class Programa
     ''' <summary>A fresh database from the schema that ships with the program, and the licence file
     ''' the program checks for, both in the current folder where the program looks.</summary>
     Public Shared Sub NuevaBase(Optional conLicencia As Boolean = True)
+        ' Dialogs left open by the last test close innermost first: each one's loop must end before the next.
+        Esperar(Function()
+                    Dim abiertos = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                    abiertos.LastOrDefault()?.Close()
+                    Return abiertos.Count = 0
+                End Function, 10)
         Ui(Sub()
                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                    f.Close()
