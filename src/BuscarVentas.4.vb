@@ -291,7 +291,7 @@ Partial Public Class BuscarVentas
                     ' The asterisks are stripped again before the code is printed as text.
                     codigo = "*" & codigo & VNumero & "*"
 
-                    imagebarcode = codigo25(codigo, False, altbar)
+                    imagebarcode = Codigos.codigo25(codigo, False, altbar)
                     If IsNothing(imagebarcode) = False Then
                         PictureBox1.Image = imagebarcode
 

@@ -92,7 +92,7 @@ Partial Public Class BuscarVentas
             Dim totalrenglon As String = ""
             If DataGridView2.Rows.Count > 0 Then
                 For i As Integer = 0 To DataGridView2.Rows.Count - 1
-                    cadena = Left(DataGridView2.Item(3, i).Value.ToString, AFIP_CODIGO_UNIDAD_MEDIDA_JGO_PQT_MAZO_NAIPES)
+                    cadena = Microsoft.VisualBasic.Left(DataGridView2.Item(3, i).Value.ToString, AFIP_CODIGO_UNIDAD_MEDIDA_JGO_PQT_MAZO_NAIPES)
                     cant = DataGridView2.Item(4, i).Value.ToString
                     If FF(0) = "001" Then
                         unit = FormatNumber(CDbl(DataGridView2.Item(8, i).Value.ToString) / 1.21, 2)

@@ -114,7 +114,7 @@ Partial Public Class BuscarVentas
                         Dim Cant As String
                         If Me.DataGridView2.Rows.Count > 0 Then
                             For fila = 0 To Me.DataGridView2.Rows.Count - 1
-                                Codigo = Left(Me.DataGridView2.Item(3, fila).Value.ToString, AFIP_CODIGO_UNIDAD_MEDIDA_JGO_PQT_MAZO_NAIPES)
+                                Codigo = Microsoft.VisualBasic.Left(Me.DataGridView2.Item(3, fila).Value.ToString, AFIP_CODIGO_UNIDAD_MEDIDA_JGO_PQT_MAZO_NAIPES)
                                 art = Me.DataGridView2.Item(4, fila).Value.ToString
                                 Cant = FormatNumber(Me.DataGridView2.Item(8, fila).Value.ToString, 2)
                                 Cant = Cant.Replace(".", "")
@@ -230,7 +230,7 @@ Partial Public Class BuscarVentas
                         Dim Cant As String
                         If Me.DataGridView2.Rows.Count > 0 Then
                             For fila = 0 To Me.DataGridView2.Rows.Count - 1
-                                Codigo = Left(Me.DataGridView2.Item(3, fila).Value.ToString, AFIP_CODIGO_UNIDAD_MEDIDA_JGO_PQT_MAZO_NAIPES)
+                                Codigo = Microsoft.VisualBasic.Left(Me.DataGridView2.Item(3, fila).Value.ToString, AFIP_CODIGO_UNIDAD_MEDIDA_JGO_PQT_MAZO_NAIPES)
                                 art = Me.DataGridView2.Item(4, fila).Value.ToString
                                 Cant = FormatNumber(Me.DataGridView2.Item(8, fila).Value.ToString, 2)
                                 lngRta = g_objIFiscal.FACTITEM(Codigo, CDbl(art), CDbl(Cant), 21, "M", 1, 0.0, "", "", "", 0, 0)
@@ -297,7 +297,7 @@ Partial Public Class BuscarVentas
                             If Me.DataGridView2.Rows.Count > 0 Then
                                 For fila = 0 To Me.DataGridView2.Rows.Count - 1
                                     If Me.DataGridView2.Item(4, fila).Value.ToString > 0 Then
-                                        Codigo = Left(Me.DataGridView2.Item(3, fila).Value.ToString, 20)
+                                        Codigo = Microsoft.VisualBasic.Left(Me.DataGridView2.Item(3, fila).Value.ToString, 20)
                                         art = Me.DataGridView2.Item(4, fila).Value.ToString
                                         Cant = Me.DataGridView2.Item(8, fila).Value.ToString
                                         Cant.Replace(".", "")
