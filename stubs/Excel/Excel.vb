@@ -203,24 +203,13 @@ Namespace Global.Microsoft.Office.Interop.Excel
             _Rango = rango
         End Sub
 
-        ''' <summary>XlLineStyle: 1 continuous, -4115 dash, -4118 dot, 4 dash-dot, 5 dash-dot-dot,
-        ''' -4119 double, 13 slant dash-dot (all drawn thin); -4142 or anything else removes them.</summary>
+        ''' <summary>XlLineStyle: 1 (continuous) draws thin lines; anything else removes them.</summary>
         Public Property LineStyle As Integer
             Get
                 Return _Estilo
             End Get
             Set(valor As Integer)
-                Dim trazo As XLBorderStyleValues
-                Select Case valor
-                    Case 1 : trazo = XLBorderStyleValues.Thin
-                    Case -4115 : trazo = XLBorderStyleValues.Dashed
-                    Case -4118 : trazo = XLBorderStyleValues.Dotted
-                    Case 4 : trazo = XLBorderStyleValues.DashDot
-                    Case 5 : trazo = XLBorderStyleValues.DashDotDot
-                    Case -4119 : trazo = XLBorderStyleValues.Double
-                    Case 13 : trazo = XLBorderStyleValues.SlantDashDot
-                    Case Else : trazo = XLBorderStyleValues.None
-                End Select
+                Dim trazo = If(valor = 1, XLBorderStyleValues.Thin, XLBorderStyleValues.None)
                 Dim borde = _Rango.Celdas.Style.Border
                 borde.OutsideBorder = trazo
                 borde.InsideBorder = trazo
