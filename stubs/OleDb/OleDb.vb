@@ -10,11 +10,8 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Enum OleDbType
-        [Integer] = 3
-        [Double] = 5
-        Currency = 6
+        Empty = 0
         [Date] = 7
-        VarChar = 200
     End Enum
 
     ''' <summary>"Data Source=" names the database file (relative to the current directory), or the
@@ -121,7 +118,7 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbParameter
         Public Property ParameterName As String
-        Public Property OleDbType As OleDbType = OleDbType.VarChar
+        Public Property OleDbType As OleDbType
         Public Property Value As Object
 
         Public Sub New(name As String, value As Object)
