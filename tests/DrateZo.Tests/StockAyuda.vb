@@ -1,13 +1,9 @@
-Imports System.Reflection
-
 ''' <summary>Typing a code and pressing Enter on the stock screens, and their test data.</summary>
 Public Module StockAyuda
-    Private Const Oculto As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-
     ''' <summary>Types the text and presses Enter in the box (on the UI thread).</summary>
     Public Sub Teclear(caja As TextBox, texto As String)
         caja.Text = texto
-        GetType(Control).GetMethod("OnKeyPress", Oculto).Invoke(caja, {New KeyPressEventArgs(ChrW(13))})
+        Programa.Lanzar(caja, "KeyPress", New KeyPressEventArgs(ChrW(13)))
     End Sub
 
     ''' <summary>A product in the shop (Productos), stock-controlled.</summary>
