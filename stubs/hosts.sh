@@ -6,10 +6,16 @@ set -euo pipefail
 HERE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 CA_DIR="${CA_DIR:-$HERE/.ca}"
 NAMES=(smtp.gmail.com api.servicio.example db.example wsaa.afip.gov.ar servicios1.afip.gov.ar wswhomo.afip.gov.ar)
+# Two stand-ins serve https on port 443: the API and AFIP each get their own loopback address.
+declare -A ADDR=([api.servicio.example]=127.0.0.2 [wsaa.afip.gov.ar]=127.0.0.3 [servicios1.afip.gov.ar]=127.0.0.3 [wswhomo.afip.gov.ar]=127.0.0.3)
 
-# 1. Names -> 127.0.0.1 (only lines not already there).
+# 1. Names -> this machine (a name's other lines are replaced).
 for n in "${NAMES[@]}"; do
-  grep -qE "^127\.0\.0\.1[[:space:]]+(.*[[:space:]])?${n//./\\.}([[:space:]]|$)" /etc/hosts || echo "127.0.0.1 $n" >> /etc/hosts
+  a="${ADDR[$n]:-127.0.0.1}"
+  if ! grep -qE "^${a//./\\.}[[:space:]]+(.*[[:space:]])?${n//./\\.}([[:space:]]|$)" /etc/hosts; then
+    sed "/[[:space:]]${n//./\\.}\([[:space:]]\|$\)/d" /etc/hosts > /tmp/hosts.$$ && cat /tmp/hosts.$$ > /etc/hosts && rm -f /tmp/hosts.$$
+    echo "$a $n" >> /etc/hosts
+  fi
 done
 
 # 2. Tools (only when missing).
