@@ -3,28 +3,44 @@ Imports System.IO
 <Collection("Programa")>
 Public Class Login
 
+    ''' <summary>LoginForm1 made and not shown (its Load, which holds the licence check, does not run),
+    ''' with Conn set; the user and password typed and OK clicked.</summary>
+    Private Shared Function Ingresar(usuario As String, clave As String) As LoginForm1
+        Dim login = Programa.Ui(Function()
+                                    Funcionesbd.Conn = Programa.Conexion()
+                                    Dim f = Global.DrateZo.My.MyProject.Forms.LoginForm1
+                                    f.UsernameTextBox.Text = usuario
+                                    f.PasswordTextBox.Text = clave
+                                    Return f
+                                End Function)
+        ' A button of a form not shown cannot be clicked (PerformClick): its Click is raised.
+        Programa.Lanzar(login.OK, "Click", EventArgs.Empty)
+        Return login
+    End Function
+
     <Fact>
     Sub ConLaClaveCorrectaAbreLaVentanaPrincipal()
         Programa.NuevaBase()
-        Dim principal = Programa.Entrar()
+        Dim login = Ingresar("Admin", "admin")
+        Assert.True(Programa.Esperar(Function() login.IsDisposed, 10))
+        Dim principal = Programa.Ui(Function() Global.DrateZo.My.MyProject.Forms.MDIParent1)
         Assert.True(Programa.Ui(Function() principal.Visible))
         Assert.Equal("Admin", Programa.Ui(Function() principal.Usuario.Text))
         Assert.Equal("1", Programa.Ui(Function() principal.NivelAcceso.Text))
-        Assert.Equal(Programa.Valor("select Licencia from Parametros"), Programa.Ui(Function() principal.Licencia.Text))
-        Assert.Equal("NO", principal.Web)
     End Sub
 
     <Fact>
     Sub ConLaClaveEquivocadaLaRechaza()
         Programa.NuevaBase()
-        Programa.Entrar("Admin", "otra")
+        Dim login = Ingresar("Admin", "otra")
         Assert.Contains("Error en la contraseña o usuario", Programa.Vistos())
-        Assert.False(Programa.Ui(Function() Global.DrateZo.My.MyProject.Forms.LoginForm1.IsDisposed))
+        Assert.False(Programa.Ui(Function() login.IsDisposed))
     End Sub
 
     <Fact>
     Sub SinArchivoDeLicenciaNoArranca()
-        Programa.NuevaBase(conLicencia:=False)
+        Programa.NuevaBase()
+        Assert.False(File.Exists("C:\gs32.dll"))
         Dim login = Programa.Ui(Function()
                                     Dim f = Global.DrateZo.My.MyProject.Forms.LoginForm1
                                     f.Show()

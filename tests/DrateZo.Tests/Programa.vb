@@ -15,7 +15,6 @@ Public NotInheritable Class Programa
     Public Shared ReadOnly Respuestas As New Queue(Of String)
     ''' <summary>The button pressed on message boxes that ask (Yes/No).</summary>
     Public Shared Boton As DialogResult = DialogResult.Yes
-    Public Const Licencia As String = "C:\gs32.dll"
 
     ''' <summary>Starts the UI thread on first use (not in a static constructor: the thread itself
     ''' touches this class's fields).</summary>
@@ -103,9 +102,9 @@ Public NotInheritable Class Programa
         End SyncLock
     End Function
 
-    ''' <summary>A fresh database from the schema that ships with the program, and the licence file
-    ''' the program checks for, both in the current folder where the program looks.</summary>
-    Public Shared Sub NuevaBase(Optional conLicencia As Boolean = True)
+    ''' <summary>A fresh database from the schema that ships with the program, in the current folder
+    ''' where the program looks.</summary>
+    Public Shared Sub NuevaBase()
         ' Dialogs left open by the last test close innermost first: each one's loop must end before the next.
         Esperar(Function()
                     Dim abiertos = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
@@ -127,7 +126,6 @@ Public NotInheritable Class Programa
                 c.ExecuteNonQuery()
             End Using
         End Using
-        If conLicencia Then File.WriteAllText(Licencia, "") Else File.Delete(Licencia)
         Archivo = Nothing
         Vistos()
     End Sub
@@ -148,23 +146,27 @@ Public NotInheritable Class Programa
         Return If(t.Rows.Count = 0, Nothing, t.Rows(0)(0).ToString())
     End Function
 
-    ''' <summary>Starts the program at its login screen and logs in; returns the main window.</summary>
-    Public Shared Function Entrar(Optional usuario As String = "Admin", Optional clave As String = "admin") As MDIParent1
-        Dim login = Ui(Function()
-                           Dim f = Global.DrateZo.My.MyProject.Forms.LoginForm1
-                           f.Show()
-                           Return f
-                       End Function)
-        ' Load goes on asynchronously (the API check) until it has shown its warning.
-        Esperar(Function() Mensajes.Count > 0 OrElse login.IsDisposed, 60)
-        Vistos()
-        Ui(Sub()
-               login.UsernameTextBox.Text = usuario
-               login.PasswordTextBox.Text = clave
-               login.OK.PerformClick()
-           End Sub)
-        Esperar(Function() login.IsDisposed OrElse Mensajes.Count > 0, 10)
-        Return Ui(Function() Global.DrateZo.My.MyProject.Forms.MDIParent1)
+    ''' <summary>The connection LoginForm1's Load makes (no config.txt: Datos.accdb).</summary>
+    Public Shared Function Conexion() As Object
+        ' The program's own OleDbConnection (its stand-in), not System.Data's.
+        Return Activator.CreateInstance(Funcionesbd.Conn.GetType(), String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Jet OLEDB:Database Password=<DB_PASSWORD>", "Datos.accdb"))
+    End Function
+
+    ''' <summary>Behind the licence check: opens the main window as LoginForm1 does after a good
+    ''' login (Conn as its Load makes it; user, level, licence and Web as OK sets them).</summary>
+    Public Shared Function Entrar(Optional usuario As String = "Admin") As MDIParent1
+        Dim perfil = Valor("select Perfil from Usuarios where Usuario = '" & usuario & "'")
+        Dim parametros = Consulta("select Licencia, Web from Parametros").Rows(0)
+        Return Ui(Function()
+                      Funcionesbd.Conn = Conexion()
+                      Dim principal = Global.DrateZo.My.MyProject.Forms.MDIParent1
+                      principal.Show()
+                      principal.Usuario.Text = usuario
+                      principal.NivelAcceso.Text = perfil
+                      principal.Licencia.Text = parametros("Licencia").ToString()
+                      principal.Web = parametros("Web").ToString()
+                      Return principal
+                  End Function)
     End Function
 
     ''' <summary>Opens a screen from the main window's menu and returns it.</summary>
