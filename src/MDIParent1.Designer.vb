@@ -45,6 +45,7 @@ Partial Class MDIParent1
         Me.CajaMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CajaGralMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CITIVentasMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.InfVentaMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientesMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientesCCMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -168,7 +169,7 @@ Partial Class MDIParent1
         '
         'CajaMenu
         '
-        Me.CajaMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CajaMenuItem, Me.CajaGralMenuItem, Me.CITIVentasMenuItem})
+        Me.CajaMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CajaMenuItem, Me.CajaGralMenuItem, Me.CITIVentasMenuItem, Me.InfVentaMenuItem})
         Me.CajaMenu.Name = "CajaMenu"
         Me.CajaMenu.Text = "&Caja"
         '
@@ -186,6 +187,11 @@ Partial Class MDIParent1
         '
         Me.CITIVentasMenuItem.Name = "CITIVentasMenuItem"
         Me.CITIVentasMenuItem.Text = "CITI Ventas"
+        '
+        'InfVentaMenuItem
+        '
+        Me.InfVentaMenuItem.Name = "InfVentaMenuItem"
+        Me.InfVentaMenuItem.Text = "Informe de Ventas"
         '
         'ClientesMenu
         '
@@ -311,6 +317,7 @@ Partial Class MDIParent1
     Friend WithEvents CajaMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CajaGralMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CITIVentasMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InfVentaMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClientesMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClientesMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClientesCCMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -92,6 +92,10 @@ Public Class MDIParent1
         AbrirHijo(CITIVentas)
     End Sub
 
+    Private Sub InfVentaMenuItem_Click(sender As Object, e As EventArgs) Handles InfVentaMenuItem.Click
+        AbrirHijo(InfVenta)
+    End Sub
+
     Private Sub ClientesMenuItem_Click(sender As Object, e As EventArgs) Handles ClientesMenuItem.Click
         AbrirHijo(Clientes)
     End Sub
