@@ -397,7 +397,7 @@ Public Class CITIVentas
                     ' Rows come ordered by id, so a date only groups while its rows are
                     ' contiguous. A date that reappears later gets another row.
                     If fecha <> fechaActual AndAlso idxCabecera <> 0 Then
-                        sh.Cell(cont, 1).Value = CStr(fecha.ToShortDateString)
+                        sh.Cell(cont, 1).SetValue(CStr(fecha.ToShortDateString))
                         sh.Cell(cont, 6).Value = neto
                         sh.Cell(cont, 7).Value = 0
                         sh.Cell(cont, 8).Value = iva
@@ -429,7 +429,7 @@ Public Class CITIVentas
                 End With
             Next
             ' Flushes the last day, which no date change inside the loop ever writes.
-            sh.Cell(cont, 1).Value = CStr(fecha.ToShortDateString)
+            sh.Cell(cont, 1).SetValue(CStr(fecha.ToShortDateString))
             sh.Cell(cont, 6).Value = neto
             sh.Cell(cont, 7).Value = 0
             sh.Cell(cont, 8).Value = iva
