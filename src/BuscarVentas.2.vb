@@ -11,11 +11,7 @@ Partial Public Class BuscarVentas
 
     Dim Impresora As String
     Dim Velocidad As String
-    Dim DatosFiscales() As String
-    Dim FF() As String
     Dim Fcontrol As Boolean
-    Dim Fdatos() As String
-    Dim url As String
 
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
@@ -45,7 +41,7 @@ Partial Public Class BuscarVentas
     Public Property authRequest() As FEAuthRequest
 #End Region
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs)
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Try
             ' Crear un cuadro de diálogo para guardar el archivo
             Dim saveFileDialog As New SaveFileDialog()
@@ -91,20 +87,20 @@ Partial Public Class BuscarVentas
         End Try
     End Sub
 
-    Private Sub Dato1_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub Dato1_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Dato1.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             ' Enter in either search box runs the same search as Button1.
             Button1_Click(sender, e)
         End If
     End Sub
 
-    Private Sub Dato2_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub Dato2_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Dato2.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             Button1_Click(sender, e)
         End If
     End Sub
 
-    Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         ' A double click on the header row reports index -1 and has no sale to open.
         If e.RowIndex = -1 Then Exit Sub
 
@@ -175,12 +171,12 @@ Partial Public Class BuscarVentas
 
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         GroupBox4.Visible = False
 
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
 

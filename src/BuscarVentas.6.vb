@@ -7,7 +7,6 @@ Partial Public Class BuscarVentas
 
     Dim IP As String
 
-    Const MAX_COMMAND As Integer = 1000
 
     Private Sub PrintAfipReimpresion(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Try

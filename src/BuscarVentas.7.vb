@@ -5,7 +5,7 @@ Imports hfl.argentina.HasarImpresoraFiscalRG3561
 Partial Public Class BuscarVentas
     Inherits System.Windows.Forms.Form
 
-    Private Async Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Async Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim Impresora = Me.Impresora
         Dim res As String
         Dim Tot As Double

@@ -86,7 +86,7 @@ Module ImpFactura
         ' start at x 15.
         tabla.TotalWidth = 560
 
-        celda.BackgroundColor = BaseColor.LIGHT_GRAY
+        celda.BackgroundColor = BaseColor.LightGray
         celda.HorizontalAlignment = Element.ALIGN_CENTER
         celda.VerticalAlignment = Element.ALIGN_CENTER
         celda.Padding = 3
