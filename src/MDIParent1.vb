@@ -88,6 +88,10 @@ Public Class MDIParent1
         AbrirHijo(CajaGral)
     End Sub
 
+    Private Sub BuscarVentasMenuItem_Click(sender As Object, e As EventArgs) Handles BuscarVentasMenuItem.Click
+        AbrirHijo(BuscarVentas)
+    End Sub
+
     Private Sub CITIVentasMenuItem_Click(sender As Object, e As EventArgs) Handles CITIVentasMenuItem.Click
         AbrirHijo(CITIVentas)
     End Sub
