@@ -132,13 +132,13 @@ Partial Public Class BuscarVentas
         Dim Existe As String
         SQL = "Select * from CVentas where "
         If CheckBox1.Checked = True Then
-            SQL = SQL + "ventas.Fecha >= #" + Format(DateTimePicker1.Value, "MM\/dd\/yyyy") + "# and ventas.Fecha <= #" + Format(DateTimePicker2.Value, "MM\/dd\/yyyy") + "# and "
+            SQL = SQL + "ventas.Fecha >= #" + Format(DateTimePicker1.Value, "MM\/dd\/yyyy") + "# and ventas.Fecha <= #" + Format(DateTimePicker2.Value, "MM\/dd\/yyyy") + "#"
         End If
         If CheckBox2.Checked = True Then
-            SQL = SQL + Campo1.Text + " like ? "
+            SQL = SQL + If(CheckBox1.Checked, " and ", "") + Campo1.Text + " like ? "
         End If
         If CheckBox3.Checked = True Then
-            SQL = SQL + "and " + Campo2.Text + " like ? "
+            SQL = SQL + If(CheckBox1.Checked Or CheckBox2.Checked, " and ", "") + Campo2.Text + " like ? "
         End If
         SQL = SQL + " Order by IdVenta"
 

@@ -68,7 +68,7 @@ Public Class BuscarVentasPruebas
     Sub CuentaLasUnidadesPorProducto()
         Dim f = Pantalla()
         Programa.Ui(Sub()
-                        f.Dato1.Text = "%"
+                        f.CheckBox2.Checked = False
                         f.Button12.PerformClick()
                     End Sub)
         Assert.Equal("P1 Crema 3|P2 Corte 1| Total 4", Programa.Ui(Function() String.Join("|", f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(1).Value, r.Cells(2).Value)))))
