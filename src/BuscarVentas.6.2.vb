@@ -97,148 +97,6 @@ Partial Public Class BuscarVentas
     End Sub
 
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
-        If TxtResto.Text = "0" Then
-            Dim Datos_Tarj(7) As String
-            If TImporte.Text > 0 Then
-                Datos_Tarj(0) = ""
-                Datos_Tarj(1) = ""
-                Datos_Tarj(2) = ""
-                Datos_Tarj(3) = ""
-                Datos_Tarj(7) = ""
-                For i = 0 To DataGridView3.Rows.Count - 1
-                    If Datos_Tarj(0) = "" Then
-                        Datos_Tarj(0) = DataGridView3.Item(0, i).Value
-                        Datos_Tarj(1) = DataGridView3.Item(4, i).Value
-                        Datos_Tarj(2) = DataGridView3.Item(5, i).Value
-                        Datos_Tarj(4) = DataGridView3.Item(1, i).Value
-                        If DataGridView3.Item(3, i).Value <> "" Then
-                            Datos_Tarj(3) = DataGridView3.Item(3, i).Value
-                        Else
-                            Datos_Tarj(3) = "-"
-                        End If
-                    Else
-                        Datos_Tarj(0) = Datos_Tarj(0) + "/" & DataGridView3.Item(0, i).Value
-                        Datos_Tarj(1) = Datos_Tarj(1) + "/" & DataGridView3.Item(4, i).Value
-                        Datos_Tarj(2) = Datos_Tarj(2) + "/" & DataGridView3.Item(5, i).Value
-                        Datos_Tarj(4) = Datos_Tarj(4) + "/" & DataGridView3.Item(1, i).Value
-                        If DataGridView3.Item(3, i).Value <> "" Then
-                            Datos_Tarj(3) = Datos_Tarj(3) + "/" & DataGridView3.Item(3, i).Value
-                        Else
-                            Datos_Tarj(3) = Datos_Tarj(3) + "/-"
-                        End If
-                    End If
-                Next
-            Else
-                Datos_Tarj(0) = "NO"
-                Datos_Tarj(1) = "-"
-                Datos_Tarj(2) = "-"
-                Datos_Tarj(3) = "-"
-                Datos_Tarj(4) = "-"
-            End If
-            If Web <> "NO" Then
-                Dim VectorWeb(3) As String
-                Try
-                    VectorWeb(1) = TxtEfect.Text
-                    VectorWeb(1) = VectorWeb(1).Replace(".", "")
-                    VectorWeb(1) = VectorWeb(1).Replace(",", ".")
-                    VectorWeb(2) = MImporte.Text
-                    VectorWeb(2) = VectorWeb(2).Replace(".", "")
-                    VectorWeb(2) = VectorWeb(2).Replace(",", ".")
-                    VectorWeb(3) = TImporte.Text
-                    VectorWeb(3) = VectorWeb(3).Replace(".", "")
-                    VectorWeb(3) = VectorWeb(3).Replace(",", ".")
-
-                    SQL = "UPDATE PagoVentas" + Web + " SET "
-                    SQL = SQL + "PagoEfectivo = @PagoEfectivo, "
-                    SQL = SQL + "PagoMercadoPago = @PagoMercadoPago, "
-                    SQL = SQL + "PagoTarjeta = @PagoTarjeta, "
-                    If TImporte.Text > 0 Then
-                        SQL = SQL + "TipoTarjeta = @TipoTarjeta, "
-                        SQL = SQL + "EntidadTarjeta = @EntidadTarjeta, "
-                        SQL = SQL + "CuponTarjeta = @CuponTarjeta, "
-                        SQL = SQL + "CuotasTarjeta = @CuotasTarjeta, "
-                    Else
-                        SQL = SQL + "TipoTarjeta = 'NO', "
-                        SQL = SQL + "EntidadTarjeta = '-', "
-                        SQL = SQL + "CuponTarjeta = '-', "
-                        SQL = SQL + "CuotasTarjeta = '-', "
-                    End If
-                    SQL = SQL + "ComentariosMP = @ComentariosMP "
-                    SQL = SQL + "WHERE IdVenta = @IdVenta"
-
-                    Using MiConexion As New MySqlConnection(ConexionCadena)
-                        Dim cmd As New MySqlCommand(SQL, MiConexion)
-                        cmd.Parameters.AddWithValue("@PagoEfectivo", VectorWeb(1))
-                        cmd.Parameters.AddWithValue("@PagoMercadoPago", VectorWeb(2))
-                        cmd.Parameters.AddWithValue("@PagoTarjeta", VectorWeb(3))
-                        cmd.Parameters.AddWithValue("@TipoTarjeta", Datos_Tarj(0))
-                        cmd.Parameters.AddWithValue("@EntidadTarjeta", Datos_Tarj(1))
-                        cmd.Parameters.AddWithValue("@CuponTarjeta", Datos_Tarj(2))
-                        cmd.Parameters.AddWithValue("@CuotasTarjeta", Datos_Tarj(3))
-                        cmd.Parameters.AddWithValue("@ComentariosMP", Datos_Tarj(4))
-                        cmd.Parameters.AddWithValue("@IdVenta", IdVenta.Text)
-                        cmd.Connection.Open()
-                        cmd.ExecuteNonQuery()
-                    End Using
-                Catch ex As Exception
-                    MsgBox("Error en servidor online no se puede cambiar en este momento")
-                    Exit Sub
-                End Try
-            End If
-
-            SQL = "UPDATE PagoVentas SET "
-            SQL = SQL + "PagoEfectivo = ?, "
-            SQL = SQL + "PagoMercadoPago = ?, "
-            SQL = SQL + "PagoTarjeta = ?, "
-            If TImporte.Text > 0 Then
-                SQL = SQL + "TipoTarjeta = ?, "
-                SQL = SQL + "EntidadTarjeta = ?, "
-                SQL = SQL + "CuponTarjeta = ?, "
-                SQL = SQL + "CuotasTarjeta = ?, "
-                SQL = SQL + "ComentariosMP = ? "
-                SQL = SQL + "WHERE IdVenta = " + IdVenta.Text
-                EjecutarLocal(TxtEfect.Text, MImporte.Text, TImporte.Text, Datos_Tarj(0), Datos_Tarj(1), Datos_Tarj(2), Datos_Tarj(3), Datos_Tarj(4))
-            Else
-                SQL = SQL + "TipoTarjeta = 'NO', "
-                SQL = SQL + "EntidadTarjeta = '-', "
-                SQL = SQL + "CuponTarjeta = '-', "
-                SQL = SQL + "CuotasTarjeta = '-', "
-                SQL = SQL + "ComentariosMP = ? "
-                SQL = SQL + "WHERE IdVenta = " + IdVenta.Text
-                EjecutarLocal(TxtEfect.Text, MImporte.Text, TImporte.Text, Datos_Tarj(4))
-            End If
-            SQL = "DELETE FROM Caja WHERE Idventa = " + IdVenta.Text
-            Call Conectarse()
-            If TxtEfect.Text > 0 Then
-                SQL = "Insert into Caja (IdVenta, Fecha, Hora, Descripcion, TipoCaja, Ingreso, Egreso, Cierre, Usuario) "
-                SQL = SQL + "values (?,'" + Date.Now.Date + "','" + TimeString + "','Venta de Productos o Servicios','Efectivo',?,'0','NO',?)"
-                EjecutarLocal(IdVenta.Text, TxtEfect.Text, MDIParent1.Usuario.Text)
-            End If
-            If TImporte.Text > 0 Then
-                SQL = "Insert into Caja (IdVenta, Fecha, Hora, Descripcion, TipoCaja, Ingreso, Egreso, Cierre, Usuario) "
-                SQL = SQL + "values (?,'" + Date.Now.Date + "','" + TimeString + "','Venta de Productos o Servicios','Tarjeta',?,'0','NO',?)"
-                EjecutarLocal(IdVenta.Text, TImporte.Text, MDIParent1.Usuario.Text)
-            End If
-            If MImporte.Text > 0 Then
-                SQL = "Insert into Caja (IdVenta, Fecha, Hora, Descripcion, TipoCaja, Ingreso, Egreso, Cierre, Usuario) "
-                SQL = SQL + "values (?,'" + Date.Now.Date + "','" + TimeString + "','Venta de Productos o Servicios','MercadoPago',?,'0','NO',?)"
-                EjecutarLocal(IdVenta.Text, MImporte.Text, MDIParent1.Usuario.Text)
-            End If
-            MsgBox("Se modificó correctamente")
-            GroupBox7.Visible = False
-            Button3.Enabled = True
-            Button5.Enabled = True
-            Button2.Enabled = True
-            Button10.Enabled = True
-            Button4.Enabled = True
-        Else
-            MsgBox("El resto tiene q ser 0")
-        End If
-
-    End Sub
-
-
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
         If IsNumeric(TxtTarj.Text) Then
             If TxtTarj.Text > 0 Then
@@ -274,13 +132,13 @@ Partial Public Class BuscarVentas
         Dim Existe As String
         SQL = "Select * from CVentas where "
         If CheckBox1.Checked = True Then
-            SQL = SQL + "ventas.Fecha >= #" + Format(DateTimePicker1.Value, "MM\/dd\/yyyy") + "# and ventas.Fecha <= #" + Format(DateTimePicker2.Value, "MM\/dd\/yyyy") + "# and "
+            SQL = SQL + "ventas.Fecha >= #" + Format(DateTimePicker1.Value, "MM\/dd\/yyyy") + "# and ventas.Fecha <= #" + Format(DateTimePicker2.Value, "MM\/dd\/yyyy") + "#"
         End If
         If CheckBox2.Checked = True Then
-            SQL = SQL + Campo1.Text + " like ? "
+            SQL = SQL + If(CheckBox1.Checked, " and ", "") + Campo1.Text + " like ? "
         End If
         If CheckBox3.Checked = True Then
-            SQL = SQL + "and " + Campo2.Text + " like ? "
+            SQL = SQL + If(CheckBox1.Checked Or CheckBox2.Checked, " and ", "") + Campo2.Text + " like ? "
         End If
         SQL = SQL + " Order by IdVenta"
 
