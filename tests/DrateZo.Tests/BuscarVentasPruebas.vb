@@ -8,7 +8,7 @@ Public Class BuscarVentasPruebas
 
     ''' <summary>Sale 1 today by Admin (2 x P1 at 100, cash, fiscal, on customer 7's account), sale 2
     ''' today by Vend (P1 and P2, 150 by debit card), sale 3 yesterday by Admin; the screen from the menu.</summary>
-    Function Pantalla(Optional impresora As String = "EPSON 1GEN", Optional usuario As String = "Admin", Optional clave As String = "admin") As BuscarVentas
+    Function Pantalla(Optional impresora As String = "EPSON 1GEN", Optional usuario As String = "Admin") As BuscarVentas
         Programa.NuevaBase()
         Programa.Consulta($"update Parametros set Impresora = '{impresora}', Puerto = '{If(impresora Like "AFIP*", "3", "COM1")}', Velocidad = '9600', IP = 'Tickets', PuntoVta = '3', Cuit = '20123456789';
             insert into Usuarios values ('Vend', 'v', '2');
@@ -24,7 +24,7 @@ Public Class BuscarVentasPruebas
             insert into Caja (IdVenta, Fecha, Hora, Descripcion, TipoCaja, Ingreso, Egreso, Cierre, Usuario) values (1, '{hoy}', '10:00:00', 'Venta', 'Efectivo', 200, 0, 'NO', 'Admin');
             insert into ClientesCC values ('7', 1, '{hoy}', 'INGRESO', 200, 'Admin');
             insert into CompAfip (IdVenta, Fecha, TipoComp, Total, CAE, VencCAE, PuntoVta, NumeroComp) values ('1', '{hoy}', '006', 200, '75123456789012', '20991231', 3, 15)")
-        Return Programa.Abrir(Of BuscarVentas)(Programa.Entrar(usuario, clave), Function(m) m.BuscarVentasMenuItem)
+        Return Programa.Abrir(Of BuscarVentas)(Programa.Entrar(usuario), Function(m) m.BuscarVentasMenuItem)
     End Function
 
     ''' <summary>The sales of the dates shown by the given user, and the detail of the sale in the given row.</summary>
@@ -168,7 +168,7 @@ Public Class BuscarVentasPruebas
 
     <Fact>
     Sub UnVendedorNoCambiaNiAnulaVentasDeOtroDia()
-        Dim f = Pantalla(usuario:="Vend", clave:="v")
+        Dim f = Pantalla(usuario:="Vend")
         Programa.Ui(Sub() f.DateTimePicker1.Value = Date.Today.AddDays(-1))
         Detalle(f, "Admin", 1)
         Assert.Equal("3", Programa.Ui(Function() f.IdVenta.Text))
