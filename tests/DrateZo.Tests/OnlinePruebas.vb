@@ -1,0 +1,98 @@
+Imports System.Reflection
+Imports ApiServer
+
+<Collection("Programa")>
+Public Class OnlinePruebas
+    ' The API login LoginForm1's Load sends, as written there.
+    Private Const Clave As String = "<API_PASSWORD>"
+
+    ''' <summary>Starts the API stand-in (after Entrar: its licence answer would close the login screen)
+    ''' and logs in as LoginForm1's Load does.</summary>
+    Private Shared Function Servidor() As ApiStandIn
+        Dim s As New ApiStandIn(443, ApiStandIn.DefaultPfx(), "Sistema", Clave)
+        s.Start()
+        Assert.True(Task.Run(Function() DratezoApiClient.IniciarSesionAsync("Sistema", Clave)).Result.Exitoso)
+        Return s
+    End Function
+
+    <Fact>
+    Sub ElIngresoConWebQuedaEnElServidor()
+        Programa.NuevaBase()
+        Programa.Consulta("update Parametros set Web = 'tienda'")
+        Dim s = Servidor()
+        Try
+            ' LoginForm1 is not shown (its Load is the licence check): Web is set as the Load reads it.
+            Dim login = Programa.Ui(Function()
+                                        Dim f As New LoginForm1
+                                        GetType(LoginForm1).GetField("Web", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, Programa.Valor("select Web from Parametros"))
+                                        f.UsernameTextBox.Text = "Admin"
+                                        f.PasswordTextBox.Text = "admin"
+                                        Return f
+                                    End Function)
+            Programa.Lanzar(login.OK, "Click", EventArgs.Empty)
+            Assert.True(Programa.Esperar(Function() s.Coleccion("tienda", "control-usuarios").Length > 0))
+            Dim e = s.Coleccion("tienda", "control-usuarios").Single()
+            Assert.Equal("Admin|1|INGRESO", e("Usuario").ToString() & "|" & e("Perfil").ToString() & "|" & e("Tipo").ToString())
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub ActProdTraeElCatalogo()
+        Programa.NuevaBase()
+        Programa.Consulta("update Parametros set Porcentaje = 10")
+        Programa.Consulta("insert into Productos (IdProducto, Descripcion, PrecioPublico, CantStock, ControlaStock) values ('SH-100', 'Viejo', 5, 4, 'SI')")
+        Dim principal = Programa.Entrar()
+        Dim s = Servidor()
+        Try
+            Dim f = Programa.Abrir(Of ActProd)(principal, Function(m) m.ActProdMenuItem)
+            Programa.Ui(Sub() f.Button3.PerformClick())
+            Assert.True(Programa.Esperar(Function() f.IsDisposed))
+            Assert.Contains("Se actualizó correctamente", Programa.Vistos())
+            Dim t = Programa.Consulta("select IdProducto, Descripcion, PrecioPublico, PrecioProfesional, PrecioRalvaTix, CantStock, Proveedor from Productos order by IdProducto")
+            Assert.Equal("AC-050,SH-100,SH-200,TI-310,TI-320", String.Join(",", t.Rows.Cast(Of DataRow).Select(Function(r) r(0))))
+            ' Catalogue: SH-100 at 2400 / 2000 from Capilar SA; TI-310 new at 1500 / 1200; professional less 10%.
+            Assert.Equal("SH-100|Shampoo neutro 1 l|2400|2000|1800|4|Capilar SA", String.Join("|", t.Rows(1).ItemArray))
+            Assert.Equal("TI-310|Tintura 7.1 rubio ceniza|1500|1200|1080|0|Color Norte", String.Join("|", t.Rows(3).ItemArray))
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub StockOnlinePublicaElStockDeACincuenta()
+        Programa.NuevaBase()
+        Programa.Consulta("update Parametros set Web = 'tienda'")
+        Programa.Consulta("with recursive n(i) as (select 1 union all select i + 1 from n where i < 120) " &
+                          "insert into Productos (IdProducto, CodigoBarras, Descripcion, PrecioPublico, PrecioProfesional, PrecioSkinHouse, CantStock, ControlaStock) " &
+                          "select 'P' || i, '77' || i, 'Producto ' || i, 100 + i, 80, 90, i % 7, 'SI' from n")
+        Dim principal = Programa.Entrar()
+        Dim s = Servidor()
+        Try
+            Dim f = Programa.Abrir(Of StockOnline)(principal, Function(m) m.StockOnlineMenuItem)
+            Programa.Ui(Sub() f.Button1.PerformClick())
+            Assert.True(Programa.Esperar(Function() f.IsDisposed))
+            Assert.Contains("Se realizó la actualización de stock correctamente", Programa.Vistos())
+            Assert.Equal({50, 50, 20}, s.LotesStock)
+            Dim p = s.Coleccion("tienda", "stock").Single(Function(x) x("IdProducto").ToString() = "P100")
+            Assert.Equal("77100|200|2", p("CodigoBarras").ToString() & "|" & p("PrecioPublico").ToString() & "|" & p("CantStock").ToString())
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub LaLicenciaQueElServidorNoConoceSeRechaza()
+        Programa.NuevaBase()
+        Dim s = Servidor()
+        Try
+            ' As LoginForm1's Load asks (Parametros.Licencia): a completed check of a licence that does not exist.
+            Dim r = Task.Run(Function() DratezoApiClient.VerificarLicenciaAsync(Programa.Valor("select Licencia from Parametros"))).Result
+            Assert.True(r.Exitoso AndAlso Not r.Existe)
+            Assert.Equal("La licencia no existe en el sistema.", r.Mensaje)
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+End Class
