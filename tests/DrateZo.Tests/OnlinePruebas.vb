@@ -8,10 +8,14 @@ Public Class OnlinePruebas
 
     ''' <summary>Starts the API stand-in (after Entrar: its licence answer would close the login screen)
     ''' and logs in as LoginForm1's Load does.</summary>
-    Private Shared Function Servidor() As ApiStandIn
+    Private Shared Function Servidor(Optional conVenta1 As Boolean = False) As ApiStandIn
         Dim s As New ApiStandIn(443, ApiStandIn.DefaultPfx(), "Sistema", Clave)
         s.Start()
         Assert.True(Task.Run(Function() DratezoApiClient.IniciarSesionAsync("Sistema", Clave)).Result.Exitoso)
+        If conVenta1 Then ' the online copy of sale 1 and its payment
+            Task.Run(Function() DratezoApiClient.EnviarVentasAsync("tienda", New List(Of VentaDto) From {New VentaDto With {.IdVenta = 1, .IdProducto = "P1", .Cantidad = 2}})).Wait()
+            Task.Run(Function() DratezoApiClient.EnviarPagoVentaAsync("tienda", New PagoVentaDto With {.IdVenta = 1, .TotalFinal = 200, .PagoEfectivo = 200})).Wait()
+        End If
         Return s
     End Function
 
@@ -91,6 +95,49 @@ Public Class OnlinePruebas
             Dim r = Task.Run(Function() DratezoApiClient.VerificarLicenciaAsync(Programa.Valor("select Licencia from Parametros"))).Result
             Assert.True(r.Exitoso AndAlso Not r.Existe)
             Assert.Equal("La licencia no existe en el sistema.", r.Mensaje)
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>BuscarVentasPruebas' sales with Web set and the screen closed and opened again (its Load reads Web) on sale 1.</summary>
+    Private Shared Function VentaOnline() As BuscarVentas
+        Dim b As New BuscarVentasPruebas
+        Dim primera = b.Pantalla()
+        Programa.Consulta("update Parametros set Web = 'tienda'")
+        Programa.Ui(Sub() primera.Close())
+        Return b.Detalle(Programa.Abrir(Of BuscarVentas)(Programa.Ui(Function() Global.DrateZo.My.MyProject.Forms.MDIParent1), Function(m) m.BuscarVentasMenuItem), "Admin", 0)
+    End Function
+
+    <Fact>
+    Sub LaAnulacionBorraLaVentaOnline()
+        Dim f = VentaOnline()
+        Dim s = Servidor(True)
+        Try
+            Assert.Single(s.Coleccion("tienda", "ventas"))
+            Programa.Ui(Sub() f.Button2.PerformClick())
+            Assert.True(Programa.Esperar(Function() Programa.Mensajes.Contains("La Venta fue eliminida correctamente")))
+            Assert.Empty(s.Coleccion("tienda", "ventas"))
+            Assert.Empty(s.Coleccion("tienda", "pagos"))
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub ElCambioDePagoLlegaAlServidor()
+        Dim f = VentaOnline()
+        Dim s = Servidor(True)
+        Try
+            Programa.Ui(Sub()
+                            f.Button10.PerformClick()
+                            f.TxtEfect.Text = "150"
+                            f.MImporte.Text = "50"
+                            f.Button9.PerformClick()
+                        End Sub)
+            Assert.True(Programa.Esperar(Function() Programa.Mensajes.Contains("Se modificó correctamente")))
+            Dim p = s.Coleccion("tienda", "pagos").Single()
+            Assert.Equal("1|150|50|200", p("IdVenta").ToString() & "|" & p("PagoEfectivo").ToString() & "|" & p("PagoMercadoPago").ToString() & "|" & p("TotalFinal").ToString())
         Finally
             s.Stop()
         End Try
