@@ -142,4 +142,16 @@ Public Class OnlinePruebas
             s.Stop()
         End Try
     End Sub
+    <Fact>
+    Sub AnularUnaVentaQueElServidorNoTieneAvisaYSigue()
+        Dim f = VentaOnline()
+        Dim s = Servidor()
+        Try
+            Programa.Ui(Sub() f.Button2.PerformClick())
+            Assert.True(Programa.Esperar(Function() Programa.Mensajes.Contains("La Venta fue eliminida correctamente")))
+            Assert.Contains("Error en servidor online no se puede eliminar en este momento | Desea continuar de todos modos?", Programa.Vistos())
+        Finally
+            s.Stop()
+        End Try
+    End Sub
 End Class
