@@ -57,4 +57,18 @@ fi
 # Make sure Mono's store has it even if the hook did not run (cert-sync is idempotent).
 command -v cert-sync >/dev/null && cert-sync --quiet /etc/ssl/certs/ca-certificates.crt >&2 || true
 
+# 5. The client certificate the program signs its AFIP login with (the tests copy it beside the program
+# as Certificado\certificado.pfx): CUIT 20123456786, from the stand-in CA, with the password the code names.
+if [ ! -s "$CA_DIR/certificado.pfx" ] || ! openssl verify -CAfile "$CA_DIR/ca.crt" "$CA_DIR/cliente.crt" >/dev/null 2>&1; then
+  (
+    cd "$CA_DIR"
+    openssl req -newkey rsa:2048 -nodes -sha256 -keyout cliente.key -out cliente.csr -subj "/CN=DrateZo/serialNumber=CUIT 20123456786" 2>/dev/null
+    printf 'basicConstraints=CA:FALSE\nkeyUsage=critical,digitalSignature,nonRepudiation\nextendedKeyUsage=clientAuth\n' > cliente.ext
+    openssl x509 -req -in cliente.csr -CA ca.crt -CAkey ca.key -CAcreateserial -days 825 -sha256 -extfile cliente.ext -out cliente.crt 2>/dev/null
+    openssl pkcs12 -export -in cliente.crt -inkey cliente.key -out certificado.pfx -passout 'pass:<certificate-password>' \
+      -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1
+    chmod 600 cliente.key
+  )
+fi
+
 echo "$CA_DIR/server.pfx"
