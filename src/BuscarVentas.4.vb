@@ -30,7 +30,7 @@ Partial Public Class BuscarVentas
             Dim cert As String
             cert = Application.StartupPath
             cert = cert & "\Certificado\certificado.pfx"
-            l = New LoginClass("wsfe", url, cert, "CERT_PASSWORD")
+            l = New LoginClass("wsfe", url, cert, "<certificate-password>")
             l.hacerLogin()
 
             ' When the login yields no token, the last Token, Sign and Vencimiento stored in the
