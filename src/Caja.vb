@@ -232,7 +232,7 @@ Public Class Caja
         If MDIParent1.Usuario.Text = "ToolStripStatusLabel2" Then
             MsgBox("Error se cerró la pantalla principal debe reiniciar el sistema")
         Else
-            If TxtDescrip.Text <> "" And CDbl(TxtImporte.Text) > 0 Then
+            If TxtDescrip.Text <> "" And IsNumeric(TxtImporte.Text) AndAlso CDbl(TxtImporte.Text) > 0 Then
 
                 ' The label picks the amount column. INGRESO puts the amount in Ingreso with
                 ' Egreso 0; otherwise Egreso gets the amount and Ingreso 0. IdVenta is 0 because
