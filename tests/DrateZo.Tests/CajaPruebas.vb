@@ -140,3 +140,65 @@ Public Class CajaPruebas
         Assert.Equal("3", Programa.Valor("select count(*) from Caja"))
     End Sub
 End Class
+
+<Collection("Programa")>
+Public Class CajaGralPruebas
+
+    Private Function CajaGral() As CajaGral
+        CajaDatos.Ventas()
+        Return Programa.Abrir(Of CajaGral)(Programa.Entrar(), Function(m) m.CajaGralMenuItem)
+    End Function
+
+    <Fact>
+    Sub LibroDelPeriodoConSuResumenVentaYExportacion()
+        Dim f = CajaGral()
+        Programa.Ui(Sub()
+                        Assert.Equal("400,00|150,00|0,00|100,00", String.Join("|", f.Efectivo.Text, f.Tarjeta.Text, f.MercadoPago.Text, f.EfectCaja.Text))
+                        f.DateTimePicker1.Value = Date.Today.AddDays(-1)
+                        f.DateTimePicker2.Value = Date.Today
+                        f.Button1.PerformClick()
+                        Assert.Equal(2, f.DataGridView1.Rows.Count)
+                    End Sub)
+        Assert.Equal("Ingreso Efectivo,300,00;Egreso Efectivo,0,00;Efectivo Total,300,00;Ingreso Tarjeta,150,00;Egreso Tarjeta,0,00;Tarjeta Total,150,00;" &
+                     "Ingreso MercadoPago,0,00;Egreso MercadoPago,0,00;MercadoPago Total,0,00;Total Factura Fiscal,300,00;Total Factura Manual,150,00;" &
+                     "Tarj. de Crédito,--------------;VISA,150,00;Tarj. de Débito,--------------;Transferencias,0,00", Filas(f.DataGridView2))
+
+        Programa.Lanzar(f.DataGridView1, "CellDoubleClick", New DataGridViewCellEventArgs(0, 0))
+        Dim venta = Function() Programa.Ui(Function() String.Join("|", f.IdVenta.Text, f.DataGridView3.Rows.Count, f.TotFinal.Text, f.Tarjeta.Text, f.TipoFact.Text, f.EntidadTarj.Text))
+        Assert.Equal("5|2|300,00|0,00|Fiscal|", venta())
+        Programa.Ui(Sub() f.Button6.PerformClick())
+        Assert.Equal("6|1|150,00|150,00|Manual|VISA", venta())
+        Programa.Ui(Sub() f.Button3.PerformClick())
+        Assert.Equal("5|2|300,00|0,00|Fiscal|", venta())
+        Programa.Ui(Sub() f.Button8.PerformClick())
+        Assert.False(Programa.Ui(Function() f.GroupBox4.Visible))
+
+        Dim archivo = Path.GetFullPath("caja.xlsx")
+        File.Delete(archivo)
+        Programa.Archivo = archivo
+        Programa.Ui(Sub() f.Button7.PerformClick())
+        Assert.Equal("Archivo exportado correctamente en: " & archivo, Programa.Vistos())
+        Using libro As New XLWorkbook(archivo)
+            Dim hoja = libro.Worksheet("Datos")
+            Assert.Equal("Descripcion|Venta 5|Venta 6", hoja.Cell("E1").GetString() & "|" & hoja.Cell("E2").GetString() & "|" & hoja.Cell("E3").GetString())
+        End Using
+    End Sub
+
+    <Fact>
+    Sub MovimientoManualCancelarEImporteVacio()
+        Dim f = CajaGral()
+        Programa.Ui(Sub()
+                        f.Button2.PerformClick()
+                        f.TxtDescrip.Text = "Nada"
+                        f.Button10.PerformClick()
+                        Assert.False(f.GroupBox2.Visible)
+                        f.Button5.PerformClick()
+                        f.TxtDescrip.Text = "Aporte"
+                        f.Button11.PerformClick()
+                        f.TxtImporte.Text = "500"
+                        f.Button11.PerformClick()
+                    End Sub)
+        Assert.Equal("No puede dejar campos en blanco o el importe debe ser mayor a 0 | Se Guardó Correctamente", Programa.Vistos())
+        Assert.Equal($"{Hoy} Aporte Efectivo 500 0 SI Admin", Programa.Valor("select Fecha||' '||Descripcion||' '||TipoCaja||' '||printf('%g %g ', Ingreso, Egreso)||Cierre||' '||Usuario from Caja where Id > 3"))
+    End Sub
+End Class
