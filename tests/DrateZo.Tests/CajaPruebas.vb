@@ -38,7 +38,6 @@ Public Class CajaPruebas
                                                            Return f.DataGridView1.Rows.Count
                                                        End Function)
         Assert.Equal("$ 400,00|$ 300,00|$ 150,00|$ 0,00", Programa.Ui(Function() String.Join("|", f.EfectCaja.Text, f.Efectivo.Text, f.Tarjeta.Text, f.MercadoPago.Text)))
-        Assert.Equal("1 1 0 0 2", String.Join(" ", {f.Button5, f.Button6, f.Button7, f.Button8, f.Button9}.Select(cuenta)))
         Programa.Ui(Sub()
                         f.Button1.PerformClick()
                         f.TxtDescrip.Text = "Cambio"
@@ -54,6 +53,7 @@ Public Class CajaPruebas
         Assert.Equal($"{Hoy} Cambio Efectivo 50 0 NO Admin;{Hoy} Retiro Cierre Caja Efectivo 0 120 NO Admin",
                      String.Join(";", Programa.Consulta("select Fecha||' '||Descripcion||' '||TipoCaja||' '||printf('%g %g ', Ingreso, Egreso)||Cierre||' '||Usuario from Caja where Id > 3").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
         Assert.Equal("$ 330,00|$ 350,00", Programa.Ui(Function() f.EfectCaja.Text & "|" & f.Efectivo.Text))
+        Assert.Equal("3 1 0 1 4", String.Join(" ", {f.Button5, f.Button6, f.Button7, f.Button8, f.Button9}.Select(cuenta)))
         Programa.Ui(Sub() f.Button16.PerformClick())
         Assert.Equal("Ingreso Efectivo,350,00;Egreso Efectivo,0,00;Retiro de Caja,120,00;Efectivo Total,230,00;Ingreso Tarjeta,150,00;Egreso Tarjeta,0,00;Tarjeta Total,150,00;" &
                      "Ingreso MercadoPago,0,00;Egreso MercadoPago,0,00;MercadoPago Total,0,00;Total Factura Fiscal,300,00;Total Factura Manual,150,00;" &
