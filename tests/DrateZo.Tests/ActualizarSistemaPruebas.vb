@@ -1,0 +1,38 @@
+Imports System.IO
+Imports System.Net
+
+''' <summary>ActualizarSistema downloads the update from a local HTTP server the test starts.</summary>
+<Collection("Programa")>
+Public Class ActualizarSistemaPruebas
+
+    <Fact>
+    Sub DescargaLaActualizacion()
+        Programa.NuevaBase()
+        Dim libre As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        libre.Start()
+        Dim url = $"http://127.0.0.1:{CType(libre.LocalEndpoint, IPEndPoint).Port}/"
+        libre.Stop()
+        Dim datos(199999) As Byte
+        Call New Random(1).NextBytes(datos)
+        Using servidor As New HttpListener
+            servidor.Prefixes.Add(url)
+            servidor.Start()
+            servidor.BeginGetContext(Sub(r)
+                                         Dim c = servidor.EndGetContext(r)
+                                         c.Response.ContentLength64 = datos.Length
+                                         c.Response.OutputStream.Write(datos, 0, datos.Length)
+                                         c.Response.Close()
+                                     End Sub, Nothing)
+            Dim destino = Path.Combine(Path.GetTempPath(), "update.zip")
+            File.Delete(destino)
+            Programa.Respuestas.Enqueue(url & "update.zip")
+            Dim f = Programa.Abrir(Of ActualizarSistema)(Programa.Entrar(), Function(m) m.ActualizarSistemaMenuItem)
+            ' The restart needs Windows: under Mono starting update.bat fails (access denied) before
+            ' Application.Exit; should it start, the window refuses the exit that would end the tests' UI thread.
+            Programa.Ui(Sub() AddHandler f.FormClosing, Sub(s, e) e.Cancel = e.CloseReason = CloseReason.ApplicationExitCall)
+            Assert.True(Programa.Esperar(Function() Programa.Mensajes.Contains("Descarga finalizada. Se va a reiniciar la aplicación")))
+            Assert.Equal(datos, File.ReadAllBytes(destino))
+            Assert.Equal(100, Programa.Ui(Function() f.Controls.OfType(Of ProgressBar).Single().Value))
+        End Using
+    End Sub
+End Class
