@@ -13,15 +13,13 @@
 '   mono AfipServer.exe [--address 127.0.0.3] [--port 443] [--pfx stubs/.ca/server.pfx] [--ca stubs/.ca/ca.crt]
 '   (AFIP_STANDIN_TRACE=1 logs each request to stderr)
 ' In tests: Dim s As New AfipStandIn("127.0.0.3", 443, AfipStandIn.DefaultPfx()): s.Start() ... s.Stop()
+' The listener and the HTTP/1.1 reading and writing are ServidorHttps's (stubs/Comun/ServidorTls.vb).
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
 Imports System.Linq
 Imports System.Net
-Imports System.Net.Security
-Imports System.Net.Sockets
 Imports System.Security
-Imports System.Security.Authentication
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.Pkcs
 Imports System.Security.Cryptography.X509Certificates
@@ -31,25 +29,21 @@ Imports System.Threading
 Imports System.Xml
 
 Public Class AfipStandIn
+    Inherits ServidorHttps
     Public Shared ReadOnly Servicios As String() = {"wsfe"}
     Private Const WsaaNs As String = "http://wsaa.view.sua.dvadac.desein.afip.gov"
     Private Const FeNs As String = "http://ar.gov.afip.dif.FEV1/"
     Private Shared ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
-    Private Shared ReadOnly Trace As Boolean = Environment.GetEnvironmentVariable("AFIP_STANDIN_TRACE") = "1"
-    Private ReadOnly cert As X509Certificate2, ca As X509Certificate2
+    Private ReadOnly ca As X509Certificate2
     Private ReadOnly address As IPAddress
     Private ReadOnly ultimos As New Dictionary(Of String, Long)
-    Private ReadOnly clients As New List(Of TcpClient)
-    Private listener As TcpListener
     Private caes As Long
-
-    Public Property Port As Integer
 
     ''' <summary>pfxPath: the server certificate with its key (signs tokens); the CA beside it (ca.crt)
     ''' is the one a client certificate must come from.</summary>
     Public Sub New(address As String, port As Integer, pfxPath As String, Optional caPath As String = Nothing)
-        Me.address = IPAddress.Parse(address) : Me.Port = port
-        cert = New X509Certificate2(pfxPath, "", X509KeyStorageFlags.Exportable)
+        MyBase.New("AFIP", port, pfxPath, "text/xml; charset=utf-8")
+        Me.address = IPAddress.Parse(address)
         ca = New X509Certificate2(If(caPath, Path.Combine(Path.GetDirectoryName(pfxPath), "ca.crt")))
         caes = 70000000000000L + CLng(DateTime.UtcNow.Subtract(New DateTime(2020, 1, 1)).TotalSeconds) * 100
     End Sub
@@ -63,141 +57,28 @@ Public Class AfipStandIn
         End SyncLock
     End Function
 
-    ''' <summary>stubs/.ca/server.pfx (made by stubs/hosts.sh) looked for upward from the program's
-    ''' folder, then from the current one; or $AFIP_STANDIN_PFX.</summary>
+    ''' <summary>$AFIP_STANDIN_PFX, else stubs/.ca/server.pfx (made by stubs/hosts.sh) looked for upward.</summary>
     Public Shared Function DefaultPfx() As String
-        Dim env = Environment.GetEnvironmentVariable("AFIP_STANDIN_PFX")
-        If Not String.IsNullOrEmpty(env) Then Return env
-        For Each root In {AppDomain.CurrentDomain.BaseDirectory, Environment.CurrentDirectory}
-            Dim d = New DirectoryInfo(root)
-            While d IsNot Nothing
-                For Each p In {Path.Combine(d.FullName, ".ca", "server.pfx"), Path.Combine(d.FullName, "stubs", ".ca", "server.pfx")}
-                    If File.Exists(p) Then Return p
-                Next
-                d = d.Parent
-            End While
-        Next
-        Throw New FileNotFoundException("server.pfx not found: run stubs/hosts.sh first")
+        Return BuscarPfx("AFIP")
     End Function
 
-    Public Sub Start()
-        listener = New TcpListener(address, Port)
-        listener.Start()
-        Port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        Dim l = listener
-        Dim t As New Thread(Sub() AcceptLoop(l)) With {.IsBackground = True}
-        t.Start()
-    End Sub
+    Protected Overrides Function Direccion() As IPAddress
+        Return address
+    End Function
 
-    Public Sub [Stop]()
-        If listener IsNot Nothing Then listener.Stop()
-        SyncLock clients
-            For Each c In clients
-                c.Close()
-            Next
-            clients.Clear()
-        End SyncLock
-    End Sub
-
-    Private Sub AcceptLoop(l As TcpListener)
+    Protected Overrides Function Responder(method As String, target As String, headers As Dictionary(Of String, String), body As String) As KeyValuePair(Of Integer, String)
+        Dim status = 200, answer As String
         Try
-            Do
-                Dim c = l.AcceptTcpClient()
-                SyncLock clients
-                    clients.Add(c)
-                End SyncLock
-                Dim t As New Thread(Sub() Serve(c)) With {.IsBackground = True}
-                t.Start()
-            Loop
-        Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
-            ' Stop() closed the listener.
-        End Try
-    End Sub
-
-    ''' <summary>HTTP/1.1 over TLS: requests with Content-Length or chunked bodies, kept alive.</summary>
-    Private Sub Serve(client As TcpClient)
-        Try
-            Dim ssl As New SslStream(client.GetStream(), False)
-            ssl.AuthenticateAsServer(cert, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
-            Do
-                Dim head = ReadLine(ssl)
-                If String.IsNullOrEmpty(head) Then Exit Do
-                Dim headers As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-                Do
-                    Dim h = ReadLine(ssl)
-                    If String.IsNullOrEmpty(h) Then Exit Do
-                    Dim c = h.IndexOf(":"c)
-                    If c > 0 Then headers(h.Substring(0, c).Trim()) = h.Substring(c + 1).Trim()
-                Loop
-                Dim value As String = Nothing
-                If headers.TryGetValue("Expect", value) AndAlso value.ToLowerInvariant() = "100-continue" Then Send(ssl, "HTTP/1.1 100 Continue" & vbCrLf & vbCrLf)
-                Dim body As New MemoryStream
-                If headers.TryGetValue("Transfer-Encoding", value) AndAlso value.ToLowerInvariant().Contains("chunked") Then
-                    Do
-                        Dim size = Convert.ToInt32(ReadLine(ssl).Split(";"c)(0).Trim(), 16)
-                        If size = 0 Then
-                            While ReadLine(ssl) <> "" : End While
-                            Exit Do
-                        End If
-                        Copy(ssl, body, size) : ReadLine(ssl)
-                    Loop
-                ElseIf headers.TryGetValue("Content-Length", value) Then
-                    Copy(ssl, body, Integer.Parse(value))
-                End If
-                Dim parts = head.Split(" "c)
-                Dim status = 200, answer As String
-                Try
-                    If parts(0) <> "POST" Then
-                        status = 405 : answer = "only SOAP POST requests are served here"
-                    Else
-                        answer = Handle(parts(1), Encoding.UTF8.GetString(body.ToArray()), status)
-                    End If
-                Catch ex As Exception
-                    status = 500 : answer = Fault("soap:Server", ex.Message)
-                End Try
-                If Trace Then Console.Error.WriteLine(head & " -> " & status)
-                Dim bytes = Encoding.UTF8.GetBytes(answer)
-                Send(ssl, "HTTP/1.1 " & status & If(status = 200, " OK", If(status = 500, " Internal Server Error", " Error")) & vbCrLf &
-                     "Content-Type: text/xml; charset=utf-8" & vbCrLf & "Content-Length: " & bytes.Length & vbCrLf & vbCrLf)
-                ssl.Write(bytes, 0, bytes.Length) : ssl.Flush()
-                If headers.TryGetValue("Connection", value) AndAlso value.ToLowerInvariant() = "close" Then Exit Do
-            Loop
-        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is AuthenticationException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is ThreadAbortException
-            ' Client went away, TLS handshake failed, or Stop() closed the connection.
+            If method <> "POST" Then
+                status = 405 : answer = "only SOAP POST requests are served here"
+            Else
+                answer = Handle(target, body, status)
+            End If
         Catch ex As Exception
-            Console.Error.WriteLine("afip stand-in: " & ex.ToString())
-        Finally
-            client.Close()
-            SyncLock clients
-                clients.Remove(client)
-            End SyncLock
+            status = 500 : answer = Fault("soap:Server", ex.Message)
         End Try
-    End Sub
-
-    Private Shared Function ReadLine(s As Stream) As String
-        Dim b As New List(Of Byte)
-        Do
-            Dim c = s.ReadByte()
-            If c < 0 Then Return If(b.Count = 0, Nothing, Encoding.ASCII.GetString(b.ToArray()))
-            If c = 10 Then Exit Do
-            If c <> 13 Then b.Add(CByte(c))
-        Loop
-        Return Encoding.ASCII.GetString(b.ToArray())
+        Return New KeyValuePair(Of Integer, String)(status, answer)
     End Function
-
-    Private Shared Sub Copy(s As Stream, dest As Stream, count As Integer)
-        Dim buf(8191) As Byte
-        While count > 0
-            Dim n = s.Read(buf, 0, Math.Min(buf.Length, count))
-            If n <= 0 Then Throw New IOException("body cut short")
-            dest.Write(buf, 0, n) : count -= n
-        End While
-    End Sub
-
-    Private Shared Sub Send(s As Stream, text As String)
-        Dim b = Encoding.ASCII.GetBytes(text)
-        s.Write(b, 0, b.Length)
-    End Sub
 
     ''' <summary>Answers one SOAP request by the operation its body holds; status 500 for faults.</summary>
     Private Function Handle(target As String, soap As String, ByRef status As Integer) As String

@@ -13,41 +13,32 @@
 '   mono ApiServer.exe [--port 443] [--pfx stubs/.ca/server.pfx] [--catalogo catalogo.json] --user U --password P
 '   (or API_STANDIN_USER / API_STANDIN_PASSWORD / API_STANDIN_PFX; API_STANDIN_TRACE=1 logs requests to stderr)
 ' In tests: Dim s As New ApiStandIn(443, ApiStandIn.DefaultPfx(), user, pass): s.Start() ... s.Coleccion(c, "stock") ... s.Stop()
+' The listener and the HTTP/1.1 reading and writing are ServidorHttps's (stubs/Comun/ServidorTls.vb).
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Linq
 Imports System.Net
-Imports System.Net.Security
 Imports System.Net.Sockets
-Imports System.Security.Authentication
-Imports System.Security.Cryptography.X509Certificates
-Imports System.Text
 Imports System.Threading
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
 Public Class ApiStandIn
+    Inherits ServidorHttps
     Public Const HostName As String = "api.servicio.example"
-    Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
-    Private Shared ReadOnly Trace As Boolean = Environment.GetEnvironmentVariable("API_STANDIN_TRACE") = "1"
-    Private ReadOnly cert As X509Certificate2
     Private ReadOnly user As String, password As String
     Private ReadOnly catalogo As String
     Private ReadOnly token As String = Guid.NewGuid().ToString("N")
-    Private ReadOnly clients As New List(Of TcpClient)
     ' What each client sent, by "cliente/colección" (control-usuarios, stock, ventas, pagos).
     Private ReadOnly datos As New Dictionary(Of String, List(Of JObject))(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly lotes As New List(Of Integer)
-    Private listener As TcpListener
-
-    Public Property Port As Integer
 
     ''' <summary>catalogoPath: a JSON list of products (Codigo, Descripcion, PrecioPublico, PrecioProfesional,
     ''' CodigoBarras, Proveedor); by default catalogo.json beside the program.</summary>
     Public Sub New(port As Integer, pfxPath As String, user As String, password As String, Optional catalogoPath As String = Nothing)
-        Me.Port = port : Me.user = user : Me.password = password
+        MyBase.New("API", port, pfxPath, "application/json; charset=utf-8")
+        Me.user = user : Me.password = password
         catalogo = If(catalogoPath, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "catalogo.json"))
-        cert = New X509Certificate2(pfxPath, "", X509KeyStorageFlags.Exportable)
     End Sub
 
     ''' <summary>A copy of what is kept for the client in one collection, e.g. ("tienda", "stock").</summary>
@@ -66,112 +57,28 @@ Public Class ApiStandIn
         End Get
     End Property
 
-    ''' <summary>$API_STANDIN_PFX, else stubs/.ca/server.pfx (made by stubs/hosts.sh) looked for upward
-    ''' from the program's folder, then from the current one.</summary>
+    ''' <summary>$API_STANDIN_PFX, else stubs/.ca/server.pfx (made by stubs/hosts.sh) looked for upward.</summary>
     Public Shared Function DefaultPfx() As String
-        Dim env = Environment.GetEnvironmentVariable("API_STANDIN_PFX")
-        If Not String.IsNullOrEmpty(env) Then Return env
-        For Each root In {AppDomain.CurrentDomain.BaseDirectory, Environment.CurrentDirectory}
-            Dim d = New DirectoryInfo(root)
-            While d IsNot Nothing
-                For Each p In {Path.Combine(d.FullName, ".ca", "server.pfx"), Path.Combine(d.FullName, "stubs", ".ca", "server.pfx")}
-                    If File.Exists(p) Then Return p
-                Next
-                d = d.Parent
-            End While
-        Next
-        Throw New FileNotFoundException("server.pfx not found: run stubs/hosts.sh first")
+        Return BuscarPfx("API")
     End Function
 
-    ''' <summary>Listens on the address stubs/hosts.sh gives api.servicio.example.</summary>
-    Public Sub Start()
-        Dim ip = Dns.GetHostAddresses(HostName).First(Function(a) a.AddressFamily = AddressFamily.InterNetwork)
-        listener = New TcpListener(ip, Port)
-        listener.Start()
-        Port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        Dim l = listener
-        Dim t As New Thread(Sub() AcceptLoop(l)) With {.IsBackground = True}
-        t.Start()
-    End Sub
+    ''' <summary>The address stubs/hosts.sh gives api.servicio.example.</summary>
+    Protected Overrides Function Direccion() As IPAddress
+        Return Dns.GetHostAddresses(HostName).First(Function(a) a.AddressFamily = AddressFamily.InterNetwork)
+    End Function
 
-    Public Sub [Stop]()
-        If listener IsNot Nothing Then listener.Stop()
-        SyncLock clients
-            For Each c In clients
-                c.Close()
-            Next
-            clients.Clear()
-        End SyncLock
-    End Sub
-
-    Private Sub AcceptLoop(l As TcpListener)
+    Protected Overrides Function Responder(method As String, target As String, headers As Dictionary(Of String, String), body As String) As KeyValuePair(Of Integer, String)
+        Dim auth As String = Nothing
+        headers.TryGetValue("Authorization", auth)
         Try
-            Do
-                Dim c = l.AcceptTcpClient()
-                SyncLock clients
-                    clients.Add(c)
-                End SyncLock
-                Dim t As New Thread(Sub() Serve(c)) With {.IsBackground = True}
-                t.Start()
-            Loop
-        Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
-            ' Stop() closed the listener.
+            Return Answer(method.ToUpperInvariant(), target, auth, body)
+        Catch ex As JsonException
+            Return Fallo(400, ex.Message)
         End Try
-    End Sub
-
-    Private Sub Serve(client As TcpClient)
-        Try
-            Dim ssl As New SslStream(client.GetStream(), False)
-            ssl.AuthenticateAsServer(cert, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
-            Do
-                Dim requestLine = ReadLine(ssl)
-                If String.IsNullOrEmpty(requestLine) Then Exit Do
-                Dim parts = requestLine.Split(" "c)
-                Dim headers As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-                Do
-                    Dim h = ReadLine(ssl)
-                    If String.IsNullOrEmpty(h) Then Exit Do
-                    Dim c = h.IndexOf(":"c)
-                    If c > 0 Then headers(h.Substring(0, c).Trim()) = h.Substring(c + 1).Trim()
-                Loop
-                Dim length = 0
-                If headers.ContainsKey("Content-Length") Then length = Integer.Parse(headers("Content-Length"))
-                If length > 0 AndAlso headers.ContainsKey("Expect") Then Send(ssl, 100, Nothing, False)
-                Dim body(length - 1) As Byte
-                Dim got = 0
-                While got < length
-                    Dim n = ssl.Read(body, got, length - got)
-                    If n = 0 Then Return
-                    got += n
-                End While
-                Dim auth As String = Nothing
-                headers.TryGetValue("Authorization", auth)
-                Dim r As KeyValuePair(Of Integer, JToken)
-                Try
-                    r = Answer(parts(0).ToUpperInvariant(), If(parts.Length > 1, parts(1), "/"), auth, Encoding.UTF8.GetString(body))
-                Catch ex As JsonException
-                    r = Fallo(400, ex.Message)
-                End Try
-                Dim keep = Not (headers.ContainsKey("Connection") AndAlso headers("Connection").ToLowerInvariant() = "close") AndAlso
-                           Not requestLine.EndsWith("HTTP/1.0")
-                If Trace Then Console.Error.WriteLine(requestLine & " -> " & r.Key)
-                Send(ssl, r.Key, r.Value, keep)
-                If Not keep Then Exit Do
-            Loop
-        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is AuthenticationException OrElse TypeOf ex Is ObjectDisposedException
-            ' Client went away, TLS handshake failed, or Stop() closed the connection.
-        Catch ex As Exception ' anything else ends this connection only, never the whole server
-            Console.Error.WriteLine("api stand-in: " & ex.ToString())
-        Finally
-            client.Close()
-            SyncLock clients
-                clients.Remove(client)
-            End SyncLock
-        End Try
-    End Sub
+    End Function
 
     ''' <summary>The status and JSON body for one request.</summary>
-    Private Function Answer(method As String, target As String, auth As String, body As String) As KeyValuePair(Of Integer, JToken)
+    Private Function Answer(method As String, target As String, auth As String, body As String) As KeyValuePair(Of Integer, String)
         Dim q = target.IndexOf("?"c)
         Dim query = If(q < 0, "", target.Substring(q + 1))
         Dim seg = If(q < 0, target, target.Substring(0, q)).Trim("/"c).Split("/"c).Select(AddressOf Uri.UnescapeDataString).ToArray()
@@ -238,36 +145,13 @@ Public Class ApiStandIn
         Return ""
     End Function
 
-    Private Shared Function Par(code As Integer, body As JToken) As KeyValuePair(Of Integer, JToken)
-        Return New KeyValuePair(Of Integer, JToken)(code, body)
+    Private Shared Function Par(code As Integer, body As JToken) As KeyValuePair(Of Integer, String)
+        Return New KeyValuePair(Of Integer, String)(code, body.ToString(Formatting.None))
     End Function
 
-    Private Shared Function Fallo(code As Integer, mensaje As String) As KeyValuePair(Of Integer, JToken)
+    Private Shared Function Fallo(code As Integer, mensaje As String) As KeyValuePair(Of Integer, String)
         Return Par(code, New JObject(New JProperty("error", mensaje)))
     End Function
-
-    Private Shared Function ReadLine(s As Stream) As String
-        Dim b As New List(Of Byte)
-        Do
-            Dim c = s.ReadByte()
-            If c < 0 Then Return If(b.Count = 0, Nothing, Latin1.GetString(b.ToArray()))
-            If c = 10 Then Return Latin1.GetString(b.ToArray()).TrimEnd(ChrW(13))
-            b.Add(CByte(c))
-        Loop
-    End Function
-
-    Private Shared Sub Send(s As Stream, code As Integer, body As JToken, keep As Boolean)
-        Dim reason = CType(code, HttpStatusCode).ToString()
-        Dim text = If(body Is Nothing, Nothing, body.ToString(Formatting.None))
-        Dim head = "HTTP/1.1 " & code & " " & reason & vbCrLf
-        If text IsNot Nothing Then
-            head &= "Content-Type: application/json; charset=utf-8" & vbCrLf & "Content-Length: " & Encoding.UTF8.GetByteCount(text) & vbCrLf &
-                    If(keep, "", "Connection: close" & vbCrLf)
-        End If
-        Dim bytes = Latin1.GetBytes(head & vbCrLf).Concat(If(text Is Nothing, New Byte() {}, Encoding.UTF8.GetBytes(text))).ToArray()
-        s.Write(bytes, 0, bytes.Length)
-        s.Flush()
-    End Sub
 End Class
 
 Module Program

@@ -8,37 +8,30 @@
 '   (or SMTP_STANDIN_USER / SMTP_STANDIN_PASSWORD / SMTP_STANDIN_PFX in the environment;
 '   SMTP_STANDIN_TRACE=1 logs the commands received to stderr)
 ' In tests: Dim s As New SmtpStandIn(0, SmtpStandIn.DefaultPfx(), user, pass, dir): s.Start() ... s.Stop()
+' The listener and its threads are ServidorTls's (stubs/Comun/ServidorTls.vb).
 Imports System.Collections.Generic
 Imports System.IO
-Imports System.Net
 Imports System.Net.Security
 Imports System.Net.Sockets
 Imports System.Security.Authentication
-Imports System.Security.Cryptography.X509Certificates
 Imports System.Text
 Imports System.Threading
 
 Public Class SmtpStandIn
+    Inherits ServidorTls
     Public Const HostName As String = "smtp.gmail.com"
-    Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591) ' bytes in = bytes out
-    Private ReadOnly cert As X509Certificate2
     Private ReadOnly user As String, password As String
-    Private ReadOnly clients As New List(Of TcpClient)
     Private ReadOnly saved As New List(Of String)
-    Private Shared ReadOnly Trace As Boolean = Environment.GetEnvironmentVariable("SMTP_STANDIN_TRACE") = "1"
-    Private listener As TcpListener
     Private counter As Integer
 
-    ''' <summary>The listening port; after Start() the real one when 0 (any free port) was asked.</summary>
-    Public Property Port As Integer
     Public ReadOnly Property Folder As String
     ''' <summary>Raised (on a connection thread) with the path of each saved .eml file.</summary>
     Public Event MessageSaved(path As String)
 
     Public Sub New(port As Integer, pfxPath As String, user As String, password As String, folder As String)
-        Me.Port = port : Me.user = user : Me.password = password
+        MyBase.New("SMTP", port, pfxPath)
+        Me.user = user : Me.password = password
         Me.Folder = Path.GetFullPath(folder)
-        cert = New X509Certificate2(pfxPath, "", X509KeyStorageFlags.Exportable)
     End Sub
 
     ''' <summary>Paths of the .eml files saved so far, oldest first.</summary>
@@ -50,151 +43,98 @@ Public Class SmtpStandIn
         End Get
     End Property
 
-    ''' <summary>$SMTP_STANDIN_PFX, else stubs/.ca/server.pfx (made by stubs/hosts.sh) looked for upward
-    ''' from the program's folder, then from the current one.</summary>
+    ''' <summary>$SMTP_STANDIN_PFX, else stubs/.ca/server.pfx (made by stubs/hosts.sh) looked for upward.</summary>
     Public Shared Function DefaultPfx() As String
-        Dim env = Environment.GetEnvironmentVariable("SMTP_STANDIN_PFX")
-        If Not String.IsNullOrEmpty(env) Then Return env
-        For Each root In {AppDomain.CurrentDomain.BaseDirectory, Environment.CurrentDirectory}
-            Dim d = New DirectoryInfo(root)
-            While d IsNot Nothing
-                For Each p In {Path.Combine(d.FullName, ".ca", "server.pfx"), Path.Combine(d.FullName, "stubs", ".ca", "server.pfx")}
-                    If File.Exists(p) Then Return p
-                Next
-                d = d.Parent
-            End While
-        Next
-        Throw New FileNotFoundException("server.pfx not found: run stubs/hosts.sh first")
+        Return BuscarPfx("SMTP")
     End Function
 
-    Public Sub Start()
+    Public Overrides Sub Start()
         Directory.CreateDirectory(Folder)
-        listener = New TcpListener(IPAddress.Loopback, Port)
-        listener.Start()
-        Port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        Dim l = listener
-        Dim t As New Thread(Sub() AcceptLoop(l)) With {.IsBackground = True}
-        t.Start()
+        MyBase.Start()
     End Sub
 
-    Public Sub [Stop]()
-        If listener IsNot Nothing Then listener.Stop()
-        SyncLock clients
-            For Each c In clients
-                c.Close()
-            Next
-            clients.Clear()
-        End SyncLock
-    End Sub
-
-    Private Sub AcceptLoop(l As TcpListener)
-        Try
-            Do
-                Dim c = l.AcceptTcpClient()
-                SyncLock clients
-                    clients.Add(c)
-                End SyncLock
-                Dim t As New Thread(Sub() Serve(c)) With {.IsBackground = True}
-                t.Start()
-            Loop
-        Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
-            ' Stop() closed the listener.
-        End Try
-    End Sub
-
-    Private Sub Serve(client As TcpClient)
+    Protected Overrides Sub Servir(client As TcpClient)
         Dim stream As Stream = client.GetStream()
         Dim reader As New StreamReader(stream, Latin1, False)
         Dim tls = False, greeted = False
         Dim authed As String = Nothing, from As String = Nothing
         Dim rcpts As New List(Of String)
-        Try
-            Reply(stream, "220 " & HostName & " ESMTP DrateZo stand-in ready")
-            Do
-                Dim line = reader.ReadLine()
-                If line Is Nothing Then Exit Do
-                If Trace Then Console.Error.WriteLine("C: " & line)
-                Dim sp = line.IndexOf(" "c)
-                Dim verb = If(sp < 0, line, line.Substring(0, sp)).ToUpperInvariant()
-                Dim arg = If(sp < 0, "", line.Substring(sp + 1).Trim())
-                Select Case verb
-                    Case "EHLO", "HELO"
-                        If arg = "" Then Reply(stream, "501 5.5.4 Empty " & verb & " argument not allowed") : Continue Do
-                        greeted = True : from = Nothing : rcpts.Clear()
-                        If verb = "HELO" Then Reply(stream, "250 " & HostName & " at your service") : Continue Do
-                        Reply(stream, String.Join(vbCrLf, "250-" & HostName & " at your service, [127.0.0.1]", "250-8BITMIME",
-                              If(tls, "250-AUTH LOGIN PLAIN", "250-STARTTLS"), "250-ENHANCEDSTATUSCODES", "250 PIPELINING"))
-                    Case "STARTTLS"
-                        If tls Then Reply(stream, "503 5.5.1 TLS already active") : Continue Do
-                        Reply(stream, "220 2.0.0 Ready to start TLS")
-                        ' TLS 1.0 must stay on: Mono 6.8's SmtpClient asks for SslProtocols.Default (TLS 1.0) only.
-                        Dim ssl As New SslStream(stream, False)
-                        ssl.AuthenticateAsServer(cert, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
-                        stream = ssl : reader = New StreamReader(ssl, Latin1, False)
-                        If Trace Then Console.Error.WriteLine("TLS " & ssl.SslProtocol.ToString())
-                        tls = True : greeted = False : authed = Nothing : from = Nothing : rcpts.Clear()
-                    Case "AUTH"
-                        If Not tls Then
-                            Reply(stream, "530 5.7.0 Must issue a STARTTLS command first.")
-                        ElseIf Not greeted OrElse authed IsNot Nothing OrElse from IsNot Nothing Then
-                            Reply(stream, "503 5.5.1 Bad sequence of commands.")
-                        Else
-                            authed = Authenticate(arg, stream, reader)
-                        End If
-                    Case "MAIL"
-                        Dim a = Address(arg, "FROM:")
-                        If authed Is Nothing Then
-                            Reply(stream, "530 5.7.0 Authentication Required.")
-                        ElseIf from IsNot Nothing Then
-                            Reply(stream, "503 5.5.1 Nested MAIL command.")
-                        ElseIf a Is Nothing Then
-                            Reply(stream, "501 5.5.4 Syntax: MAIL FROM:<address>")
-                        Else
-                            from = a : Reply(stream, "250 2.1.0 OK")
-                        End If
-                    Case "RCPT"
-                        Dim a = Address(arg, "TO:")
-                        If from Is Nothing Then
-                            Reply(stream, "503 5.5.1 need MAIL before RCPT")
-                        ElseIf String.IsNullOrEmpty(a) Then
-                            Reply(stream, "501 5.5.4 Syntax: RCPT TO:<address>")
-                        Else
-                            rcpts.Add(a) : Reply(stream, "250 2.1.5 OK")
-                        End If
-                    Case "DATA"
-                        If rcpts.Count = 0 Then Reply(stream, "503 5.5.1 RCPT first.") : Continue Do
-                        Reply(stream, "354 Go ahead")
-                        Dim body As New StringBuilder()
-                        Do
-                            Dim l = reader.ReadLine()
-                            If l Is Nothing Then Return ' dropped mid-message: nothing is kept
-                            If l = "." Then Exit Do
-                            If l.StartsWith(".") Then l = l.Substring(1) ' dot-unstuffing
-                            body.Append(l).Append(vbCrLf)
-                        Loop
-                        Dim file = Save(authed, from, rcpts, body.ToString())
-                        Reply(stream, "250 2.0.0 OK " & IO.Path.GetFileNameWithoutExtension(file))
-                        from = Nothing : rcpts.Clear()
-                    Case "RSET"
-                        from = Nothing : rcpts.Clear() : Reply(stream, "250 2.1.5 Flushed")
-                    Case "NOOP"
-                        Reply(stream, "250 2.0.0 OK")
-                    Case "QUIT"
-                        Reply(stream, "221 2.0.0 closing connection") : Exit Do
-                    Case Else
-                        Reply(stream, "502 5.5.1 Unrecognized command.")
-                End Select
-            Loop
-        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is AuthenticationException OrElse TypeOf ex Is ObjectDisposedException
-            ' Client went away, TLS handshake failed, or Stop() closed the connection.
-        Catch ex As Exception ' anything else ends this session only, never the whole server
-            Console.Error.WriteLine("smtp stand-in: " & ex.ToString())
-        Finally
-            client.Close()
-            SyncLock clients
-                clients.Remove(client)
-            End SyncLock
-        End Try
+        Reply(stream, "220 " & HostName & " ESMTP DrateZo stand-in ready")
+        Do
+            Dim line = reader.ReadLine()
+            If line Is Nothing Then Exit Do
+            If Trace Then Console.Error.WriteLine("C: " & line)
+            Dim sp = line.IndexOf(" "c)
+            Dim verb = If(sp < 0, line, line.Substring(0, sp)).ToUpperInvariant()
+            Dim arg = If(sp < 0, "", line.Substring(sp + 1).Trim())
+            Select Case verb
+                Case "EHLO", "HELO"
+                    If arg = "" Then Reply(stream, "501 5.5.4 Empty " & verb & " argument not allowed") : Continue Do
+                    greeted = True : from = Nothing : rcpts.Clear()
+                    If verb = "HELO" Then Reply(stream, "250 " & HostName & " at your service") : Continue Do
+                    Reply(stream, String.Join(vbCrLf, "250-" & HostName & " at your service, [127.0.0.1]", "250-8BITMIME",
+                          If(tls, "250-AUTH LOGIN PLAIN", "250-STARTTLS"), "250-ENHANCEDSTATUSCODES", "250 PIPELINING"))
+                Case "STARTTLS"
+                    If tls Then Reply(stream, "503 5.5.1 TLS already active") : Continue Do
+                    Reply(stream, "220 2.0.0 Ready to start TLS")
+                    ' TLS 1.0 must stay on: Mono 6.8's SmtpClient asks for SslProtocols.Default (TLS 1.0) only.
+                    Dim ssl As New SslStream(stream, False)
+                    ssl.AuthenticateAsServer(cert, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
+                    stream = ssl : reader = New StreamReader(ssl, Latin1, False)
+                    If Trace Then Console.Error.WriteLine("TLS " & ssl.SslProtocol.ToString())
+                    tls = True : greeted = False : authed = Nothing : from = Nothing : rcpts.Clear()
+                Case "AUTH"
+                    If Not tls Then
+                        Reply(stream, "530 5.7.0 Must issue a STARTTLS command first.")
+                    ElseIf Not greeted OrElse authed IsNot Nothing OrElse from IsNot Nothing Then
+                        Reply(stream, "503 5.5.1 Bad sequence of commands.")
+                    Else
+                        authed = Authenticate(arg, stream, reader)
+                    End If
+                Case "MAIL"
+                    Dim a = Address(arg, "FROM:")
+                    If authed Is Nothing Then
+                        Reply(stream, "530 5.7.0 Authentication Required.")
+                    ElseIf from IsNot Nothing Then
+                        Reply(stream, "503 5.5.1 Nested MAIL command.")
+                    ElseIf a Is Nothing Then
+                        Reply(stream, "501 5.5.4 Syntax: MAIL FROM:<address>")
+                    Else
+                        from = a : Reply(stream, "250 2.1.0 OK")
+                    End If
+                Case "RCPT"
+                    Dim a = Address(arg, "TO:")
+                    If from Is Nothing Then
+                        Reply(stream, "503 5.5.1 need MAIL before RCPT")
+                    ElseIf String.IsNullOrEmpty(a) Then
+                        Reply(stream, "501 5.5.4 Syntax: RCPT TO:<address>")
+                    Else
+                        rcpts.Add(a) : Reply(stream, "250 2.1.5 OK")
+                    End If
+                Case "DATA"
+                    If rcpts.Count = 0 Then Reply(stream, "503 5.5.1 RCPT first.") : Continue Do
+                    Reply(stream, "354 Go ahead")
+                    Dim body As New StringBuilder()
+                    Do
+                        Dim l = reader.ReadLine()
+                        If l Is Nothing Then Return ' dropped mid-message: nothing is kept
+                        If l = "." Then Exit Do
+                        If l.StartsWith(".") Then l = l.Substring(1) ' dot-unstuffing
+                        body.Append(l).Append(vbCrLf)
+                    Loop
+                    Dim file = Save(authed, from, rcpts, body.ToString())
+                    Reply(stream, "250 2.0.0 OK " & IO.Path.GetFileNameWithoutExtension(file))
+                    from = Nothing : rcpts.Clear()
+                Case "RSET"
+                    from = Nothing : rcpts.Clear() : Reply(stream, "250 2.1.5 Flushed")
+                Case "NOOP"
+                    Reply(stream, "250 2.0.0 OK")
+                Case "QUIT"
+                    Reply(stream, "221 2.0.0 closing connection") : Exit Do
+                Case Else
+                    Reply(stream, "502 5.5.1 Unrecognized command.")
+            End Select
+        Loop
     End Sub
 
     ''' <summary>Runs AUTH LOGIN / AUTH PLAIN; returns the accepted user, or Nothing after replying why not.</summary>
