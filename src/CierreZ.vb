@@ -468,10 +468,8 @@ Const MAX_COMMAND As Integer = 1000
         zz = MsgBox("Esta seguro que desea realizar el cierre " & Button1.Text, MsgBoxStyle.YesNo, "Confirmación")
         If zz = 6 Then
 
-            ' Me.Close does not leave this Sub. After this branch prints, execution continues
-            ' through the other model checks, which do not match, and reaches the Parametros read
-            ' and optional export below. The same is true of the other branches that close the
-            ' form without Exit Sub.
+            ' After a branch prints, execution continues through the other model checks, which do
+            ' not match, to the Parametros read and optional export below; the form closes at the end.
             If Impresora = "EPSON 1GEN" Then
                 g_lngPort = -1
                 strPort = Puerto
@@ -497,7 +495,6 @@ Const MAX_COMMAND As Integer = 1000
                 ' Closed handler calls IF_CLOSE again.
                 CuenReportex = g_objIFiscal.IF_CLOSE
 
-                Me.Close()
 
             End If
 
@@ -525,7 +522,6 @@ Const MAX_COMMAND As Integer = 1000
                     Else
                         hasar.ReporteX()
                     End If
-                    Me.Close()
 
                 Catch
 
@@ -579,7 +575,6 @@ Const MAX_COMMAND As Integer = 1000
 
                     Dim x As hfl.argentina.HasarImpresoraFiscalRG3561.CerrarJornadaFiscalX = cerrada.X
                 End If
-                Me.Close()
             End If
 
 
@@ -751,9 +746,9 @@ Const MAX_COMMAND As Integer = 1000
                 hasar.AutodetectarControlador()
 
                 ' FechaHoraFiscal receives twelve characters: the date as yyMMdd followed by the
-                ' time as hhmmss. Any exception from detection or this assignment goes to the
+                ' time as HHmmss. Any exception from detection or this assignment goes to the
                 ' Catch, which shows a generic error and closes the form.
-                hasar.FechaHoraFiscal = FH.ToString("yyMMdd") & FH.ToString("hhmmss")
+                hasar.FechaHoraFiscal = FH.ToString("yyMMdd") & FH.ToString("HHmmss")
 
                 Me.Close()
             Catch

@@ -44,6 +44,7 @@ Partial Class MDIParent1
         Me.CajaMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.CajaMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CajaGralMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CierreZMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CITIVentasMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientesMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -168,7 +169,7 @@ Partial Class MDIParent1
         '
         'CajaMenu
         '
-        Me.CajaMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CajaMenuItem, Me.CajaGralMenuItem, Me.CITIVentasMenuItem})
+        Me.CajaMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CajaMenuItem, Me.CajaGralMenuItem, Me.CierreZMenuItem, Me.CITIVentasMenuItem})
         Me.CajaMenu.Name = "CajaMenu"
         Me.CajaMenu.Text = "&Caja"
         '
@@ -181,6 +182,11 @@ Partial Class MDIParent1
         '
         Me.CajaGralMenuItem.Name = "CajaGralMenuItem"
         Me.CajaGralMenuItem.Text = "Caja General"
+        '
+        'CierreZMenuItem
+        '
+        Me.CierreZMenuItem.Name = "CierreZMenuItem"
+        Me.CierreZMenuItem.Text = "Cierre Z"
         '
         'CITIVentasMenuItem
         '
@@ -310,6 +316,7 @@ Partial Class MDIParent1
     Friend WithEvents CajaMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CajaMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CajaGralMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CierreZMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CITIVentasMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClientesMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClientesMenuItem As System.Windows.Forms.ToolStripMenuItem

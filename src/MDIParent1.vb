@@ -88,6 +88,11 @@ Public Class MDIParent1
         AbrirHijo(CajaGral)
     End Sub
 
+    ' CierreZ runs the close in its Load and closes itself there: a tool window of its own, not a child.
+    Private Sub CierreZMenuItem_Click(sender As Object, e As EventArgs) Handles CierreZMenuItem.Click
+        CierreZ.Show()
+    End Sub
+
     Private Sub CITIVentasMenuItem_Click(sender As Object, e As EventArgs) Handles CITIVentasMenuItem.Click
         AbrirHijo(CITIVentas)
     End Sub
