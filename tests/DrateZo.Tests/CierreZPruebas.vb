@@ -4,8 +4,8 @@ Imports ClosedXML.Excel
 Public Class CierreZPruebas
 
     ''' <summary>Opens Cierre Z from the Caja menu for the printer model: its Load asks, runs the close and closes the form.</summary>
-    Private Shared Function Cierre(impresora As String, Optional envio As String = "NO") As CierreZ
-        Programa.Consulta($"update Parametros set Impresora = '{impresora}', IP = 'hasar2g', Puerto = 'COM1', Velocidad = '9600', EnvioInfo = '{envio}', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda Drate'")
+    Private Shared Function Cierre(impresora As String, Optional envio As String = "NO", Optional puerto As String = "COM1") As CierreZ
+        Programa.Consulta($"update Parametros set Impresora = '{impresora}', IP = 'hasar2g', Puerto = '{puerto}', Velocidad = '9600', EnvioInfo = '{envio}', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda Drate'")
         IO.File.Delete(CintaFiscal.Archivo)
         Dim principal = Programa.Entrar()
         Programa.Ui(Sub() principal.CierreZMenuItem.PerformClick())
@@ -54,6 +54,14 @@ Public Class CierreZPruebas
         Assert.Contains("dueno@example.com", correos(0))
         Assert.Contains("Cierre Z numero 15", correos(1))
         Assert.Contains("Caja.xls", correos(1))
+    End Sub
+
+    <Fact>
+    Sub SinPuertoAvisaYNoImprime()
+        Programa.NuevaBase()
+        Cierre("EPSON 1GEN", puerto:="")
+        Assert.Equal("Esta seguro que desea realizar el cierre Z | Error en la Apertura del puerto", Programa.Vistos())
+        Assert.False(IO.File.Exists(CintaFiscal.Archivo))
     End Sub
 
     ''' <summary>Button2 (printer date and time, HASAR 1GEN) is hidden and the form closes in its Load: answered No, its Click is raised.</summary>

@@ -9,7 +9,7 @@ Public Class VentanaPrincipal
         Dim items = Programa.Ui(Function() principal.MenuStrip.Items.OfType(Of ToolStripMenuItem) _
             .SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem)).ToList())
         For Each item In items
-            If item Is principal.ActualizarSistemaMenuItem Then Continue For
+            If item Is principal.ActualizarSistemaMenuItem OrElse item Is principal.CierreZMenuItem Then Continue For ' CierreZ closes itself in its Load
             Dim abiertas = Programa.Ui(Function() principal.MdiChildren.Length)
             Programa.Ui(Sub() item.PerformClick())
             Assert.True(Programa.Ui(Function() principal.MdiChildren.Length) > abiertas, item.Name)
