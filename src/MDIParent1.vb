@@ -88,7 +88,8 @@ Public Class MDIParent1
         AbrirHijo(CajaGral)
     End Sub
 
-    ' CierreZ runs the close in its Load and closes itself there: a tool window of its own, not a child.
+    ' CierreZ runs the close in its Load and closes itself there: a tool window of its own (as an MDI
+    ' child, Mono's MDI manager fails on a form closed in its Load).
     Private Sub CierreZMenuItem_Click(sender As Object, e As EventArgs) Handles CierreZMenuItem.Click
         CierreZ.Show()
     End Sub
