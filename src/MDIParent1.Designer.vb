@@ -44,6 +44,7 @@ Partial Class MDIParent1
         Me.CajaMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.CajaMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CajaGralMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CierreZMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BuscarVentasMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CITIVentasMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.InfVentaMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -170,7 +171,7 @@ Partial Class MDIParent1
         '
         'CajaMenu
         '
-        Me.CajaMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CajaMenuItem, Me.CajaGralMenuItem, Me.BuscarVentasMenuItem, Me.CITIVentasMenuItem, Me.InfVentaMenuItem})
+        Me.CajaMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CajaMenuItem, Me.CajaGralMenuItem, Me.CierreZMenuItem, Me.BuscarVentasMenuItem, Me.CITIVentasMenuItem, Me.InfVentaMenuItem})
         Me.CajaMenu.Name = "CajaMenu"
         Me.CajaMenu.Text = "&Caja"
         '
@@ -183,6 +184,11 @@ Partial Class MDIParent1
         '
         Me.CajaGralMenuItem.Name = "CajaGralMenuItem"
         Me.CajaGralMenuItem.Text = "Caja General"
+        '
+        'CierreZMenuItem
+        '
+        Me.CierreZMenuItem.Name = "CierreZMenuItem"
+        Me.CierreZMenuItem.Text = "Cierre Z"
         '
         'BuscarVentasMenuItem
         '
@@ -322,6 +328,7 @@ Partial Class MDIParent1
     Friend WithEvents CajaMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CajaMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CajaGralMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CierreZMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BuscarVentasMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CITIVentasMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InfVentaMenuItem As System.Windows.Forms.ToolStripMenuItem
