@@ -16,6 +16,3 @@ CREATE TABLE IF NOT EXISTS productos (Codigo VARCHAR(50), codigobarras VARCHAR(5
 -- Filled from ActProductos (Button1).
 CREATE TABLE IF NOT EXISTS productosmulti (codigo VARCHAR(50), codigobarras VARCHAR(50), descripcion VARCHAR(255),
   preciopublico VARCHAR(20), precioprofesional VARCHAR(20), proveedor VARCHAR(100));
--- Filled from ActProductos by Button10_Click, which no button starts.
-CREATE TABLE IF NOT EXISTS productosmixto (codigo VARCHAR(50), codigobarras VARCHAR(50), descripcion VARCHAR(255),
-  preciopublico VARCHAR(20), precioprofesional VARCHAR(20));
