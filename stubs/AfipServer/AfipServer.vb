@@ -319,24 +319,15 @@ End Class
 
 Module Program
     Function Main(args As String()) As Integer
-        Dim port = 443, address = "127.0.0.3", pfx As String = Nothing, ca As String = Nothing
-        Dim ok = args.Length Mod 2 = 0
-        For i = 0 To args.Length - 2 Step 2
-            Select Case args(i)
-                Case "--port" : ok = ok AndAlso Integer.TryParse(args(i + 1), port)
-                Case "--address" : address = args(i + 1)
-                Case "--pfx" : pfx = args(i + 1)
-                Case "--ca" : ca = args(i + 1)
-                Case Else : ok = False
-            End Select
-        Next
-        If Not ok Then
+        Dim o As New Dictionary(Of String, String) From {{"port", "443"}, {"address", "127.0.0.3"}, {"pfx", Nothing}, {"ca", Nothing}}
+        Dim port As Integer
+        If Not ServidorTls.LeerOpciones(args, o) OrElse Not Integer.TryParse(o("port"), port) Then
             Console.Error.WriteLine("usage: mono AfipServer.exe [--address 127.0.0.3] [--port 443] [--pfx server.pfx] [--ca ca.crt]")
             Return 2
         End If
-        Dim s As New AfipStandIn(address, port, If(pfx, AfipStandIn.DefaultPfx()), ca)
+        Dim s As New AfipStandIn(o("address"), port, If(o("pfx"), AfipStandIn.DefaultPfx()), o("ca"))
         s.Start()
-        Console.WriteLine("AFIP stand-in (WSAA LoginCms, WSFE v1) on https://" & address & ":" & s.Port)
+        Console.WriteLine("AFIP stand-in (WSAA LoginCms, WSFE v1) on https://" & o("address") & ":" & s.Port)
         Thread.Sleep(Timeout.Infinite)
         Return 0
     End Function

@@ -156,26 +156,15 @@ End Class
 
 Module Program
     Function Main(args As String()) As Integer
-        Dim port = 443, pfx As String = Nothing, catalogo As String = Nothing
-        Dim user = Environment.GetEnvironmentVariable("API_STANDIN_USER")
-        Dim pass = Environment.GetEnvironmentVariable("API_STANDIN_PASSWORD")
-        Dim ok = args.Length Mod 2 = 0
-        For i = 0 To args.Length - 2 Step 2
-            Select Case args(i)
-                Case "--port" : ok = ok AndAlso Integer.TryParse(args(i + 1), port)
-                Case "--pfx" : pfx = args(i + 1)
-                Case "--catalogo" : catalogo = args(i + 1)
-                Case "--user" : user = args(i + 1)
-                Case "--password" : pass = args(i + 1)
-                Case Else : ok = False
-            End Select
-        Next
-        If Not ok OrElse user Is Nothing OrElse pass Is Nothing Then
+        Dim o As New Dictionary(Of String, String) From {{"port", "443"}, {"pfx", Nothing}, {"catalogo", Nothing},
+            {"user", Environment.GetEnvironmentVariable("API_STANDIN_USER")}, {"password", Environment.GetEnvironmentVariable("API_STANDIN_PASSWORD")}}
+        Dim port As Integer
+        If Not ServidorTls.LeerOpciones(args, o) OrElse Not Integer.TryParse(o("port"), port) OrElse o("user") Is Nothing OrElse o("password") Is Nothing Then
             Console.Error.WriteLine("usage: mono ApiServer.exe [--port 443] [--pfx server.pfx] [--catalogo catalogo.json] --user U --password P" &
                                     " (or API_STANDIN_USER / API_STANDIN_PASSWORD)")
             Return 2
         End If
-        Dim s As New ApiStandIn(port, If(pfx, ApiStandIn.DefaultPfx()), user, pass, catalogo)
+        Dim s As New ApiStandIn(port, If(o("pfx"), ApiStandIn.DefaultPfx()), o("user"), o("password"), o("catalogo"))
         s.Start()
         Console.WriteLine("API stand-in for https://" & ApiStandIn.HostName & " on port " & s.Port)
         Thread.Sleep(Timeout.Infinite)

@@ -50,6 +50,17 @@ Public MustInherit Class ServidorTls
         Throw New FileNotFoundException("server.pfx not found: run stubs/hosts.sh first")
     End Function
 
+    ''' <summary>A Main's "--name value" pairs read into the options given (names without the dashes,
+    ''' holding their defaults); False on an odd count or an unknown name.</summary>
+    Public Shared Function LeerOpciones(args As String(), opciones As Dictionary(Of String, String)) As Boolean
+        If args.Length Mod 2 = 1 Then Return False
+        For i = 0 To args.Length - 2 Step 2
+            If Not args(i).StartsWith("--") OrElse Not opciones.ContainsKey(args(i).Substring(2)) Then Return False
+            opciones(args(i).Substring(2)) = args(i + 1)
+        Next
+        Return True
+    End Function
+
     ''' <summary>The address Start() listens on.</summary>
     Protected Overridable Function Direccion() As IPAddress
         Return IPAddress.Loopback

@@ -205,26 +205,15 @@ End Class
 
 Module Program
     Function Main(args As String()) As Integer
-        Dim port = 587, dir = "mail", pfx As String = Nothing
-        Dim user = Environment.GetEnvironmentVariable("SMTP_STANDIN_USER")
-        Dim pass = Environment.GetEnvironmentVariable("SMTP_STANDIN_PASSWORD")
-        Dim ok = args.Length Mod 2 = 0
-        For i = 0 To args.Length - 2 Step 2
-            Select Case args(i)
-                Case "--port" : ok = ok AndAlso Integer.TryParse(args(i + 1), port)
-                Case "--pfx" : pfx = args(i + 1)
-                Case "--dir" : dir = args(i + 1)
-                Case "--user" : user = args(i + 1)
-                Case "--password" : pass = args(i + 1)
-                Case Else : ok = False
-            End Select
-        Next
-        If Not ok OrElse user Is Nothing OrElse pass Is Nothing Then
+        Dim o As New Dictionary(Of String, String) From {{"port", "587"}, {"pfx", Nothing}, {"dir", "mail"},
+            {"user", Environment.GetEnvironmentVariable("SMTP_STANDIN_USER")}, {"password", Environment.GetEnvironmentVariable("SMTP_STANDIN_PASSWORD")}}
+        Dim port As Integer
+        If Not ServidorTls.LeerOpciones(args, o) OrElse Not Integer.TryParse(o("port"), port) OrElse o("user") Is Nothing OrElse o("password") Is Nothing Then
             Console.Error.WriteLine("usage: mono SmtpServer.exe [--port 587] [--pfx server.pfx] [--dir ./mail] --user U --password P" &
                                     " (or SMTP_STANDIN_USER / SMTP_STANDIN_PASSWORD)")
             Return 2
         End If
-        Dim s As New SmtpStandIn(port, If(pfx, SmtpStandIn.DefaultPfx()), user, pass, dir)
+        Dim s As New SmtpStandIn(port, If(o("pfx"), SmtpStandIn.DefaultPfx()), o("user"), o("password"), o("dir"))
         AddHandler s.MessageSaved, Sub(f) Console.WriteLine("saved " & f)
         s.Start()
         Console.WriteLine("SMTP stand-in for " & SmtpStandIn.HostName & " on 127.0.0.1:" & s.Port & ", mail in " & s.Folder)
