@@ -194,7 +194,7 @@ Partial Public Class BuscarVentas
             Catch ex As Exception
                 Importe = 0
             End Try
-            Dim TipoCompro As Integer = 0
+            Dim TipoCompro As Integer = Fdatos(5)
             dataQR.Add("ver", 1)
             dataQR.Add("fecha", DateTime.Now.ToString("yyyy/MM/dd"))
             dataQR.Add("cuit", Cuitg)

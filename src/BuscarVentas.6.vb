@@ -450,6 +450,7 @@ Partial Public Class BuscarVentas
         If dt333.Tables("Tabla").Rows.Count > 0 Then
             Fdatos(1) = dt333.Tables("Tabla").Rows(0).Item("CAE").ToString
             Fdatos(2) = dt333.Tables("Tabla").Rows(0).Item("VencCAE").ToString
+            Fdatos(3) = dt333.Tables("Tabla").Rows(0).Item("NumeroComp").ToString
         End If
 
         Dim myDoc As New PrintDocument

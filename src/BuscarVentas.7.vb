@@ -50,7 +50,7 @@ Partial Public Class BuscarVentas
                         DataAdap.Fill(Ds.Tables("Tabla"))
                         If Ds.Tables("Tabla").Rows.Count = 1 Then
                             FF(0) = Ds.Tables("Tabla").Rows(0)("TipoComp").ToString
-                            FF(1) = Ds.Tables("Tabla").Rows(0)("TipoDoc").ToString
+                            FF(1) = Ds.Tables("Tabla").Rows(0)("ApellidoyNombre").ToString
                             FF(2) = Ds.Tables("Tabla").Rows(0)("NumDoc").ToString
                         End If
                         FactAfip(Puerto)

@@ -3,8 +3,9 @@
 -- with ' HH:mm:ss' when there is a time) and come back as Date; REAL (money, amounts) as Double;
 -- INTEGER (Access Long, AutoNumber) as Long; text compares ignoring case. Flags are 'SI'/'NO'.
 
+-- Productos' number columns default to 0, as Access's Number fields do (rows inserted without them).
 CREATE TABLE Productos (IdProducto TEXT COLLATE NOCASE, CodigoBarras TEXT COLLATE NOCASE, Descripcion TEXT COLLATE NOCASE,
-  PrecioPublico REAL, PrecioProfesional REAL, PrecioRalvaTix REAL, PrecioSkinHouse REAL, CantStock INTEGER,
+  PrecioPublico REAL DEFAULT 0, PrecioProfesional REAL DEFAULT 0, PrecioRalvaTix REAL DEFAULT 0, PrecioSkinHouse REAL DEFAULT 0, CantStock INTEGER DEFAULT 0,
   ControlaStock TEXT COLLATE NOCASE, Proveedor TEXT COLLATE NOCASE);
 CREATE INDEX ProductosId ON Productos (IdProducto);
 

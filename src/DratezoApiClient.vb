@@ -60,7 +60,7 @@ Public Class DratezoApiClient
                     ' The login result is not checked. The second POST is sent regardless, and if
                     ' login failed it carries whatever header was set before. Only one retry is
                     ' made, so a second 401 is returned as Fallo with code 401.
-                    Await IniciarSesionAsync("Sistema", "<CLAVE_API>")
+                    Await IniciarSesionAsync("Sistema", "<API_PASSWORD>")
                     ' A new StringContent is needed because HttpClient on .NET Framework disposes
                     ' the request content after sending it. Reusing the first content would throw
                     ' ObjectDisposedException.
@@ -131,7 +131,7 @@ Public Class DratezoApiClient
                 ' --- MANEJO DE ERROR 401 (TOKEN EXPIRADO) ---
                 If response.StatusCode = Net.HttpStatusCode.Unauthorized Then
                     ' Same single retry after re-login as in EnviarPagoVentaAsync.
-                    Await IniciarSesionAsync("Sistema", "<CLAVE_API>")
+                    Await IniciarSesionAsync("Sistema", "<API_PASSWORD>")
                     Dim content2 As New StringContent(jsonContent, Encoding.UTF8, "application/json")
                     Dim response2 As HttpResponseMessage = Await client.PostAsync(url, content2)
                     Dim responseBody2 As String = Await response2.Content.ReadAsStringAsync()
@@ -187,7 +187,7 @@ Public Class DratezoApiClient
             Else
                 ' --- MANEJO DE ERROR 401 ---
                 If response.StatusCode = Net.HttpStatusCode.Unauthorized Then
-                    Await IniciarSesionAsync("Sistema", "<CLAVE_API>")
+                    Await IniciarSesionAsync("Sistema", "<API_PASSWORD>")
                     Dim content2 As New StringContent(jsonContent, Encoding.UTF8, "application/json")
                     Dim response2 As HttpResponseMessage = Await client.PostAsync(url, content2)
                     Dim responseBody2 As String = Await response2.Content.ReadAsStringAsync()
@@ -558,7 +558,7 @@ Public Class DratezoApiClient
                 ' --- MANEJO DE ERROR 401 (TOKEN EXPIRADO) ---
                 If response.StatusCode = Net.HttpStatusCode.Unauthorized Then
                     ' Same single retry after re-login as in EnviarPagoVentaAsync.
-                    Await IniciarSesionAsync("Sistema", "<CLAVE_API>")
+                    Await IniciarSesionAsync("Sistema", "<API_PASSWORD>")
                     Dim content2 As New StringContent(jsonContent, Encoding.UTF8, "application/json")
                     Dim response2 As HttpResponseMessage = Await client.PostAsync(url, content2)
                     Dim responseBody2 As String = Await response2.Content.ReadAsStringAsync()

@@ -126,10 +126,11 @@ Public Class MDIParent1
         AbrirHijo(ImpFiscal)
     End Sub
 
-    ' ActualizarSistema downloads the zip at the address it is given.
+    ' ActualizarSistema downloads the zip at the address it is given; a window of its own, as Cierre Z
+    ' (on a wrong address its Load closes it).
     Private Sub ActualizarSistemaMenuItem_Click(sender As Object, e As EventArgs) Handles ActualizarSistemaMenuItem.Click
         Dim Url As String = InputBox("Dirección de la actualización (.zip)", "Actualizar Sistema")
-        If Url <> "" Then AbrirHijo(New ActualizarSistema(Url))
+        If Url <> "" Then Call New ActualizarSistema(Url).Show()
     End Sub
 
 End Class

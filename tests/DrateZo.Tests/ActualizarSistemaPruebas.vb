@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Net
 
-''' <summary>ActualizarSistema downloads the update from a local HTTP server the test starts.</summary>
+''' <summary>ActualizarSistema downloads the update from a local HTTP server the test starts; a wrong address gets its message.</summary>
 <Collection("Programa")>
 Public Class ActualizarSistemaPruebas
 
@@ -26,7 +26,11 @@ Public Class ActualizarSistemaPruebas
             Dim destino = Path.Combine(Path.GetTempPath(), "update.zip")
             File.Delete(destino)
             Programa.Respuestas.Enqueue(url & "update.zip")
-            Dim f = Programa.Abrir(Of ActualizarSistema)(Programa.Entrar(), Function(m) m.ActualizarSistemaMenuItem)
+            Dim principal = Programa.Entrar()
+            Dim f = Programa.Ui(Function()
+                                    principal.ActualizarSistemaMenuItem.PerformClick()
+                                    Return Application.OpenForms.OfType(Of ActualizarSistema).Last()
+                                End Function)
             ' The restart needs Windows: under Mono starting update.bat fails (access denied) before
             ' Application.Exit; should it start, the window refuses the exit that would end the tests' UI thread.
             Programa.Ui(Sub() AddHandler f.FormClosing, Sub(s, e) e.Cancel = e.CloseReason = CloseReason.ApplicationExitCall)
@@ -34,5 +38,15 @@ Public Class ActualizarSistemaPruebas
             Assert.Equal(datos, File.ReadAllBytes(destino))
             Assert.Equal(100, Programa.Ui(Function() f.Controls.OfType(Of ProgressBar).Single().Value))
         End Using
+    End Sub
+
+    <Fact>
+    Sub UnaDireccionSinHttpAvisaSinExcepcion()
+        Programa.NuevaBase()
+        Programa.Respuestas.Enqueue("actualizaciones.example/update.zip")
+        Dim principal = Programa.Entrar()
+        Programa.Ui(Sub() principal.ActualizarSistemaMenuItem.PerformClick())
+        Assert.Equal("Error al intentar actualizar", Programa.Vistos())
+        Assert.True(Programa.Ui(Function() Application.OpenForms.OfType(Of ActualizarSistema).All(Function(f) f.IsDisposed)))
     End Sub
 End Class

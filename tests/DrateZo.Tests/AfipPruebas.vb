@@ -23,7 +23,7 @@ Module Afip
     End Function
 
     ''' <summary>Sale 1 (1 x P1 at 121, cash, customer given) of the given kind, in an AFIP mode at point
-    ''' of sale 3; a fiscal one has its invoice B 5 in CompAfip. Shown in BuscarVentas from the menu.</summary>
+    ''' of sale 3; a fiscal one has its invoice B 5 to Ana Gomez (DNI 30111222) in CompAfip. Shown in BuscarVentas from the menu.</summary>
     Function Venta(impresora As String, tipoFact As String, Optional cliente As String = "-") As BuscarVentas
         Servidor()
         Programa.NuevaBase()
@@ -34,7 +34,7 @@ Module Afip
             insert into Clientes (CodCliente, DescCliente, Documento, Facturacion) values ('7', 'Ana SRL', '30123456782', 'Resp Inscripto');
             insert into Ventas values (1, '{hoy}', 'P1', 'Crema', 1, 121, 0, 0, 121, 'Contado', 'Admin', '{cliente}');
             insert into PagoVentas values (1, '{hoy}', '10:00:00', 121, 0, 0, 0, 0, 121, 121, 0, 0, 'NO', '-', '-', '-', '', '{tipoFact}', '5', '');
-            insert into CompAfip (IdVenta, Fecha, TipoComp, Total, CAE, VencCAE, PuntoVta, NumeroComp, TipoDoc, NumDoc) select '1', '{hoy}', '006', 121, '75123456789012', '20991231', 3, 5, '96', '1' where '{tipoFact}' = 'Fiscal'")
+            insert into CompAfip (IdVenta, Fecha, TipoComp, Total, CAE, VencCAE, PuntoVta, NumeroComp, TipoDoc, NumDoc, ApellidoyNombre) select '1', '{hoy}', '006', 121, '75123456789012', '20991231', 3, 5, '96', '30111222', 'Ana Gomez' where '{tipoFact}' = 'Fiscal'")
         Dim f = Programa.Abrir(Of BuscarVentas)(Programa.Entrar(), Function(m) m.BuscarVentasMenuItem)
         Programa.Ui(Sub()
                         f.Dato1.Text = "Admin"
@@ -60,6 +60,18 @@ Module Afip
                          End Function, 60)
         Return texto
     End Function
+
+    ''' <summary>The data the window's QR control was given last (the JSON after the AFIP address).</summary>
+    Function Qr(f As BuscarVentas) As String
+        Dim url = Programa.Ui(Function() f.QrCodeImgControl1.Text)
+        Assert.StartsWith("https://www.afip.gob.ar/fe/qr/?p=", url)
+        Return System.Text.Encoding.ASCII.GetString(Convert.FromBase64String(url.Substring(url.IndexOf("?p=") + 3)))
+    End Function
+
+    ''' <summary>Waits until the click has run to its end (the window is enabled again).</summary>
+    Sub Terminado(f As BuscarVentas)
+        Assert.True(Programa.Esperar(Function() f.Enabled, 60))
+    End Sub
 End Module
 
 <Collection("Programa")>
@@ -80,8 +92,11 @@ Public Class AfipPruebas
         Assert.True(c.Success, Comprobante())
         Assert.Equal(nro.ToString(), c.Groups(1).Value)
         Assert.Contains("Nota Credito B Nro.", tique)
+        Assert.Contains("Nombre: Ana Gomez", tique)
         Assert.Contains("CAE: " & c.Groups(2).Value, tique)
-        Assert.StartsWith("https://www.afip.gob.ar/fe/qr/?p=", Programa.Ui(Function() f.QrCodeImgControl1.Text))
+        Dim datos = Qr(f)
+        Assert.Contains($"""tipoCmp"":8,""nroCmp"":{nro},", datos)
+        Assert.Contains("""nroDocRec"":30111222,", datos)
     End Sub
 
     <Fact>
@@ -102,6 +117,7 @@ Public Class AfipPruebas
         Dim f = Venta("AFIP ELECTRONICA", "Fiscal")
         Dim tique = Pulsar(f.Button15)
         Assert.Contains("CAE: 75123456789012", tique)
+        Assert.Contains("""tipoCmp"":6,""nroCmp"":5,", Qr(f))
     End Sub
 
     <Fact>
@@ -113,22 +129,28 @@ Public Class AfipPruebas
         Assert.Equal("Manual 0", Programa.Valor("select TipoFact||' '||(select count(*) from CompAfip) from PagoVentas"))
     End Sub
 
-    ' In the FACT mode the PDF is written; Process.Start then fails under Mono 6.8 (it opens no
-    ' documents), which ends the click there: nothing after it is recorded.
+    ' In the FACT mode the PDF is written and handed to the desktop's opener (stubs/Escritorio).
     <Fact>
     Sub AnulaConNotaDeCreditoEnPdf()
         Dim f = Venta("AFIP ELECTRONICA FACT", "Fiscal")
         Dim factura = Pulsar(f.Button2, pdf:=True)
-        Assert.Matches("B\s+COD. 008\s+NOTA DE CREDITO\s+Punto de Venta: 00003\s+Comp. Nro: 0*" & Servidor().Ultimo(Cuit, 3, 8) & "\s", factura)
+        Dim nro = Servidor().Ultimo(Cuit, 3, 8)
+        Assert.Matches("B\s+COD. 008\s+NOTA DE CREDITO\s+Punto de Venta: 00003\s+Comp. Nro: 0*" & nro & "\s", factura)
         Assert.Matches("CAE Nº:\s+\d{14}", factura)
-        Assert.StartsWith("https://www.afip.gob.ar/fe/qr/?p=", Programa.Ui(Function() f.QrCodeImgControl1.Text))
+        Assert.True(Programa.Esperar(Function() Programa.Mensajes.Contains("La Venta fue eliminida correctamente"), 60))
+        Assert.Equal("0 0 008 " & nro, Programa.Valor("select (select count(*) from Ventas)||' '||(select count(*) from PagoVentas)||' '||TipoComp||' '||NumeroComp from CompAfip where Id = (select max(Id) from CompAfip)"))
+        Assert.Contains($"""tipoCmp"":8,""nroCmp"":{nro},", Qr(f))
     End Sub
 
     <Fact>
     Sub FiscalizaUnaVentaManualConFacturaEnPdf()
         Dim f = Venta("AFIP ELECTRONICA FACT", "Manual")
         Dim factura = Pulsar(f.Button14, pdf:=True)
-        Assert.Matches("B\s+COD. 006\s+FACTURA\s+Punto de Venta: 00003\s+Comp. Nro: 0*" & Servidor().Ultimo(Cuit, 3, 6) & "\s", factura)
+        Dim nro = Servidor().Ultimo(Cuit, 3, 6)
+        Assert.Matches("B\s+COD. 006\s+FACTURA\s+Punto de Venta: 00003\s+Comp. Nro: 0*" & nro & "\s", factura)
         Assert.Matches("CAE Nº:\s+\d{14}", factura)
+        Terminado(f)
+        Assert.Equal("Fiscal " & nro, Programa.Valor("select TipoFact||' '||NumeroFact from PagoVentas"))
+        Assert.Matches("^006 " & nro & " \d{14} ", Comprobante())
     End Sub
 End Class

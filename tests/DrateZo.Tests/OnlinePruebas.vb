@@ -86,6 +86,36 @@ Public Class OnlinePruebas
         End Try
     End Sub
 
+    ' IngProducto leaves PrecioSkinHouse out (0 by the schema's default). The test makes no login:
+    ' the first call gets 401 and the client logs in again with LoginForm1's password.
+    <Fact>
+    Sub StockOnlinePublicaLoIngresadoTrasVolverAEntrar()
+        Programa.NuevaBase()
+        Programa.Consulta("update Parametros set Web = 'tienda'")
+        Dim principal = Programa.Entrar()
+        Dim i = Programa.Abrir(Of IngProducto)(principal, Function(m) m.IngProductoMenuItem)
+        Programa.Ui(Sub()
+                        i.TxtCodigo.Text = "SH-01"
+                        i.TxtCodBarras.Text = "7790001"
+                        i.TxtDescrip.Text = "Shampoo"
+                        i.TxtPrecioPublico.Text = "1500"
+                        i.TxtStock.Text = "12"
+                        i.Button7.PerformClick()
+                    End Sub)
+        Dim s As New ApiStandIn(443, ApiStandIn.DefaultPfx(), "Sistema", Clave)
+        s.Start()
+        Try
+            Dim f = Programa.Abrir(Of StockOnline)(principal, Function(m) m.StockOnlineMenuItem)
+            Programa.Ui(Sub() f.Button1.PerformClick())
+            Assert.True(Programa.Esperar(Function() f.IsDisposed))
+            Assert.Contains("Se realizó la actualización de stock correctamente", Programa.Vistos())
+            Dim p = s.Coleccion("tienda", "stock").Single()
+            Assert.Equal("SH-01|1500|0|12", String.Join("|", {"IdProducto", "PrecioPublico", "PrecioSkinHouse", "CantStock"}.Select(Function(c) p(c).ToString())))
+        Finally
+            s.Stop()
+        End Try
+    End Sub
+
     <Fact>
     Sub LaLicenciaQueElServidorNoConoceSeRechaza()
         Programa.NuevaBase()
