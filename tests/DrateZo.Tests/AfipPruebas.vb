@@ -67,11 +67,6 @@ Module Afip
         Assert.StartsWith("https://www.afip.gob.ar/fe/qr/?p=", url)
         Return System.Text.Encoding.ASCII.GetString(Convert.FromBase64String(url.Substring(url.IndexOf("?p=") + 3)))
     End Function
-
-    ''' <summary>Waits until the click has run to its end (the window is enabled again).</summary>
-    Sub Terminado(f As BuscarVentas)
-        Assert.True(Programa.Esperar(Function() f.Enabled, 60))
-    End Sub
 End Module
 
 <Collection("Programa")>
@@ -149,7 +144,7 @@ Public Class AfipPruebas
         Dim nro = Servidor().Ultimo(Cuit, 3, 6)
         Assert.Matches("B\s+COD. 006\s+FACTURA\s+Punto de Venta: 00003\s+Comp. Nro: 0*" & nro & "\s", factura)
         Assert.Matches("CAE Nº:\s+\d{14}", factura)
-        Terminado(f)
+        Assert.True(Programa.Esperar(Function() f.Enabled, 60)) ' the click has run to its end
         Assert.Equal("Fiscal " & nro, Programa.Valor("select TipoFact||' '||NumeroFact from PagoVentas"))
         Assert.Matches("^006 " & nro & " \d{14} ", Comprobante())
     End Sub
