@@ -148,6 +148,8 @@ Public Class ActProd
         Catch ex As Exception
             ' Inside the Catch, Err.Description holds the caught exception's message.
             MessageBox.Show(Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Conn.Close()
+            If ConexionMySQL IsNot Nothing Then ConexionMySQL.Close()
             Me.Close()
         End Try
     End Sub
