@@ -110,6 +110,7 @@ Public Class ActProd
             MsgBox("Se actualizó correctamente", MsgBoxStyle.OkOnly, "Actualización")
             Call Me.Close()
         Catch ex As Exception
+            Conn.Close()
             MessageBox.Show(Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Call Me.Close()
         End Try
