@@ -29,6 +29,11 @@ Public Class ActualizarSistema
 
         ' Evento cuando termina la descarga
         AddHandler cliente.DownloadFileCompleted, Sub(s, e)
+                                                      If e.Error IsNot Nothing OrElse e.Cancelled Then
+                                                          MessageBox.Show("Error al intentar actualizar", "Error")
+                                                          Me.Close()
+                                                          Return
+                                                      End If
                                                       MessageBox.Show("Descarga finalizada. Se va a reiniciar la aplicación", "Actualizar")
 
                                                       ' Ruta del ejecutable actual
@@ -40,7 +45,7 @@ Public Class ActualizarSistema
                                                       File.WriteAllText(batPath, $"@echo off{vbCrLf}" &
                                                                                  $"timeout /t 2{vbCrLf}" &
                                                                                  $"taskkill /f /im {Path.GetFileName(appPath)}{vbCrLf}" &
-                                                                                 $"powershell -Command ""Expand-Archive -Force '{archivoDestino}' '{extractPath}'""{vbCrLf}" &
+                                                                                 $"powershell -Command ""Expand-Archive -Force '{archivoDestino.Replace("'", "''")}' '{extractPath.Replace("'", "''")}'""{vbCrLf}" &
                                                                                  $"start """" ""{appPath}""{vbCrLf}" &
                                                                                  $"del ""{archivoDestino}""{vbCrLf}" &
                                                                                  $"del ""%~f0""{vbCrLf}")
