@@ -80,12 +80,14 @@ Partial Public Class BuscarVentas
             If FF(0) = "Resp Inscripto" Then
                 LinCant += Renglon 'Renglon
                 e.Graphics.DrawString("A IVA RESPONSABLE INSCRIPTO", f8, Brushes.Black, 0, LinCant)
+                f8.Dispose()
                 f8 = New Font("Terminal", 12, System.Drawing.FontStyle.Regular)
                 sf.Alignment = StringAlignment.Center
                 ' The extra 5 units leave room for the 12-point title.
                 LinCant += (Renglon + 5) 'Renglon
                 ' Centre alignment at x 140 puts the title in the middle of the 280-wide paper.
                 e.Graphics.DrawString("FACTURA A", f8, Brushes.Black, 140, LinCant, sf)
+                f8.Dispose()
                 f8 = New Font("Terminal", 9, System.Drawing.FontStyle.Regular)
                 LinCant += (Renglon + 5) 'Renglon
                 e.Graphics.DrawString("Original (Cod.001)", f8, Brushes.Black, 140, LinCant, sf)
@@ -96,22 +98,26 @@ Partial Public Class BuscarVentas
             ElseIf FF(0) = "Monotributista" Then
                 LinCant += Renglon 'Renglon
                 e.Graphics.DrawString("A IVA MONOTRIBUTO", f8, Brushes.Black, 0, LinCant)
+                f8.Dispose()
                 f8 = New Font("Terminal", 12, System.Drawing.FontStyle.Regular)
                 sf.Alignment = StringAlignment.Center
                 LinCant += (Renglon + 5) 'Renglon
-                e.Graphics.DrawString("FACTURA A", f8, Brushes.Black, 120, LinCant, sf)
+                e.Graphics.DrawString("FACTURA A", f8, Brushes.Black, 140, LinCant, sf)
+                f8.Dispose()
                 f8 = New Font("Terminal", 9, System.Drawing.FontStyle.Regular)
                 LinCant += (Renglon + 5) 'Renglon
-                e.Graphics.DrawString("Original (Cod.001)", f8, Brushes.Black, 120, LinCant, sf)
+                e.Graphics.DrawString("Original (Cod.001)", f8, Brushes.Black, 140, LinCant, sf)
                 tdocrec_ = 80
                 tfactn = 1
             Else
                 LinCant += Renglon 'Renglon
                 e.Graphics.DrawString("A CONSUMIDOR FINAL", f8, Brushes.Black, 0, LinCant)
+                f8.Dispose()
                 f8 = New Font("Terminal", 12, System.Drawing.FontStyle.Regular)
                 sf.Alignment = StringAlignment.Center
                 LinCant += (Renglon + 5) 'Renglon
                 e.Graphics.DrawString("FACTURA B", f8, Brushes.Black, 140, LinCant, sf)
+                f8.Dispose()
                 f8 = New Font("Terminal", 9, System.Drawing.FontStyle.Regular)
                 LinCant += (Renglon + 5) 'Renglon
                 e.Graphics.DrawString("Original (Cod.006)", f8, Brushes.Black, 140, LinCant, sf)
@@ -156,6 +162,7 @@ Partial Public Class BuscarVentas
             'Cabecera
             'Encabezado
 
+            f8.Dispose()
             f8 = New Font("Terminal", 9, System.Drawing.FontStyle.Regular)
             ' Item and total rows use 16-unit spacing. The header uses 12.
             Renglon = 16
@@ -262,17 +269,20 @@ Partial Public Class BuscarVentas
                 vto = FormatNumber(CDbl(TotFinal.Text) - CDbl(vto), 2)
                 e.Graphics.DrawString(vto, f8, Brushes.Black, 280, LinCant, sf)
 
+                f8.Dispose()
                 f8 = New Font("Terminal", 11, System.Drawing.FontStyle.Regular)
                 LinCant += (Renglon + Renglon)
                 e.Graphics.DrawString("TOTAL", f8, Brushes.Black, 0, LinCant)
                 sf.Alignment = StringAlignment.Far
                 e.Graphics.DrawString(TotFinal.Text, f8, Brushes.Black, 280, LinCant, sf)
             Else
+                f8.Dispose()
                 f8 = New Font("Terminal", 11, System.Drawing.FontStyle.Regular)
                 LinCant += (Renglon + Renglon)
                 e.Graphics.DrawString("TOTAL", f8, Brushes.Black, 0, LinCant)
                 sf.Alignment = StringAlignment.Far
                 e.Graphics.DrawString(TotFinal.Text, f8, Brushes.Black, 240, LinCant, sf)
+                f8.Dispose()
                 f8 = New Font("Terminal", 7, System.Drawing.FontStyle.Regular)
                 LinCant += (Renglon + Renglon)
                 e.Graphics.DrawString("Régimen de Transparencia Fiscal al Consumidor (Ley 27.743)", f8, Brushes.Black, 0, LinCant)
@@ -330,9 +340,8 @@ Partial Public Class BuscarVentas
             End Try
 
             qrDatos.Add("ver", 1)
-            ' The QR date comes from the clock at print time, not from the Fecha field of the
-            ' sale.
-            qrDatos.Add("fecha", Date.Now.ToString("yyyy/MM/dd"))
+            ' The QR date comes from the Fecha field of the sale, as year-month-day.
+            qrDatos.Add("fecha", CDate(Fecha.Text).ToString("yyyy-MM-dd"))
             qrDatos.Add("cuit", nro)
             ' nro is reused, first for the point of sale and then for the comprobante number.
             nro = CLng(DatosFiscales(8))
@@ -372,7 +381,9 @@ Partial Public Class BuscarVentas
             ' picture box holds its own copy.
             QrCodeImgControl1.Text = urlQR_
 
+            Dim imgAnterior As Image = PictureBox1.Image
             PictureBox1.Image = CType(QrCodeImgControl1.Image.Clone, Image)
+            If imgAnterior IsNot Nothing Then imgAnterior.Dispose()
 
             LinCant += (Renglon + Renglon)
 
@@ -389,6 +400,7 @@ Partial Public Class BuscarVentas
             ' text starts just below the image.
             LinCant += Renglon * 8
 
+            f8.Dispose()
             f8 = New Font("Terminal", 9, System.Drawing.FontStyle.Regular)
 
             LinCant += (Renglon + Renglon)
@@ -416,6 +428,8 @@ Partial Public Class BuscarVentas
             ' Any failure stops drawing at that point and shows the message. Whatever was already
             ' drawn on the page is still printed.
             MessageBox.Show("ERROR: " & ex.Message, "Administrador", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If f8 IsNot Nothing Then f8.Dispose()
         End Try
 
     End Sub
@@ -478,7 +492,7 @@ Partial Public Class BuscarVentas
         ' 280 matches the x = 280 right edge used when drawing. MAX_COMMAND doubles as the page
         ' length here.
         tamPapel = New PaperSize("Custom Paper Size", 280, MAX_COMMAND)
-        pd.PrinterSettings.DefaultPageSettings.PaperSize = tamPapel
+        pd.DefaultPageSettings.PaperSize = tamPapel
 
         pd.Print()
 
@@ -500,8 +514,8 @@ Partial Public Class BuscarVentas
             For i As Integer = 0 To Grilla.Tables("Tabla").Rows.Count - 1
                 Entidad.Items.Add(Grilla.Tables("Tabla").Rows(i)("Descripcion").ToString())
             Next
-            ' With no enabled issuers the list is empty, and setting index 0 throws.
-            Entidad.SelectedIndex = 0
+            ' With no enabled issuers the list is empty and nothing is selected.
+            If Entidad.Items.Count > 0 Then Entidad.SelectedIndex = 0
 
         ElseIf TipoTarjeta.Text = "DEBITO" Then
 
