@@ -190,8 +190,8 @@ Partial Public Class BuscarVentas
 
         TxtCantProd.Text = Ventas
         TxtImpVend.Text = "$" & FormatNumber(Valores(0), 2)
-        ' The total is divided by Ventas, the unit count from column 6.
-        TxtPromVen.Text = "$" & FormatNumber(Valores(0) / Ventas, 2)
+        ' The total is divided by Pos, the number of sales found.
+        TxtPromVen.Text = "$" & FormatNumber(If(Pos > 0, Valores(0) / Pos, 0), 2)
 
     End Sub
 

@@ -48,9 +48,9 @@ Public Class BuscarVentasPruebas
                         f.Dato1.Text = "Admin"
                         f.Button1.PerformClick()
                     End Sub)
-        Assert.Equal("1 2 $200,00 $100,00", Totales(f))
+        Assert.Equal("1 2 $200,00 $200,00", Totales(f))
         Programa.Ui(Sub() StockAyuda.Teclear(f.Dato1, "%"))
-        Assert.Equal("3 4 $350,00 $87,50", Totales(f))
+        Assert.Equal("3 4 $350,00 $175,00", Totales(f))
         Programa.Ui(Sub()
                         f.CheckBox3.Checked = True
                         StockAyuda.Teclear(f.Dato2, "P2")
@@ -61,7 +61,7 @@ Public Class BuscarVentasPruebas
                         f.DateTimePicker1.Value = Date.Today.AddDays(-1)
                         StockAyuda.Teclear(f.Dato1, "Admin")
                     End Sub)
-        Assert.Equal("2 3 $300,00 $100,00", Totales(f))
+        Assert.Equal("2 3 $300,00 $150,00", Totales(f))
     End Sub
 
     <Fact>
