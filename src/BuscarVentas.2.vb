@@ -256,13 +256,17 @@ Partial Public Class BuscarVentas
         End If
 
         nroDocumento = FF(2)
+        If nroDocumento = "" Then
+            tipoDocumento = "99"
+            nroDocumento = "0"
+        End If
 
         Dim sumaImpares, sumaPares As Integer
         Try
             authRequest = New FEAuthRequest()
             authRequest.Cuit = CLng(cuit)
-            authRequest.Sign = Funcionesbd.l.Sign
-            authRequest.Token = Funcionesbd.l.Token
+            authRequest.Sign = Funcionesbd.Sig
+            authRequest.Token = Funcionesbd.Tok
 
             Dim servicio As New Service()
             servicio.Url = "https://servicios1.afip.gov.ar/wsfev1/service.asmx?WSDL"
@@ -340,15 +344,17 @@ Partial Public Class BuscarVentas
             ' Fdatos is written before the result is checked, so it holds response data even when
             ' the voucher is rejected. Callers must read Fcontrol, which is set back to False on
             ' rejection or on any exception.
-            Fdatos(1) = respuesta.FeDetResp(0).CAE
-            Fdatos(2) = respuesta.FeDetResp(0).CAEFchVto
-            Fdatos(3) = CStr(respuesta.FeDetResp(0).CbteDesde)
+            If respuesta.FeDetResp IsNot Nothing Then
+                Fdatos(1) = respuesta.FeDetResp(0).CAE
+                Fdatos(2) = respuesta.FeDetResp(0).CAEFchVto
+                Fdatos(3) = CStr(respuesta.FeDetResp(0).CbteDesde)
+            End If
             Fdatos(5) = tipoComprobante
             Fdatos(6) = tipoDocumento
             Fdatos(7) = nroDocumento
             Fcontrol = True
 
-            If respuesta.FeCabResp.Resultado = "A" Then
+            If respuesta.FeCabResp IsNot Nothing AndAlso respuesta.FeCabResp.Resultado = "A" Then
                 Try
                     Dim tamano As Single = 0
                     tamano = Convert.ToSingle("30")
@@ -394,7 +400,7 @@ Partial Public Class BuscarVentas
                 ' joined into one message.
                 Fcontrol = False
                 Dim mensaje As String = ""
-                If respuesta.FeDetResp(0).Observaciones IsNot Nothing Then
+                If respuesta.FeDetResp IsNot Nothing AndAlso respuesta.FeDetResp(0).Observaciones IsNot Nothing Then
                     For Each obs As Obs In respuesta.FeDetResp(0).Observaciones
                         mensaje = mensaje & String.Format("Obs: {0} ({1})", obs.Msg, obs.Code) & vbCrLf
                     Next
