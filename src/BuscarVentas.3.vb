@@ -50,12 +50,14 @@ Partial Public Class BuscarVentas
                     YPosition += Saltolinea
                     e.Graphics.DrawString("Nota Credito C Nro.", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
                     TipoDoc = 80
+                    TipoCmp = 13
                 Else
                     YPosition += Saltolinea
                     e.Graphics.DrawString("A CONSUMIDOR FINAL", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
                     YPosition += Saltolinea
                     e.Graphics.DrawString("Nota Credito C Nro.", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
                     TipoDoc = 96
+                    TipoCmp = 13
                 End If
             Else
                 If FF(0) = "001" Then
@@ -65,6 +67,7 @@ Partial Public Class BuscarVentas
                     YPosition += Saltolinea
                     e.Graphics.DrawString("Nota Credito A Nro.", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
                     TipoDoc = 80
+                    TipoCmp = 3
                 Else
                     YPosition += Saltolinea
                     e.Graphics.DrawString("A CONSUMIDOR FINAL", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
@@ -72,6 +75,7 @@ Partial Public Class BuscarVentas
                     YPosition += Saltolinea
                     e.Graphics.DrawString("Nota Credito B Nro.", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
                     TipoDoc = 96
+                    TipoCmp = 8
                 End If
             End If
             Renglon = Fdatos(3)
@@ -97,6 +101,7 @@ Partial Public Class BuscarVentas
                 e.Graphics.DrawString("Documento: " & FF(2), TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
             End If
             YPosition += Saltolinea
+            TipoEncabezado.Dispose()
             TipoEncabezado = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
             Saltolinea = 16
             ''''''''''''''''''''''''''''''''''''''''''''''''
@@ -202,6 +207,7 @@ Partial Public Class BuscarVentas
                 Precio = FormatNumber(Recar, 2)
                 e.Graphics.DrawString(Precio, TipoEncabezado, Brushes.Black, 240, YPosition, Encabezado)
             End If
+            TipoEncabezado.Dispose()
             TipoEncabezado = New System.Drawing.Font("Terminal", 11, FontStyle.Regular)
             YPosition += Saltolinea
             YPosition += Saltolinea
@@ -262,6 +268,7 @@ Partial Public Class BuscarVentas
             Resultado = Link & Coderet
 
             QrCodeImgControl1.Text = Resultado
+            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = QrCodeImgControl1.Image.Clone
 
             YPosition += Saltolinea
@@ -271,6 +278,7 @@ Partial Public Class BuscarVentas
             Saltolinea = 12
 
             YPosition += (Saltolinea * 6)
+            TipoEncabezado.Dispose()
             TipoEncabezado = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
 
             YPosition += Saltolinea
@@ -294,6 +302,8 @@ Partial Public Class BuscarVentas
             e.Graphics.DrawString(".", TipoEncabezado, Brushes.Black, LeftMargin, YPosition)
 
 
+            TipoEncabezado.Dispose()
+            Encabezado.Dispose()
             e.HasMorePages = False
         Catch ex As Exception
             MessageBox.Show("ERROR: " & ex.Message, "Administrador", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -375,6 +385,7 @@ Partial Public Class BuscarVentas
             ComentarioMP.Text = ""
             TxtObservaciones.Text = ""
             Button14.Visible = False
+            Button15.Visible = False
 
         End If
     End Sub
@@ -453,6 +464,7 @@ Partial Public Class BuscarVentas
             ComentarioMP.Text = ""
             TxtObservaciones.Text = ""
             Button14.Visible = False
+            Button15.Visible = False
 
         End If
     End Sub
