@@ -79,8 +79,8 @@ Partial Public Class BuscarVentas
         Try
             authRequest = New WSFE.FEAuthRequest
             authRequest.Cuit = CUIT
-            authRequest.Sign = Funcionesbd.l.Sign
-            authRequest.Token = Funcionesbd.l.Token
+            authRequest.Sign = Funcionesbd.Sig
+            authRequest.Token = Funcionesbd.Tok
             Dim Servicio As New WSFE.Service
             Servicio.Url = "https://servicios1.afip.gov.ar/wsfev1/service.asmx?WSDL"
             Servicio.ClientCertificates.Add(Funcionesbd.l.certificado)
@@ -156,9 +156,11 @@ Partial Public Class BuscarVentas
             Solicitud.FeDetReq = {Det}
             Respuesta = Servicio.FECAESolicitar(authRequest, Solicitud)
             ' Cargamos los datos relevantes en los campos que se detallan
-            Fdatos(1) = Respuesta.FeDetResp(0).CAE
-            Fdatos(2) = Respuesta.FeDetResp(0).CAEFchVto
-            Fdatos(3) = Respuesta.FeDetResp(0).CbteDesde
+            If Respuesta.FeDetResp IsNot Nothing Then
+                Fdatos(1) = Respuesta.FeDetResp(0).CAE
+                Fdatos(2) = Respuesta.FeDetResp(0).CAEFchVto
+                Fdatos(3) = Respuesta.FeDetResp(0).CbteDesde
+            End If
             Fdatos(5) = CbteTipo
             Fdatos(6) = DocTipo
             Fdatos(7) = DocNro
@@ -213,7 +215,7 @@ Partial Public Class BuscarVentas
                 Dim TextError As String = ""
                 ' Observations, errors and events are each optional in the response, so each is
                 ' checked separately and all are joined into one message.
-                If Respuesta.FeDetResp(0).Observaciones IsNot Nothing Then
+                If Respuesta.FeDetResp IsNot Nothing AndAlso Respuesta.FeDetResp(0).Observaciones IsNot Nothing Then
                     For Each Obs As WSFE.Obs In Respuesta.FeDetResp(0).Observaciones
                         TextError = TextError + (String.Format("Obs: {0} ({1})", Obs.Msg, Obs.Code)) + vbCrLf
                     Next
