@@ -102,8 +102,8 @@ Partial Public Class BuscarVentas
             ' Cargamos el cuit emisor (representado por el certificado usado para la
             ' comunicacion con el webservice).
             authRequest.Cuit = Cuit
-            authRequest.Sign = l.Sign
-            authRequest.Token = l.Token
+            authRequest.Sign = Sig
+            authRequest.Token = Tok
             ' Creamos el servicio de comunicacion con el webservice.
             Dim service As New WSFE.Service()
 
@@ -353,10 +353,10 @@ Partial Public Class BuscarVentas
         If ImpRec.Text <> 0 Then Descuento = Descuento + 1
 
         ' Pages hold 22 rows, and each nonzero discount or surcharge field takes a row.
-        ' Subtracting 0.01 keeps exact multiples on one page fewer. Only the first character is
+        ' Subtracting 0.01 keeps exact multiples on one page fewer. Only the integer part is
         ' kept, then 1 is added: 22 rows gives 0.99, so 1 page; 23 rows gives 1.035, so 2 pages.
         NroHoja = (DataGridView2.Rows.Count + Descuento) / 22 - 0.01
-        PagTotal = Microsoft.VisualBasic.Left(NroHoja, 1)
+        PagTotal = Int(CDbl(NroHoja))
         PagTotal = PagTotal + 1
         NroHoja = Fdatos(3)
         NroHoja = NroHoja.PadLeft(8, "0")
@@ -390,7 +390,9 @@ Partial Public Class BuscarVentas
         Dim doc As New Document(PageSize.A4, 72, 72, 72, 72)
         ' FileMode.Create overwrites a previous PDF with the same name. FileShare.None makes this
         ' throw if that file is open elsewhere.
-        ImpFactura.Pdfw = PdfWriter.GetInstance(doc, New FileStream(Carpeta, FileMode.Create, FileAccess.Write, FileShare.None))
+        Dim fs As New FileStream(Carpeta, FileMode.Create, FileAccess.Write, FileShare.None)
+        Try
+        ImpFactura.Pdfw = PdfWriter.GetInstance(doc, fs)
         doc.Open()
 
         ImpFactura.Cb = ImpFactura.Pdfw.DirectContent
@@ -557,6 +559,10 @@ Partial Public Class BuscarVentas
         Next
 
         doc.Close()
+        Catch
+            fs.Close()
+            Throw
+        End Try
         ImpFactura.Pdfw = Nothing
         doc = Nothing
         Process.Start(Carpeta)
