@@ -51,10 +51,12 @@ Partial Public Class BuscarVentas
             If FF(0) = "Resp Inscripto" Then
                 Top = Top + Espacio
                 e.Graphics.DrawString("A IVA RESPONSABLE INSCRIPTO", Font, Brushes.Black, 0, Top)
+                Font.Dispose()
                 Font = New Font("Terminal", 12, FontStyle.Regular)
                 formato.Alignment = StringAlignment.Center
                 Top = Top + Espacio + 5
                 e.Graphics.DrawString("FACTURA A", Font, Brushes.Black, 140, Top, formato)
+                Font.Dispose()
                 Font = New Font("Terminal", 9, FontStyle.Regular)
                 Top = Top + Espacio + 5
                 e.Graphics.DrawString("Original (Cod.001)", Font, Brushes.Black, 140, Top, formato)
@@ -63,10 +65,12 @@ Partial Public Class BuscarVentas
             ElseIf FF(0) = "Monotributista" Then
                 Top = Top + Espacio
                 e.Graphics.DrawString("A IVA MONOTRIBUTO", Font, Brushes.Black, 0, Top)
+                Font.Dispose()
                 Font = New Font("Terminal", 12, FontStyle.Regular)
                 formato.Alignment = StringAlignment.Center
                 Top = Top + Espacio + 5
                 e.Graphics.DrawString("FACTURA A", Font, Brushes.Black, 120, Top, formato)
+                Font.Dispose()
                 Font = New Font("Terminal", 9, FontStyle.Regular)
                 Top = Top + Espacio + 5
                 e.Graphics.DrawString("Original (Cod.001)", Font, Brushes.Black, 120, Top, formato)
@@ -75,10 +79,12 @@ Partial Public Class BuscarVentas
             Else
                 Top = Top + Espacio
                 e.Graphics.DrawString("A CONSUMIDOR FINAL", Font, Brushes.Black, 0, Top)
+                Font.Dispose()
                 Font = New Font("Terminal", 12, FontStyle.Regular)
                 formato.Alignment = StringAlignment.Center
                 Top = Top + Espacio + 5
                 e.Graphics.DrawString("FACTURA B", Font, Brushes.Black, 140, Top, formato)
+                Font.Dispose()
                 Font = New Font("Terminal", 9, FontStyle.Regular)
                 Top = Top + Espacio + 5
                 e.Graphics.DrawString("Original (Cod.006)", Font, Brushes.Black, 140, Top, formato)
@@ -118,6 +124,7 @@ Partial Public Class BuscarVentas
 
 
             Top = Top + Espacio
+            Font.Dispose()
             Font = New Font("Terminal", 9, FontStyle.Regular)
             ' Item and total rows use a 16-unit line gap, which is set back to 12 for the footer.
             Espacio = 16
@@ -222,6 +229,7 @@ Partial Public Class BuscarVentas
                 e.Graphics.DrawString(Cadena1, Font, Brushes.Black, 280, Top, formato)
 
 
+                Font.Dispose()
                 Font = New Font("Terminal", 11, FontStyle.Regular)
                 Top = Top + Espacio + Espacio
                 e.Graphics.DrawString("TOTAL", Font, Brushes.Black, 0, Top)
@@ -230,6 +238,7 @@ Partial Public Class BuscarVentas
             Else
 
 
+                Font.Dispose()
                 Font = New Font("Terminal", 11, FontStyle.Regular)
                 Top = Top + Espacio + Espacio
                 e.Graphics.DrawString("TOTAL", Font, Brushes.Black, 0, Top)
@@ -237,6 +246,7 @@ Partial Public Class BuscarVentas
                 e.Graphics.DrawString(TotFinal.Text, Font, Brushes.Black, 240, Top, formato)
 
 
+                Font.Dispose()
                 Font = New Font("Terminal", 7, FontStyle.Regular)
                 Top = Top + Espacio + Espacio
                 e.Graphics.DrawString("Régimen de Transparencia Fiscal al Consumidor (Ley 27.743)", Font, Brushes.Black, 0, Top)
@@ -338,7 +348,9 @@ Partial Public Class BuscarVentas
 
             ' The rendered QR is cloned after Text is set, so PictureBox1 keeps its own image of
             ' this invoice's URL.
+            Dim imagenAnterior As Image = PictureBox1.Image
             PictureBox1.Image = CType(QrCodeImgControl1, PictureBox).Image.Clone
+            If imagenAnterior IsNot Nothing Then imagenAnterior.Dispose()
 
             Top = Top + Espacio + Espacio
             ' At 120 units wide and x = 80, the QR is centred on x = 140, the same centre used for
@@ -350,6 +362,7 @@ Partial Public Class BuscarVentas
             ' Together with the next line, Top moves by 96 + 24 = 120, the QR image height, so the
             ' text starts just below the image.
             Top = Top + (Espacio * 8)
+            Font.Dispose()
             Font = New Font("Terminal", 9, FontStyle.Regular)
             Top = Top + Espacio + Espacio
             formato.Alignment = StringAlignment.Center
@@ -366,6 +379,8 @@ Partial Public Class BuscarVentas
             Top = Top + Espacio + Espacio
             ' A dot is drawn one gap below the thank-you line so the printed area extends past it.
             e.Graphics.DrawString(".", Font, Brushes.Black, 0, Top)
+            Font.Dispose()
+            formato.Dispose()
             e.HasMorePages = False
         Catch ex As Exception
             ' Any failure ends the page with whatever was already drawn and shows only the
