@@ -479,7 +479,7 @@ Partial Public Class BuscarVentas
                         DsV.Tables.Add("Tabla")
                         DataAdapV.Fill(DsV.Tables("Tabla"))
 
-                        If DsV.Tables("Tabla").Rows(0)("ControlaStock").ToString = "SI" Then
+                        If DsV.Tables("Tabla").Rows.Count > 0 AndAlso DsV.Tables("Tabla").Rows(0)("ControlaStock").ToString = "SI" Then
                             Dim CantS As Integer = Val(DsV.Tables("Tabla").Rows(0)("CantStock").ToString) + Val(Me.DataGridView2.Item(4, J).Value)
                             SQL = "UPDATE Productos SET "
                             SQL = SQL & "CantStock = '" & CantS & "' "
@@ -489,10 +489,10 @@ Partial Public Class BuscarVentas
                         'Ahora al de ventasEliminadas
                         SQL = "Insert into VentasEliminadas (IdVenta, Fecha, IdProducto, Descripcion, Cantidad, Precio, Descuento, Recargo, PrecioVta, TipoVenta, Usuario, Cliente, Eliminada, Usuario2) "
                         SQL += "values ('" & Me.DataGridView2.Item(0, J).Value & "','" & Me.DataGridView2.Item(1, J).Value & "','" &
-                           Me.DataGridView2.Item(2, J).Value & "','" & Me.DataGridView2.Item(3, J).Value & "','" & Me.DataGridView2.Item(4, J).Value &
+                           Me.DataGridView2.Item(2, J).Value & "','" & Convert.ToString(Me.DataGridView2.Item(3, J).Value).Replace("'", "''") & "','" & Me.DataGridView2.Item(4, J).Value &
                            "','" & Me.DataGridView2.Item(5, J).Value & "','" & Me.DataGridView2.Item(6, J).Value & "','" & Me.DataGridView2.Item(7, J).Value &
-                           "','" & Me.DataGridView2.Item(8, J).Value & "','" & Me.DataGridView2.Item(9, J).Value & "','" & Me.DataGridView2.Item(10, J).Value &
-                           "','" & Me.DataGridView2.Item(11, J).Value & "','" & Date.Now.Date & "','" & MDIParent1.Usuario.Text & "')"
+                           "','" & Me.DataGridView2.Item(8, J).Value & "','" & Me.DataGridView2.Item(9, J).Value & "','" & Convert.ToString(Me.DataGridView2.Item(10, J).Value).Replace("'", "''") &
+                           "','" & Convert.ToString(Me.DataGridView2.Item(11, J).Value).Replace("'", "''") & "','" & Date.Now.Date & "','" & MDIParent1.Usuario.Text.Replace("'", "''") & "')"
                         Conectarse()
                     Next
                 End If
