@@ -105,15 +105,15 @@ Partial Public Class BuscarVentas
             Me.authRequest = New FEAuthRequest() With
         {
         .Cuit = Cuit,
-        .Sign = Funcionesbd.l.Sign,
-        .Token = Funcionesbd.l.Token
+        .Sign = Funcionesbd.Sig,
+        .Token = Funcionesbd.Tok
         }
 
             Dim servicioFacturacion As New Service()
 
             servicioFacturacion.Url =
             "https://servicios1.afip.gov.ar/wsfev1/service.asmx?WSDL"
-            servicioFacturacion.ClientCertificates.Add(Funcionesbd.l.certificado)
+            If Funcionesbd.l IsNot Nothing Then servicioFacturacion.ClientCertificates.Add(Funcionesbd.l.certificado)
 
             '' Crear el mensaje de solcitud de autorización de comprobantes 
             Dim solicitud = New FECAERequest
@@ -353,7 +353,9 @@ Partial Public Class BuscarVentas
         ' FileMode.Create overwrites an earlier PDF with the same type, point of sale and number.
         Dim NombreCompleto As String = Application.StartupPath & "\Facturas\" & Nombre
         Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 72.0F, 72.0F, 72.0F, 72.0F)
-        ImpFactura.Pdfw = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(NombreCompleto, FileMode.Create, FileAccess.Write, FileShare.None))
+        Dim fs As New FileStream(NombreCompleto, FileMode.Create, FileAccess.Write, FileShare.None)
+        Try
+        ImpFactura.Pdfw = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
         doc.Open()
         ImpFactura.Cb = ImpFactura.Pdfw.DirectContent
         For k As Integer = 1 To hojas
@@ -506,6 +508,9 @@ Partial Public Class BuscarVentas
         doc.Close()
         ImpFactura.Pdfw = Nothing
         doc = Nothing
+        Finally
+            fs.Dispose()
+        End Try
         ' This opens the finished file with the program registered for PDF.
         Process.Start(NombreCompleto)
 
