@@ -41,18 +41,20 @@ Partial Public Class BuscarVentas
             '''DE FACTURA (022)
             Dim codigotipocomprobante As Integer
             Dim tipodocumentomonotributo As Integer
-            ' FF(0) decides the letter and the codes. A "Monotributista" customer also gets
-            ' FACTURA A and the same codes, but later branches test only "Resp Inscripto", so its
-            ' amounts print with VAT included.
+            ' FF(0) decides the letter and the codes. A "Monotributista" customer gets FACTURA B,
+            ' the type FactAfip2 authorizes for anyone but "Resp Inscripto", so its amounts print
+            ' with VAT included.
             If FF(0) = "Resp Inscripto" Then
                 Altura = Altura + AltoLinea
                 e.Graphics.DrawString("A IVA RESPONSABLE INSCRIPTO", Fuente, Brushes.Black, 0, Altura)
 
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 12, FontStyle.Regular)
                 Formato.Alignment = StringAlignment.Center
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("FACTURA A", Fuente, Brushes.Black, 140, Altura, Formato)
 
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("Original (Cod.001)", Fuente, Brushes.Black, 140, Altura, Formato)
@@ -66,25 +68,29 @@ Partial Public Class BuscarVentas
                 Altura = Altura + AltoLinea
                 e.Graphics.DrawString("A IVA MONOTRIBUTO", Fuente, Brushes.Black, 0, Altura)
 
-                Fuente = New System.Drawing.Font("Terminal", 12, FontStyle.Regular)
-                Formato.Alignment = StringAlignment.Center
-                Altura = Altura + AltoLinea + 5
-                e.Graphics.DrawString("FACTURA A", Fuente, Brushes.Black, 120, Altura, Formato)
-
-                Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
-                Altura = Altura + AltoLinea + 5
-                e.Graphics.DrawString("Original (Cod.001)", Fuente, Brushes.Black, 120, Altura, Formato)
-                tipodocumentomonotributo = 80
-                codigotipocomprobante = 1
-            Else
-                Altura = Altura + AltoLinea
-                e.Graphics.DrawString("A CONSUMIDOR FINAL", Fuente, Brushes.Black, 0, Altura)
-
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 12, FontStyle.Regular)
                 Formato.Alignment = StringAlignment.Center
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("FACTURA B", Fuente, Brushes.Black, 140, Altura, Formato)
 
+                Fuente.Dispose()
+                Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
+                Altura = Altura + AltoLinea + 5
+                e.Graphics.DrawString("Original (Cod.006)", Fuente, Brushes.Black, 140, Altura, Formato)
+                tipodocumentomonotributo = 96
+                codigotipocomprobante = 6
+            Else
+                Altura = Altura + AltoLinea
+                e.Graphics.DrawString("A CONSUMIDOR FINAL", Fuente, Brushes.Black, 0, Altura)
+
+                Fuente.Dispose()
+                Fuente = New System.Drawing.Font("Terminal", 12, FontStyle.Regular)
+                Formato.Alignment = StringAlignment.Center
+                Altura = Altura + AltoLinea + 5
+                e.Graphics.DrawString("FACTURA B", Fuente, Brushes.Black, 140, Altura, Formato)
+
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("Original (Cod.006)", Fuente, Brushes.Black, 140, Altura, Formato)
@@ -124,6 +130,7 @@ Partial Public Class BuscarVentas
             End If
 
             Altura = Altura + AltoLinea
+            Fuente.Dispose()
             Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
             ' Item lines use a 16-pixel step. It goes back to 12 after the QR.
             AltoLinea = 16
@@ -247,17 +254,20 @@ Partial Public Class BuscarVentas
                 precio = FormatNumber(CDbl(TotFinal.Text) - CDbl(precio), 2)
                 e.Graphics.DrawString(precio, Fuente, Brushes.Black, 280, Altura, Formato)
 
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 11, FontStyle.Regular)
                 Altura = Altura + AltoLinea + AltoLinea
                 e.Graphics.DrawString("TOTAL", Fuente, Brushes.Black, 0, Altura)
                 Formato.Alignment = StringAlignment.Far
                 e.Graphics.DrawString(TotFinal.Text, Fuente, Brushes.Black, 280, Altura, Formato)
             Else
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 11, FontStyle.Regular)
                 Altura = Altura + AltoLinea + AltoLinea
                 e.Graphics.DrawString("TOTAL", Fuente, Brushes.Black, 0, Altura)
                 Formato.Alignment = StringAlignment.Far
                 e.Graphics.DrawString(TotFinal.Text, Fuente, Brushes.Black, 240, Altura, Formato)
+                Fuente.Dispose()
                 Fuente = New System.Drawing.Font("Terminal", 7, FontStyle.Regular)
                 Altura = Altura + AltoLinea + AltoLinea
                 e.Graphics.DrawString("Régimen de Transparencia Fiscal al Consumidor (Ley 27.743)", Fuente, Brushes.Black, 0, Altura)
@@ -320,7 +330,7 @@ Partial Public Class BuscarVentas
 
 
             request.Add("ver", 1)
-            request.Add("fecha", Date.Now.ToString("yyyy/MM/dd"))
+            request.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
             request.Add("cuit", ncuit)
             ' ncuit is reused for ptoVta and nroCmp, so DatosFiscales(8) and Fdatos(3) must be
             ' plain integers.
@@ -356,7 +366,9 @@ Partial Public Class BuscarVentas
             QrCodeImgControl1.Text = data
             ' The control renders the QR from its Text. The image is cloned into PictureBox1
             ' before drawing.
+            Dim imagenAnterior As System.Drawing.Image = PictureBox1.Image
             PictureBox1.Image = QrCodeImgControl1.Image.Clone
+            If imagenAnterior IsNot Nothing Then imagenAnterior.Dispose()
             Altura = Altura + AltoLinea + AltoLinea
             e.Graphics.DrawImage(PictureBox1.Image, 80, Altura, 120, 120)
 
@@ -365,6 +377,7 @@ Partial Public Class BuscarVentas
             ' the QR height, and the next text lands under the image.
             Altura = Altura + (AltoLinea * 8)
 
+            Fuente.Dispose()
             Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
             Altura = Altura + AltoLinea + AltoLinea
             Formato.Alignment = StringAlignment.Center
@@ -384,6 +397,8 @@ Partial Public Class BuscarVentas
             Altura = Altura + AltoLinea + AltoLinea
             e.Graphics.DrawString(".", Fuente, Brushes.Black, 0, Altura)
 
+            Fuente.Dispose()
+            Formato.Dispose()
             ' Only one page is printed, so the whole item list must fit on it.
             e.HasMorePages = False
         Catch ex As Exception
