@@ -68,6 +68,7 @@ Public Class CITIVentas
                 objWriter = New StreamWriter(sRuta & sArchivo)
                 Dim objWriter2 As StreamWriter
                 objWriter2 = New StreamWriter(sRuta & sArchivo2)
+                Try
                 Dim Fecha As Date
                 Dim TextoAEscribir As String
                 Dim singuino As String
@@ -221,6 +222,10 @@ Public Class CITIVentas
 
                 Next
                 objWriter2.Close()
+                Finally
+                    objWriter.Close()
+                    objWriter2.Close()
+                End Try
             End If
 
             MsgBox("Registros guardados correctamente", vbInformation, "Citi Ventas")
@@ -237,9 +242,9 @@ Public Class CITIVentas
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim totneto, totiva, tottot As Double
-        ' Any error skips only the failing statement, so the export carries on and the success
-        ' message appears regardless.
-        On Error Resume Next
+        ' Any error jumps to the handler at the end, which reports it instead of the success
+        ' message.
+        On Error GoTo ErrorHandler
         Dim j As Integer = 1
         Dim sfd As New SaveFileDialog() With {
             .Filter = "Excel (*.xlsx)|*.xlsx"
@@ -339,6 +344,9 @@ Public Class CITIVentas
             wb.SaveAs(sfd.FileName)
             MsgBox("Se exportó correctamente")
         End If
+        Exit Sub
+ErrorHandler:
+        MsgBox("Se presento un problema al exportar: " & Err.Description, vbCritical, "Error")
     End Sub
 
     Private Sub CITIVentas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -354,7 +362,7 @@ Public Class CITIVentas
     ''' total.
     ''' </summary>
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        On Error Resume Next
+        On Error GoTo ErrorHandler
         Dim j As Integer = 1
         Dim sfd As New SaveFileDialog() With {
             .Filter = "Excel (*.xlsx)|*.xlsx"
@@ -468,5 +476,8 @@ Public Class CITIVentas
             wb.SaveAs(sfd.FileName)
             MsgBox("Se exportó correctamente")
         End If
+        Exit Sub
+ErrorHandler:
+        MsgBox("Se presento un problema al exportar: " & Err.Description, vbCritical, "Error")
     End Sub
 End Class
