@@ -210,6 +210,7 @@ Public Class CajaGral
 
     End Sub
     Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         GroupBox4.Location = New System.Drawing.Point(10, 12)
         GroupBox4.Visible = True
         Llenar2("Select * from ventas where IdVenta like '" & DataGridView1.Item(1, e.RowIndex).Value.ToString & "'")
@@ -219,6 +220,7 @@ Public Class CajaGral
         Dim da As New OleDbDataAdapter("Select * from PagoVentas where IdVenta like '" & DataGridView1.Item(1, e.RowIndex).Value.ToString & "'", Funcionesbd.Conn)
         ds.Tables.Add("Tabla")
         da.Fill(ds.Tables("Tabla"))
+        If ds.Tables("Tabla").Rows.Count = 0 Then Exit Sub
         Fecha.Text = Format(ds.Tables("Tabla").Rows(0).Item("Fecha").ToString, "Short Date").ToString
         Hora.Text = ds.Tables("Tabla").Rows(0).Item("Hora").ToString
         TotVta.Text = FormatNumber(ds.Tables("Tabla").Rows(0).Item("TotalVta").ToString, 2)
@@ -248,6 +250,7 @@ Public Class CajaGral
     End Sub
     Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
         GroupBox4.Visible = False
+        Calcular()
     End Sub
     Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
         IdVenta.Text = IdVenta.Text + 1
@@ -367,7 +370,7 @@ Public Class CajaGral
         TxtImporte.Text = ""
     End Sub
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
-        If TxtDescrip.Text <> "" And TxtImporte.Text > 0 Then
+        If TxtDescrip.Text <> "" AndAlso IsNumeric(TxtImporte.Text) AndAlso TxtImporte.Text > 0 Then
             If LblTipo.Text = "INGRESO" Then
                 Funcionesbd.SQL = "Insert into Caja (IdVenta, Fecha, Hora, Descripcion, TipoCaja, Ingreso, Egreso, Cierre, Usuario) "
                 Funcionesbd.SQL = Funcionesbd.SQL + "values ('0','" & Date.Now.Date & "','" & TimeString & "','" & TxtDescrip.Text.Replace("'", "''") & "','" & TipoCaja.Text & "','" & TxtImporte.Text & "','0','SI','" & MDIParent1.Usuario.Text & "')"
