@@ -374,26 +374,47 @@ Public Class CajaGral
         Dim da As OleDbDataAdapter = AdaptadorVenta("Select * from PagoVentas where IdVenta like ?", DataGridView1.Item(1, e.RowIndex).Value.ToString)
         ds.Tables.Add("Tabla")
         da.Fill(ds.Tables("Tabla"))
-        ' Rows(0) is read without a count check, so a sale with no PagoVentas row raises an error.
+        ' A sale with no PagoVentas row blanks the fields, as the previous and next buttons do.
         ' Only the first payment row is shown.
-        Fecha.Text = Format(ds.Tables("Tabla").Rows(0)("Fecha").ToString, "Short Date").ToString
-        Hora.Text = ds.Tables("Tabla").Rows(0)("Hora").ToString
-        TotVta.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("TotalVta").ToString, 2)
-        Desc.Text = ds.Tables("Tabla").Rows(0)("TotalDescuento").ToString
-        Recarg.Text = ds.Tables("Tabla").Rows(0)("TotalRecargo").ToString
-        ImpDesc.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("ImporteDescuento").ToString, 2)
-        ImpRec.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("ImporteRecargo").ToString, 2)
-        TotFinal.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("TotalFinal").ToString, 2)
-        Efect.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("PagoEfectivo").ToString, 2)
-        Tarjeta.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("PagoTarjeta").ToString, 2)
-        MP.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("PagoMercadoPago").ToString, 2)
-        TipoTarj.Text = ds.Tables("Tabla").Rows(0)("TipoTarjeta").ToString
-        TipoFact.Text = ds.Tables("Tabla").Rows(0)("TipoFact").ToString
-        NroFact.Text = ds.Tables("Tabla").Rows(0)("NumeroFact").ToString
-        EntidadTarj.Text = ds.Tables("Tabla").Rows(0)("EntidadTarjeta").ToString
-        CuponTarj.Text = ds.Tables("Tabla").Rows(0)("CuponTarjeta").ToString
-        CuotasTarj.Text = ds.Tables("Tabla").Rows(0)("CuotasTarjeta").ToString
-        ComentarioMP.Text = ds.Tables("Tabla").Rows(0)("ComentariosMP").ToString
+        If ds.Tables("Tabla").Rows.Count > 0 Then
+            Fecha.Text = Format(ds.Tables("Tabla").Rows(0)("Fecha").ToString, "Short Date").ToString
+            Hora.Text = ds.Tables("Tabla").Rows(0)("Hora").ToString
+            TotVta.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("TotalVta").ToString, 2)
+            Desc.Text = ds.Tables("Tabla").Rows(0)("TotalDescuento").ToString
+            Recarg.Text = ds.Tables("Tabla").Rows(0)("TotalRecargo").ToString
+            ImpDesc.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("ImporteDescuento").ToString, 2)
+            ImpRec.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("ImporteRecargo").ToString, 2)
+            TotFinal.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("TotalFinal").ToString, 2)
+            Efect.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("PagoEfectivo").ToString, 2)
+            Tarjeta.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("PagoTarjeta").ToString, 2)
+            MP.Text = FormatNumber(ds.Tables("Tabla").Rows(0)("PagoMercadoPago").ToString, 2)
+            TipoTarj.Text = ds.Tables("Tabla").Rows(0)("TipoTarjeta").ToString
+            TipoFact.Text = ds.Tables("Tabla").Rows(0)("TipoFact").ToString
+            NroFact.Text = ds.Tables("Tabla").Rows(0)("NumeroFact").ToString
+            EntidadTarj.Text = ds.Tables("Tabla").Rows(0)("EntidadTarjeta").ToString
+            CuponTarj.Text = ds.Tables("Tabla").Rows(0)("CuponTarjeta").ToString
+            CuotasTarj.Text = ds.Tables("Tabla").Rows(0)("CuotasTarjeta").ToString
+            ComentarioMP.Text = ds.Tables("Tabla").Rows(0)("ComentariosMP").ToString
+        Else
+            Fecha.Text = ""
+            Hora.Text = ""
+            TotVta.Text = ""
+            Desc.Text = ""
+            Recarg.Text = ""
+            ImpDesc.Text = ""
+            ImpRec.Text = ""
+            TotFinal.Text = ""
+            Efect.Text = ""
+            Tarjeta.Text = ""
+            MP.Text = ""
+            TipoTarj.Text = ""
+            TipoFact.Text = ""
+            NroFact.Text = ""
+            EntidadTarj.Text = ""
+            CuponTarj.Text = ""
+            CuotasTarj.Text = ""
+            ComentarioMP.Text = ""
+        End If
     End Sub
 
     ''' <summary>
