@@ -285,6 +285,15 @@ Public Class CierreZ
                 End If
                 If Button1.Text = "Z" Then
                     g_objIFiscal.CIERREZ()
+                    ' Printer failure, or a command rejected as unknown, with invalid data or in an
+                    ' invalid state, stops here before any export.
+                    If g_objIFiscal.IF_ERROR1(3) <> 0 Or g_objIFiscal.IF_ERROR2(4) <> 0 Or _
+                       g_objIFiscal.IF_ERROR2(5) <> 0 Or g_objIFiscal.IF_ERROR2(6) <> 0 Then
+                        ReportarError()
+                        lngErr = g_objIFiscal.IF_CLOSE()
+                        Me.Close()
+                        Exit Sub
+                    End If
                 Else
                     g_objIFiscal.CIERREX()
                 End If
@@ -390,8 +399,14 @@ Public Class CierreZ
                 Else
                     retorno = ImprimirCierreX()
                 End If
+                If retorno <> 0 Then
+                    Desconectar()
+                    MsgBox(retorno)
+                    Me.Close()
+                    Return
+                End If
 
-                ' Disconnects whatever the report call returned. Only the disconnect result is
+                ' Reached only when the report succeeded. Only the disconnect result is
                 ' kept in retorno.
                 retorno = Desconectar()
 
@@ -424,6 +439,7 @@ Public Class CierreZ
                 Dim exLibro As Excel.Workbook
                 Dim exHoja As Excel.Worksheet
                 Dim Columnas As Integer = DataGridView1.Columns.Count
+                Try
                 exLibro = exApp.Workbooks.Add
                 exHoja = exLibro.Worksheets(1)
                 'cabeceras
@@ -440,9 +456,11 @@ Public Class CierreZ
                     Next
                     f = f + 1
                 Next
-                exLibro.SaveAs("c:\descargas\ventas.xlsx", Excel.XlFileFormat.xlWorkbookNormal)
+                exLibro.SaveAs("c:\descargas\ventas.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
                 exLibro.Close(True)
-                exApp.Quit()
+                Finally
+                    LiberarExcel(exApp, exLibro, exHoja)
+                End Try
                 Call EnviarCorreo2(Ds.Tables("Tabla").Rows(0)("mailn").ToString, _
                                    Ds.Tables("Tabla").Rows(0)("mailc").ToString, _
                                    "Envio Automatico DrateZo", _
@@ -462,6 +480,7 @@ Public Class CierreZ
                 f = 1
                 ' Each spreadsheet gets its own Excel instance, which is quit after saving.
                 exApp = New Excel.Application
+                Try
                 exLibro = exApp.Workbooks.Add
                 exHoja = exLibro.Worksheets(1)
                 Columnas = DataGridView1.Columns.Count
@@ -479,9 +498,11 @@ Public Class CierreZ
                 Next
 
 
-                exLibro.SaveAs("c:\descargas\Caja.xlsx", Excel.XlFileFormat.xlWorkbookNormal)
+                exLibro.SaveAs("c:\descargas\Caja.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
                 exLibro.Close(True)
-                exApp.Quit()
+                Finally
+                    LiberarExcel(exApp, exLibro, exHoja)
+                End Try
                 ' Only this second mail carries the Z number in its subject.
                 Call EnviarCorreo2(Ds.Tables("Tabla").Rows(0)("mailn").ToString, _
                                    Ds.Tables("Tabla").Rows(0)("mailc").ToString, _
@@ -510,6 +531,16 @@ Public Class CierreZ
 
 
         ret = g_objIFiscal.IF_CLOSE()
+    End Sub
+    Private Sub LiberarExcel(ByRef exApp As Excel.Application, ByRef exLibro As Excel.Workbook, ByRef exHoja As Excel.Worksheet)
+        exApp.DisplayAlerts = False
+        exApp.Quit()
+        If exHoja IsNot Nothing Then Marshal.ReleaseComObject(exHoja)
+        If exLibro IsNot Nothing Then Marshal.ReleaseComObject(exLibro)
+        Marshal.ReleaseComObject(exApp)
+        exHoja = Nothing
+        exLibro = Nothing
+        exApp = Nothing
     End Sub
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         If Impresora = "HASAR 1GEN" Then
