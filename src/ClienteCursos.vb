@@ -82,11 +82,11 @@ Public Class ClienteCursos
             Nro += 1
             Mes = FechaVenc.Month
             Año = FechaVenc.Year
-            sVenc = DiaVenc & "/" & Mes & "/" & Año
+            sVenc = Math.Min(CInt(DiaVenc), Date.DaysInMonth(FechaVenc.Year, FechaVenc.Month)) & "/" & Mes & "/" & Año
             sDesc = txtCurso.Text & " Cuota " & Nro & " Mes " & Mes & "/" & Año
             SQL = "Insert into ClientesCursos (CodCliente, Descripcion, FechaVenc, Importe, Bonificacion, Total, Pago) "
             ' New rows start with no discount and Pago 'NO', so Total equals Importe.
-            SQL &= "values ('" & Replace(CodCliente.Text, "'", "''") & "','" & Replace(sDesc, "'", "''") & "','" & sVenc & "'," & txtImporteCurso.Text & ",0,'" & txtImporteCurso.Text & "','NO')"
+            SQL &= "values ('" & Replace(CodCliente.Text, "'", "''") & "','" & Replace(sDesc, "'", "''") & "','" & sVenc & "','" & Replace(txtImporteCurso.Text, "'", "''") & "',0,'" & Replace(txtImporteCurso.Text, "'", "''") & "','NO')"
             ' SQL is rebuilt on every pass before Conectarse is called.
             Conectarse()
 
@@ -118,7 +118,7 @@ Public Class ClienteCursos
             Exit Sub
         End If
         SQL = "Insert into ClientesCursos (CodCliente, Descripcion, FechaVenc, Importe, Bonificacion, Total, Pago) "
-        SQL &= "values ('" & Replace(CodCliente.Text, "'", "''") & "','" & Replace(cbItem.Text, "'", "''") & "','" & FecVencimiento.Value.ToString("dd/MM/yyyy") & "'," & txtImporteItem.Text & ",0,'" & txtImporteItem.Text & "','NO')"
+        SQL &= "values ('" & Replace(CodCliente.Text, "'", "''") & "','" & Replace(cbItem.Text, "'", "''") & "','" & FecVencimiento.Value.ToString("dd/MM/yyyy") & "','" & Replace(txtImporteItem.Text, "'", "''") & "',0,'" & Replace(txtImporteItem.Text, "'", "''") & "','NO')"
         Conectarse()
         cbItem.Text = ""
         txtImporteItem.Text = ""
