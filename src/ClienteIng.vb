@@ -14,9 +14,9 @@ Public Class ClienteIng
         Dim oAdapter As OleDbDataAdapter
         Dim ExisteCliente As Boolean = False
 
-        ' Without wildcards LIKE acts as an equality test, but a code containing wildcard
-        ' characters can match other codes and be reported as existing.
-        oAdapter = New OleDbDataAdapter("Select * from clientes where codcliente like ?", Conn)
+        ' The code is compared for equality, so only an identical code is reported as
+        ' existing.
+        oAdapter = New OleDbDataAdapter("Select * from clientes where codcliente = ?", Conn)
         oAdapter.SelectCommand.Parameters.AddWithValue("?", Me.CodCliente.Text)
         DataSet.Tables.Add("Tabla")
         oAdapter.Fill(DataSet.Tables("Tabla"))
