@@ -35,12 +35,12 @@ Public Class ClienteVer
                 ' Column 6 is ControlaStock and column 3 is Cantidad, by their place in the SELECT
                 ' list in the Llenar call, so reordering that list breaks these indexes. Rows
                 ' marked "SI" count as products and every other value counts as a service.
-                If DataGridView2.Item(6, i).Value = "SI" Then
+                If Convert.ToString(DataGridView2.Item(6, i).Value) = "SI" Then
                     ' Val turns a blank or non-numeric quantity into 0. For example, SI rows with
                     ' 2 and 3 give 5 products.
-                    pro = pro + Val(DataGridView2.Item(3, i).Value)
+                    pro = pro + Val(Convert.ToString(DataGridView2.Item(3, i).Value))
                 Else
-                    us = us + Val(DataGridView2.Item(3, i).Value)
+                    us = us + Val(Convert.ToString(DataGridView2.Item(3, i).Value))
                 End If
             Next
         End If
