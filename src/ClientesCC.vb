@@ -32,6 +32,7 @@ Public Class ClientesCC
     ''' payment uses.
     ''' </summary>
     Private Sub DataGridView2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         On Error Resume Next
         GroupBox1.Visible = True
         GroupBox1.Location = New Point(3, 2)
