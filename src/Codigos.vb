@@ -19,7 +19,9 @@ Public Class Codigos
                 Dim img As Image = New Bitmap(bm.Width, bm.Height + 14)
                 Dim Xlocacion As Single
                 Dim gfx As Graphics = Graphics.FromImage(img)
-                gfx.FillRectangle(New SolidBrush(Color.White), 0, 0, bm.Width, bm.Height + 14)
+                Using fondo As SolidBrush = New SolidBrush(Color.White)
+                    gfx.FillRectangle(fondo, 0, 0, bm.Width, bm.Height + 14)
+                End Using
                 Dim font As Font = New Font("Arial", 8)
                 Dim brush As SolidBrush = New SolidBrush(Color.Black)
                 Dim StringSize As SizeF = New SizeF()
@@ -35,6 +37,11 @@ Public Class Codigos
                 ' shorter than 2 characters throw here.
                 Dim strchars As String = _code.Substring(1, _code.Length - 2)
                 gfx.DrawString(strchars, font, brush, centrox, centroy, format1)
+                format1.Dispose()
+                brush.Dispose()
+                font.Dispose()
+                gfx.Dispose()
+                bm.Dispose()
                 Return img
             End If
         Catch ex As Exception
