@@ -10,15 +10,11 @@ Module Conexion
     Public ds As DataSet
     ''' <summary>
     ''' Each call builds a new connection and replaces ConexionMySQL. An exception from Open is
-    ''' caught here and does not reach the caller.
+    ''' passed on to the caller.
     ''' </summary>
     Public Sub AbrirConexion()
-        Try
-            ConexionMySQL = New MySqlConnection(ConexionCadena)
-            ConexionMySQL.Open()
-        Catch ex As Exception
-            Err.ToString()
-        End Try
+        ConexionMySQL = New MySqlConnection(ConexionCadena)
+        ConexionMySQL.Open()
 
     End Sub
 
