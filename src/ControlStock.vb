@@ -145,11 +145,19 @@ Public Class ControlStock
                 ' this row and makes them -5 and 5.
                 DataGridView1(4, DataGridView1.Rows.Count - 1).Value = -Cont
 
-                DataGridView2.Rows.Add()
-                DataGridView2(0, DataGridView2.Rows.Count - 1).Value = DataGridView1(0, DataGridView1.Rows.Count - 1).Value.ToString
-                DataGridView2(1, DataGridView2.Rows.Count - 1).Value = DataGridView1(1, DataGridView1.Rows.Count - 1).Value.ToString
-                DataGridView2(2, DataGridView2.Rows.Count - 1).Value = DataGridView1(2, DataGridView1.Rows.Count - 1).Value.ToString
-                DataGridView2(3, DataGridView2.Rows.Count - 1).Value = Cont
+                For a As Integer = 0 To DataGridView2.Rows.Count - 1
+                    If DataGridView2(1, a).Value.ToString = DataGridView1(1, DataGridView1.Rows.Count - 1).Value.ToString Then
+                        EncSinCod = True
+                        DataGridView2(3, a).Value = Val(DataGridView2(3, a).Value) + Cont
+                    End If
+                Next
+                If EncSinCod = False Then
+                    DataGridView2.Rows.Add()
+                    DataGridView2(0, DataGridView2.Rows.Count - 1).Value = DataGridView1(0, DataGridView1.Rows.Count - 1).Value.ToString
+                    DataGridView2(1, DataGridView2.Rows.Count - 1).Value = DataGridView1(1, DataGridView1.Rows.Count - 1).Value.ToString
+                    DataGridView2(2, DataGridView2.Rows.Count - 1).Value = DataGridView1(2, DataGridView1.Rows.Count - 1).Value.ToString
+                    DataGridView2(3, DataGridView2.Rows.Count - 1).Value = Cont
+                End If
             End If
         End If
         TextBox1.Select()
@@ -188,11 +196,17 @@ Public Class ControlStock
                 fila += 1
             Next
             ' xlWorkbookNormal matches the .xls filter of the dialog.
+            Err.Clear()
             myExcelWorkbook.SaveAs(f.FileName, Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal)
+            Dim guardado As Boolean = (Err.Number = 0)
             myExcelWorkbook.Close(True)
             myExcelApp.Quit()
 
-            MsgBox("Se exportó correctamente")
+            If guardado Then
+                MsgBox("Se exportó correctamente")
+            Else
+                MsgBox("No se pudo exportar el archivo")
+            End If
             TextBox1.Select()
 
         End If
@@ -255,11 +269,17 @@ Public Class ControlStock
                 Next
                 fila += 1
             Next
+            Err.Clear()
             myExcelWorkbook.SaveAs(f.FileName, Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal)
+            Dim guardado As Boolean = (Err.Number = 0)
             myExcelWorkbook.Close(True)
             myExcelApp.Quit()
 
-            MsgBox("Se exportó correctamente")
+            If guardado Then
+                MsgBox("Se exportó correctamente")
+            Else
+                MsgBox("No se pudo exportar el archivo")
+            End If
             TextBox1.Select()
 
         End If
