@@ -14,8 +14,10 @@ Module Correo
     ''' points to. Any failure is shown in a message box and never rethrown.
     ''' </summary>
     Public Sub EnviarCorreo(emisor As String, password As String, mensaje As String, asunto As String, destinatario As String, File As String, Arch As Boolean, Mostrar As String)
+        Dim resource As LinkedResource = Nothing
         Try
             correos.To.Clear()
+            correos.Attachments.Clear()
             correos.Body = ""
             correos.Subject = ""
             correos.Body = mensaje
@@ -34,7 +36,7 @@ Module Correo
             correos.AlternateViews.Clear()
 
             If Arch Then
-                Dim resource As New LinkedResource(File)
+                resource = New LinkedResource(File)
                 resource.ContentId = "logo"
                 vista.LinkedResources.Add(resource)
                 ' The view is added only when Arch is True; otherwise recipients get just the raw
@@ -53,6 +55,8 @@ Module Correo
             MsgBox("El mensaje fue enviado correctamente. ", vbInformation, "Mensaje")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Mensajeria 1.0 vb.net ®", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If resource IsNot Nothing Then resource.Dispose()
         End Try
 
     End Sub
@@ -61,6 +65,7 @@ Module Correo
     ''' Attaches a sales or cash spreadsheet and shows no confirmation on success.
     ''' </summary>
     Public Sub EnviarCorreo2(emisor As String, password As String, mensaje As String, asunto As String, destinatario As String, File As String, Arch As Boolean, Mostrar As String)
+        Dim attachment As System.Net.Mail.Attachment = Nothing
         Try
             correos.To.Clear()
             correos.Body = ""
@@ -77,7 +82,6 @@ Module Correo
             correos.AlternateViews.Clear()
             correos.Attachments.Clear()
 
-            Dim attachment As System.Net.Mail.Attachment = Nothing
             If File <> "" Then
                 attachment = New System.Net.Mail.Attachment(File)
                 ' This is an exact, case-sensitive path match. Any other file is named Caja.xls.
@@ -96,16 +100,17 @@ Module Correo
             envios.Port = 587
             envios.EnableSsl = True
             envios.Send(correos)
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Mensajeria 1.0 vb.net ®", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
             correos.Attachments.Clear()
             ' Disposing releases the file that the Attachment constructor opened.
             If attachment IsNot Nothing Then attachment.Dispose()
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Mensajeria 1.0 vb.net ®", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
     Public Sub EnviarCorreoFact(emisor As String, password As String, mensaje As String, asunto As String, destinatario As String, File As String, Arch As Boolean, Mostrar As String)
+        Dim attachment As System.Net.Mail.Attachment = Nothing
         Try
             correos.To.Clear()
             correos.Body = ""
@@ -122,7 +127,6 @@ Module Correo
             correos.AlternateViews.Clear()
             correos.Attachments.Clear()
 
-            Dim attachment As System.Net.Mail.Attachment = Nothing
             If File <> "" Then
                 attachment = New System.Net.Mail.Attachment(File)
             End If
@@ -144,11 +148,12 @@ Module Correo
             envios.EnableSsl = True
             envios.Send(correos)
 
-            correos.Attachments.Clear()
-            If attachment IsNot Nothing Then attachment.Dispose()
             MsgBox("El mensaje fue enviado correctamente. ", vbInformation, "Mensaje")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Mensajeria 1.0 vb.net ®", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            correos.Attachments.Clear()
+            If attachment IsNot Nothing Then attachment.Dispose()
         End Try
 
     End Sub
