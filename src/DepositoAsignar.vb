@@ -47,7 +47,7 @@ Public Class DepositoAsignar
                         ' The check uses the quantity already in the grid plus the new amount.
                         ' With stock 5, 3 already listed and 3 entered, 6 exceeds 5, so the row is
                         ' left unchanged.
-                        If Tabla.Tables("Tabla").Rows(0).Item("CantStock").ToString < Val(DataGridView1.Item(2, J).Value) + Int(CantidadIngresada) Then
+                        If Tabla.Tables("Tabla").Rows(0).Item("CantStock").ToString < Val(DataGridView1.Item(2, J).Value) + CDbl(CantidadIngresada) Then
                             MsgBox("El producto seleccionado no tiene stock suficiento para dar salida")
                             Calcular()
                             TextBox1.Select()
@@ -60,7 +60,7 @@ Public Class DepositoAsignar
                 Next
             End If
             If ExisteItem = False Then
-                If Tabla.Tables("Tabla").Rows(0).Item("CantStock").ToString < Int(CantidadIngresada) Then
+                If Tabla.Tables("Tabla").Rows(0).Item("CantStock").ToString < CDbl(CantidadIngresada) Then
                     MsgBox("El producto seleccionado no tiene stock para dar salida")
                     Calcular()
                     TextBox1.Select()
@@ -182,6 +182,7 @@ Public Class DepositoAsignar
     End Sub
 
     Private Sub DataGridView2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         ' Column 0 is IdProducto because of the column order in the search query.
         Ingresar(DataGridView2.Item(0, e.RowIndex).Value.ToString, False)
         GroupBox1.Visible = False
