@@ -227,7 +227,7 @@ Public Class DepositoIngreso
                         Conectarse()
                     Else
                         SQL = "Insert into ProductosDeposito (IdProducto, CodigoBarras, Descripcion, CantStock, Factura) "
-                        SQL = SQL & "values ('" & Replace(ds.Tables("Tabla").Rows(0).Item("IdProducto").ToString, "'", "''") & "','" & Replace(ds.Tables("Tabla").Rows(0).Item("CodigoBarras").ToString, "'", "''") & "','" & Replace(ds.Tables("Tabla").Rows(0).Item("Descripcion").ToString, "'", "''") & "'," & DataGridView1.Item(2, y).Value.ToString & ",'" & Replace(TxtFact.Text, "'", "''") & "')"
+                        SQL = SQL & "values ('" & Replace(ds.Tables("Tabla").Rows(0).Item("IdProducto").ToString, "'", "''") & "','" & Replace(ds.Tables("Tabla").Rows(0).Item("CodigoBarras").ToString, "'", "''") & "','" & Replace(ds.Tables("Tabla").Rows(0).Item("Descripcion").ToString, "'", "''") & "'," & CInt(DataGridView1.Item(2, y).Value.ToString) & ",'" & Replace(TxtFact.Text, "'", "''") & "')"
                         Conectarse()
                     End If
                     ' Counts units, not rows. Rows of 3 and 2 report 5.
