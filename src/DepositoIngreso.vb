@@ -243,7 +243,7 @@ Public Class DepositoIngreso
 
                     Else
                         SQL = "Insert into ProductosDeposito (IdProducto, CodigoBarras, Descripcion, CantStock, Factura) "
-                        SQL = SQL & "values ('" & Replace(DS.Tables("Tabla").Rows(0).Item("IdProducto").ToString(), "'", "''") & "'," & "'" & Replace(DS.Tables("Tabla").Rows(0).Item("CodigoBarras").ToString(), "'", "''") & "'," & "'" & Replace(DS.Tables("Tabla").Rows(0).Item("Descripcion").ToString(), "'", "''") & "'," & "" & DataGridView1.Item(2, i).Value.ToString() & ",'" & Replace(TxtFact.Text, "'", "''") & "')"
+                        SQL = SQL & "values ('" & Replace(DS.Tables("Tabla").Rows(0).Item("IdProducto").ToString(), "'", "''") & "'," & "'" & Replace(DS.Tables("Tabla").Rows(0).Item("CodigoBarras").ToString(), "'", "''") & "'," & "'" & Replace(DS.Tables("Tabla").Rows(0).Item("Descripcion").ToString(), "'", "''") & "'," & "" & CInt(DataGridView1.Item(2, i).Value) & ",'" & Replace(TxtFact.Text, "'", "''") & "')"
                         Conectarse()
                     End If
                     ' C adds up units, not lines, so the message reports the total quantity
