@@ -71,9 +71,9 @@ Public Class DepositoStock
             For vi = 0 To Ds.Tables("Tabla").Rows.Count - 1
                 Dim CantStock As Integer
 
-                ' CInt throws on an empty or non-numeric value, so a null shop stock aborts the
-                ' load. The warehouse value below goes through Val, which gives 0 instead.
-                CantStock = CInt(Ds.Tables("Tabla").Rows(vi)("CantStock").ToString)
+                ' Val gives 0 for an empty or non-numeric value, so a null shop stock counts as
+                ' 0, as the warehouse value below does.
+                CantStock = CInt(Val(Ds.Tables("Tabla").Rows(vi)("CantStock").ToString))
 
                 Dim CantStockDeposito, CantStockTotal As Integer
 
