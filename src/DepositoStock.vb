@@ -88,7 +88,7 @@ Public Class DepositoStock
             Dim sum As Integer = 0
             For i As Integer = 0 To ds.Tables("Tabla").Rows.Count - 1
                 Dim Uno, Dos, Tres As Integer
-                Uno = ds.Tables("Tabla").Rows(i)("CantStock").ToString
+                Uno = Val(ds.Tables("Tabla").Rows(i)("CantStock").ToString)
                 Dim ds2 As New DataSet
                 ' Runs one query per product, and only the first matching row is used.
                 Dim da2 As New OleDbDataAdapter("Select * from ProductosDeposito where IdProducto = ?", Conn)
