@@ -108,14 +108,13 @@ Public Class DratezoApiClient
             Dim item As New ControlUsuarioDto With {
             .Usuario = usuario,
             .Perfil = perfil,
-            .Fecha = DateTime.Now.ToString("dd/MM/yyyy"),
+            .Fecha = DateTime.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture),
             .Hora = DateTime.Now.ToString("HH:mm:ss"),
             .Tipo = tipo
         }
 
             ' Fecha is local time formatted "dd/MM/yyyy" and Hora is local time in 24-hour
-            ' "HH:mm:ss". In a custom format string, "/" is replaced by the current culture's date
-            ' separator.
+            ' "HH:mm:ss". Fecha uses the invariant culture, so "/" stays as the date separator.
             Dim jsonContent As String = JsonConvert.SerializeObject(item)
             Dim content As New StringContent(jsonContent, Encoding.UTF8, "application/json")
 
@@ -432,10 +431,10 @@ Public Class DratezoApiClient
         Dim resultadoVenta As ResultadoApi = Await EliminarVentaAsync(cliente, idVenta)
         Dim resultadoPago As ResultadoApi = Await EliminarPagoVentaAsync(cliente, idVenta)
 
-        ' Success if either deletion succeeded. For example, if the sale lines are deleted but the
-        ' payment returns 404, the result is still Ok. When both fail, the two messages are joined
-        ' with " | " and the code is 0.
-        If resultadoVenta.Exitoso OrElse resultadoPago.Exitoso Then
+        ' Success if the sale lines were deleted, or were already absent (404) and the payment was
+        ' deleted. For example, if the sale lines are deleted but the payment returns 404, the
+        ' result is still Ok. Otherwise the two messages are joined with " | " and the code is 0.
+        If resultadoVenta.Exitoso OrElse (resultadoVenta.CodigoEstado = 404 AndAlso resultadoPago.Exitoso) Then
             Return ResultadoApi.Ok($"Venta {idVenta} eliminada por completo del servidor.", 200)
         Else
             Return ResultadoApi.Fallo($"No se pudo eliminar la venta {idVenta}: {resultadoVenta.Mensaje} | {resultadoPago.Mensaje}", 0, "")
