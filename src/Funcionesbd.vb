@@ -8,10 +8,13 @@ Module Funcionesbd
     Public Tok, Sig As String
     Sub Conectarse()
         Conn.Open()
-        cmd.CommandType = CommandType.Text
-        cmd.Connection = Conn
-        cmd.CommandText = SQL
-        cmd.ExecuteNonQuery()
-        Conn.Close()
+        Try
+            cmd.CommandType = CommandType.Text
+            cmd.Connection = Conn
+            cmd.CommandText = SQL
+            cmd.ExecuteNonQuery()
+        Finally
+            Conn.Close()
+        End Try
     End Sub
 End Module
