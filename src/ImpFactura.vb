@@ -88,7 +88,7 @@ Module ImpFactura
 
         celda.BackgroundColor = BaseColor.LightGray
         celda.HorizontalAlignment = Element.ALIGN_CENTER
-        celda.VerticalAlignment = Element.ALIGN_CENTER
+        celda.VerticalAlignment = Element.ALIGN_MIDDLE
         celda.Padding = 3
         ' 15 = TOP 1 + BOTTOM 2 + LEFT 4 + RIGHT 8, so all four sides.
         celda.Border = 15
