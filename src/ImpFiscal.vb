@@ -55,8 +55,9 @@ Public Class ImpFiscal
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        PrintDialog1.ShowDialog()
-        Imp.Text = PrintDialog1.PrinterSettings.PrinterName()
+        If PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            Imp.Text = PrintDialog1.PrinterSettings.PrinterName()
+        End If
 
     End Sub
 
@@ -77,8 +78,9 @@ Public Class ImpFiscal
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        PrintDialog1.ShowDialog()
-        IP.Text = PrintDialog1.PrinterSettings.PrinterName()
+        If PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            IP.Text = PrintDialog1.PrinterSettings.PrinterName()
+        End If
 
     End Sub
 End Class
