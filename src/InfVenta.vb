@@ -145,30 +145,30 @@ Public Class InfVenta
                 ' units.
                 jj = jj + Val(Ds.Tables("Tabla").Rows(i).Item("Cantidad").ToString)
 
-                ' The unit discount is a percent of Precio and is not multiplied by Cantidad.
-                ' Example: Precio 50 with Descuento 10 adds 5 to dto.
+                ' The unit discount is a percent of Precio multiplied by Cantidad.
+                ' Example: Precio 50 × 2 with Descuento 10 adds 10 to dto.
                 If Ds.Tables("Tabla").Rows(i).Item("Descuento").ToString <> "0" Then
-                    t = Ds.Tables("Tabla").Rows(i).Item("Precio").ToString
+                    t = Ds.Tables("Tabla").Rows(i).Item("Precio").ToString * Ds.Tables("Tabla").Rows(i).Item("Cantidad").ToString
                     t = (t * Ds.Tables("Tabla").Rows(i).Item("Descuento").ToString) / 100
                     dto = dto + t
                 End If
 
                 If Ds.Tables("Tabla").Rows(i).Item("Recargo").ToString <> "0" Then
-                    t = Ds.Tables("Tabla").Rows(i).Item("Precio").ToString
+                    t = Ds.Tables("Tabla").Rows(i).Item("Precio").ToString * Ds.Tables("Tabla").Rows(i).Item("Cantidad").ToString
                     t = (t * Ds.Tables("Tabla").Rows(i).Item("Recargo").ToString) / 100
                     rcg = rcg + t
                 End If
 
-                ' The sale-level percent is also added per line, on PrecioVta. Example: PrecioVta
-                ' 80 with TotalDescuento 5 adds 4 to dto.
+                ' The sale-level percent is also added per line, on PrecioVta × Cantidad. Example:
+                ' PrecioVta 80 × 1 with TotalDescuento 5 adds 4 to dto.
                 If Ds.Tables("Tabla").Rows(i).Item("TotalDescuento").ToString <> "0" Then
-                    t = Ds.Tables("Tabla").Rows(i).Item("PrecioVta").ToString
+                    t = Ds.Tables("Tabla").Rows(i).Item("PrecioVta").ToString * Ds.Tables("Tabla").Rows(i).Item("Cantidad").ToString
                     t = (t * Ds.Tables("Tabla").Rows(i).Item("TotalDescuento").ToString) / 100
                     dto = dto + t
                 End If
 
                 If Ds.Tables("Tabla").Rows(i).Item("TotalRecargo").ToString <> "0" Then
-                    t = Ds.Tables("Tabla").Rows(i).Item("PrecioVta").ToString
+                    t = Ds.Tables("Tabla").Rows(i).Item("PrecioVta").ToString * Ds.Tables("Tabla").Rows(i).Item("Cantidad").ToString
                     t = (t * Ds.Tables("Tabla").Rows(i).Item("TotalRecargo").ToString) / 100
                     rcg = rcg + t
                 End If
@@ -224,12 +224,20 @@ Public Class InfVenta
         Total.Text = FormatNumber(tot, 2)
         TxtCant.Text = jj
         TxtVentas.Text = IV
-        TxtPromVtas.Text = jj / IV
+        If IV > 0 Then
+            TxtPromVtas.Text = jj / IV
+        Else
+            TxtPromVtas.Text = 0
+        End If
         TxtPromVtas.Text = FormatNumber(TxtPromVtas.Text, 2)
         ' The profit box shows pp divided by 1.21, while the grid row shows pp unchanged. Example:
         ' pp 121 shows as 100.
         TxtGan.Text = FormatNumber(pp / 1.21, 2)
-        TxtPromImp.Text = tot / jj
+        If jj > 0 Then
+            TxtPromImp.Text = tot / jj
+        Else
+            TxtPromImp.Text = 0
+        End If
         TxtPromImp.Text = FormatNumber(TxtPromImp.Text, 2)
         TE.Text = FormatNumber(t_total(1), 2)
         TT.Text = FormatNumber(t_total(2), 2)
