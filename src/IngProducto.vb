@@ -16,7 +16,7 @@ Public Class IngProducto
         Dim DS As New DataSet
         ' OLE DB parameters are positional, so the name given to AddWithValue is not used; only
         ' the order of the ? marks counts.
-        Dim DA As New OleDbDataAdapter("Select * from productos where IdProducto like ?", Conn)
+        Dim DA As New OleDbDataAdapter("Select * from productos where IdProducto = ?", Conn)
         DA.SelectCommand.Parameters.AddWithValue("IdProducto", TxtCodigo.Text)
         DS.Tables.Add("Tabla")
         DA.Fill(DS.Tables("Tabla"))
@@ -26,7 +26,7 @@ Public Class IngProducto
         End If
 
         Dim DS2 As New DataSet
-        Dim DA2 As New OleDbDataAdapter("Select * from productos where codigobarras like ?", Conn)
+        Dim DA2 As New OleDbDataAdapter("Select * from productos where codigobarras = ?", Conn)
         DA2.SelectCommand.Parameters.AddWithValue("codigobarras", TxtCodBarras.Text)
         DS2.Tables.Add("Tabla")
         DA2.Fill(DS2.Tables("Tabla"))
