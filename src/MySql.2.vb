@@ -161,6 +161,9 @@ Public Class MySql
             ConexionMySQL.Close()
         Catch ex As Exception
             MessageBox.Show(Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Conn.Close()
+            If ConexionMySQL IsNot Nothing Then ConexionMySQL.Close()
         End Try
     End Sub
 
@@ -189,16 +192,19 @@ Public Class MySql
                 SQL = "UPDATE ActProductos SET "
                 SQL = SQL & "PrecioPublico = ? "
                 SQL = SQL & "WHERE codigo = ?"
-                Conn.Open()
-                cmd.CommandType = CommandType.Text
-                cmd.Connection = Conn
-                cmd.CommandText = SQL
-                cmd.Parameters.Clear()
-                cmd.Parameters.AddWithValue("?", dsCliente.Tables("Tabla").Rows(i)("Precio").ToString)
-                cmd.Parameters.AddWithValue("?", dsCliente.Tables("Tabla").Rows(i)("codigo").ToString)
-                cmd.ExecuteNonQuery()
-                cmd.Parameters.Clear()
-                Conn.Close()
+                Try
+                    Conn.Open()
+                    cmd.CommandType = CommandType.Text
+                    cmd.Connection = Conn
+                    cmd.CommandText = SQL
+                    cmd.Parameters.Clear()
+                    cmd.Parameters.AddWithValue("?", dsCliente.Tables("Tabla").Rows(i)("Precio").ToString)
+                    cmd.Parameters.AddWithValue("?", dsCliente.Tables("Tabla").Rows(i)("codigo").ToString)
+                    cmd.ExecuteNonQuery()
+                    cmd.Parameters.Clear()
+                Finally
+                    Conn.Close()
+                End Try
 
                 ' The staging row is removed only after its price has been written. Codes with no
                 ' match in ActProductos stay in ZActProductos for a later run.
