@@ -46,8 +46,8 @@ Public Class MySql
     End Sub
 
     ''' <summary>
-    ''' Copies every local Actproductos row into the MySQL productosmulti table as one INSERT with a
-    ''' value group of six fields per row.
+    ''' Copies every local Actproductos row into the MySQL productosmulti table in INSERTs of up to
+    ''' 50 rows, with a value group of six fields per row.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
@@ -79,6 +79,7 @@ Public Class MySql
                         ' numbers continue from the list.
                         Funcionesbd.SQL += ", " & Marcadores(valores, dataSet1.Tables("Tabla").Rows(i).Item("Codigo").ToString, dataSet1.Tables("Tabla").Rows(i).Item("CodigoBarras").ToString, dataSet1.Tables("Tabla").Rows(i).Item("Descripcion").ToString, dataSet1.Tables("Tabla").Rows(i).Item("PrecioPublico").ToString, dataSet1.Tables("Tabla").Rows(i).Item("PrecioProfesional").ToString, dataSet1.Tables("Tabla").Rows(i).Item("Proveedor").ToString)
 
+                        pos += 1
                         ' The last row always sends whatever has been built so far.
                         If pos = 50 Or i = dataSet1.Tables("Tabla").Rows.Count - 1 Then
                             SaveData(Funcionesbd.SQL, valores)
@@ -174,6 +175,7 @@ Public Class MySql
             End If
             ConexionMySQL.Close()
         Catch ex As Exception
+            Funcionesbd.Conn.Close()
             MessageBox.Show(Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -192,10 +194,11 @@ Public Class MySql
     ''' <summary>
     ''' Applies pending prices from ZActProductos to ActProductos. A pending row is deleted only
     ''' after its update has run. Codes that are absent from ActProductos stay in ZActProductos for
-    ''' a later run. There is no Try here, so an exception stops the loop, and the rows handled
-    ''' before it remain updated and removed.
+    ''' a later run. An exception stops the loop, and the rows handled before it remain updated
+    ''' and removed.
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+        Try
         'Se crea el objeto DataSet 
         Dim dataSet1 As New DataSet()
         Dim da As New OleDb.OleDbDataAdapter("Select * from ZActProductos", Funcionesbd.Conn)
@@ -245,6 +248,9 @@ Public Class MySql
             End If
 
         Next
+        Finally
+            Funcionesbd.Conn.Close()
+        End Try
 
     End Sub
 
@@ -257,6 +263,7 @@ Public Class MySql
     ''' that Zstock row. Codes that have no product stay in Zstock.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+        Try
         'Se crea el objeto DataSet 
         Dim dataSet1 As New DataSet()
         Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
@@ -305,6 +312,9 @@ Public Class MySql
             End If
         Next
         MsgBox("Se actualizó correctamente")
+        Finally
+            Funcionesbd.Conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -347,6 +357,7 @@ Public Class MySql
     ''' Codes that have no product stay in Zstock.
     ''' </summary>
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
+        Try
         'Se crea el objeto DataSet 
         Dim dataSet1 As New DataSet()
         Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
@@ -393,6 +404,9 @@ Public Class MySql
             End If
         Next
         MsgBox("Se actualizó correctamente")
+        Finally
+            Funcionesbd.Conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -400,6 +414,7 @@ Public Class MySql
     ''' with sales, and codes that have no product, keep their Zstock row.
     ''' </summary>
     Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
+        Try
         'Se crea el objeto DataSet 
         Dim dataSet1 As New DataSet()
         Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
@@ -454,6 +469,9 @@ Public Class MySql
             End If
         Next
         MsgBox("Se actualizó correctamente")
+        Finally
+            Funcionesbd.Conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
