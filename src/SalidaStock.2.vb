@@ -50,7 +50,7 @@ Public Class SalidaStock
                     If DataGridView1.Item(0, i).Value.ToString = DS.Tables("Tabla").Rows(0)("IdProducto").ToString Then
                         ' The quantity already in the grid plus the new one must fit in stock.
                         ' With stock 5 and 3 already listed, adding 3 asks for 6 and is refused.
-                        If DS.Tables("Tabla").Rows(0)("CantStock").ToString < Val(DataGridView1.Item(2, i).Value) + Int(Cantidad) Then
+                        If DS.Tables("Tabla").Rows(0)("CantStock").ToString < Val(DataGridView1.Item(2, i).Value) + CDbl(Cantidad) Then
                             MsgBox("El producto seleccionado no tiene stock suficiento para dar salida")
                             Calcular()
                             TextBox1.Select()
