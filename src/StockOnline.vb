@@ -38,6 +38,7 @@ Public Class StockOnline
             Try
                 ' The button is disabled so a second click cannot start another upload while the
                 ' awaits are running.
+                Dim TextoBoton As String = Me.Button1.Text
                 Me.Button1.Enabled = False
                 Me.Button1.Text = "Actualizando..."
                 Dim Dtl As New DataSet
@@ -99,6 +100,8 @@ Public Class StockOnline
                             Else
                                 MsgBox("Error al actualizar el stock en el servidor online",
                 MsgBoxStyle.Information, "Error")
+                                Me.Button1.Text = TextoBoton
+                                Me.Button1.Enabled = True
                                 Exit Sub
                             End If
                         End If
@@ -110,6 +113,8 @@ Public Class StockOnline
                         If resultadostock.Exitoso = False Then
                             MsgBox("Error al actualizar el stock en el servidor online",
                 MsgBoxStyle.Information, "Error")
+                            Me.Button1.Text = TextoBoton
+                            Me.Button1.Enabled = True
                             Exit Sub
                         End If
                     End If
