@@ -2,7 +2,7 @@ Public Class UsuarioCont
 
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
         If NuevaPass1.Text = NuevaPass2.Text Then
-            Dim C As New OleDb.OleDbDataAdapter("Select * from Usuarios where Usuario like ?", Funcionesbd.Conn)
+            Dim C As New OleDb.OleDbDataAdapter("Select * from Usuarios where Usuario = ?", Funcionesbd.Conn)
             C.SelectCommand.Parameters.AddWithValue("?", MDIParent1.Usuario.Text)
             Dim DS As New DataSet
             DS.Tables.Add("Tabla")
