@@ -45,7 +45,7 @@ Public Class VerListado
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Try
-            Dim sfd As New SaveFileDialog With {
+            Using sfd As New SaveFileDialog With {
             .Filter = "Excel Workbook (*.xlsx)|*.xlsx",
             .Title = "Guardar archivo Excel"
         }
@@ -76,6 +76,7 @@ Public Class VerListado
 
                 MessageBox.Show("Archivo exportado correctamente en: " & sfd.FileName)
             End If
+            End Using
         Catch ex As Exception
             MessageBox.Show("Error al exportar: " & ex.Message)
         End Try
