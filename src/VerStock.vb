@@ -148,12 +148,18 @@ Public Class VerStock
         ' A row with 4 units at a professional price of 250 adds 4 to the count and 1000 to the
         ' value.
         For x As Integer = 0 To DataGridView1.Rows.Count - 1
-            cant += DataGridView1.Item(6, x).Value
-            prec += DataGridView1.Item(6, x).Value * DataGridView1.Item(4, x).Value
+            cant += NumeroCelda(DataGridView1.Item(6, x).Value)
+            prec += NumeroCelda(DataGridView1.Item(6, x).Value) * NumeroCelda(DataGridView1.Item(4, x).Value)
 
         Next
         DateTimePicker2.Select()
         Cantidad.Text = cant
         PrecioProf.Text = "$ " & prec
     End Sub
+
+    ' An empty cell counts as zero; any other value is converted with the current culture.
+    Private Function NumeroCelda(valor As Object) As Double
+        If valor Is Nothing OrElse valor.ToString() = "" Then Return 0
+        Return CDbl(valor)
+    End Function
 End Class
