@@ -62,18 +62,20 @@ Partial Public Class BuscarVentas
 
             End If
 
-            ' Resp Inscripto and Monotributista both get invoice A (type 1, receiver document type
-            ' 80); every other condition gets invoice B (type 6, type 80 replaced by 96). Nferq
-            ' and Codigo_Afip_Comprobante feed the QR.
+            ' Resp Inscripto gets invoice A (type 1, receiver document type 80); every other
+            ' condition, Monotributista too, gets invoice B (type 6, type 80 replaced by 96), the
+            ' type FactAfip2 authorizes. Nferq and Codigo_Afip_Comprobante feed the QR.
             If FF(0) = "Resp Inscripto" Then
                 Linea = Linea + Reng
                 Gr.DrawString("A IVA RESPONSABLE INSCRIPTO", MiFuente, Brushes.Black, 0, Linea)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 12, FontStyle.Regular)
                 StrFormat.Alignment = StringAlignment.Center
                 Linea = Linea + Reng + 5
                 Gr.DrawString("FACTURA A", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 9, FontStyle.Regular)
                 Linea = Linea + Reng + 5
                 Gr.DrawString("Original (Cod.001)", MiFuente, Brushes.Black, 140, Linea, StrFormat)
@@ -84,28 +86,32 @@ Partial Public Class BuscarVentas
                 Linea = Linea + Reng
                 Gr.DrawString("A IVA MONOTRIBUTO", MiFuente, Brushes.Black, 0, Linea)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 12, FontStyle.Regular)
                 StrFormat.Alignment = StringAlignment.Center
                 Linea = Linea + Reng + 5
-                Gr.DrawString("FACTURA A", MiFuente, Brushes.Black, 120, Linea, StrFormat)
+                Gr.DrawString("FACTURA B", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 9, FontStyle.Regular)
                 Linea = Linea + Reng + 5
-                Gr.DrawString("Original (Cod.001)", MiFuente, Brushes.Black, 120, Linea, StrFormat)
+                Gr.DrawString("Original (Cod.006)", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
-                Nferq = 80
-                Codigo_Afip_Comprobante = 1
+                Nferq = 96
+                Codigo_Afip_Comprobante = 6
 
             Else
 
                 Linea = Linea + Reng
                 Gr.DrawString("A CONSUMIDOR FINAL", MiFuente, Brushes.Black, 0, Linea)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 12, FontStyle.Regular)
                 StrFormat.Alignment = StringAlignment.Center
                 Linea = Linea + Reng + 5
                 Gr.DrawString("FACTURA B", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 9, FontStyle.Regular)
                 Linea = Linea + Reng + 5
                 Gr.DrawString("Original (Cod.006)", MiFuente, Brushes.Black, 140, Linea, StrFormat)
@@ -146,6 +152,7 @@ Partial Public Class BuscarVentas
 
             End If
             Linea = Linea + Reng
+            MiFuente.Dispose()
             MiFuente = New Font("Terminal", 9, FontStyle.Regular)
             ' Item, discount and total rows use 16 units per line; the header used 12.
             Reng = 16
@@ -259,18 +266,21 @@ Partial Public Class BuscarVentas
                 CAdena = FormatNumber(CDbl(TotFinal.Text) - CDbl(CAdena), 2)
                 Gr.DrawString(CAdena, MiFuente, Brushes.Black, 280, Linea, StrFormat)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 11, FontStyle.Regular)
                 Linea = Linea + Reng + Reng
                 Gr.DrawString("TOTAL", MiFuente, Brushes.Black, 0, Linea)
                 StrFormat.Alignment = StringAlignment.Far
                 Gr.DrawString(TotFinal.Text, MiFuente, Brushes.Black, 280, Linea, StrFormat)
             Else
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 11, FontStyle.Regular)
                 Linea = Linea + Reng + Reng
                 Gr.DrawString("TOTAL", MiFuente, Brushes.Black, 0, Linea)
                 StrFormat.Alignment = StringAlignment.Far
                 Gr.DrawString(TotFinal.Text, MiFuente, Brushes.Black, 240, Linea, StrFormat)
 
+                MiFuente.Dispose()
                 MiFuente = New Font("Terminal", 7, FontStyle.Regular)
                 Linea = Linea + Reng + Reng
                 Gr.DrawString("Régimen de Transparencia Fiscal al Consumidor (Ley 27.743)", MiFuente, Brushes.Black, 0, Linea)
@@ -333,7 +343,7 @@ Partial Public Class BuscarVentas
                 cuittotimporte = 0
             End Try
             objAfip.Add("ver", 1) 'Versión del formato de los datos (1: Por defecto)
-            objAfip.Add("fecha", DateTime.Now.ToString("yyyy/MM/dd")) 'Fecha de emisión del comprobante
+            objAfip.Add("fecha", CDate(Fecha.Text).ToString("yyyy-MM-dd")) 'Fecha de emisión del comprobante
             objAfip.Add("cuit", cuitvendedor)      'Cuit del Vendedor
             ' One Long variable is reused for the point of sale, invoice number and receiver
             ' document; each Add boxes a copy, so later assignments do not change entries already
@@ -373,7 +383,9 @@ Partial Public Class BuscarVentas
             ' Setting Text makes the control build a new QR image; the clone gives PictureBox1 its
             ' own copy to draw.
             QrCodeImgControl1.Text = finalURL
+            Dim imgAnterior As Image = PictureBox1.Image
             PictureBox1.Image = CType(QrCodeImgControl1.Image.Clone, Image)
+            If imgAnterior IsNot Nothing Then imgAnterior.Dispose()
             Linea = Linea + Reng + Reng
             e.Graphics.DrawImage(PictureBox1.Image, 80, Linea, 120, 120)
             '################################################################################################################
@@ -381,6 +393,7 @@ Partial Public Class BuscarVentas
             ' Reng must be back to 12 first: 12 * 8 plus the two rows below add 120, which clears
             ' the 120-pixel-high QR drawn above.
             Linea = Linea + (Reng * 8)
+            MiFuente.Dispose()
             MiFuente = New Font("Terminal", 9, FontStyle.Regular)
             Linea = Linea + Reng + Reng
             StrFormat.Alignment = StringAlignment.Center
@@ -398,6 +411,8 @@ Partial Public Class BuscarVentas
             Gr.DrawString(".", MiFuente, Brushes.Black, 0, Linea)
 
             ' The whole ticket always fits on one page.
+            MiFuente.Dispose()
+            StrFormat.Dispose()
             e.HasMorePages = False
 
         Catch ex As Exception
@@ -480,9 +495,8 @@ Partial Public Class BuscarVentas
             For n As Integer = 0 To dt111.Tables("Tabla").Rows.Count - 1
                 Entidad.Items.Add(dt111.Tables("Tabla").Rows(n)("Descripcion").ToString)
             Next
-            ' SelectedIndex 0 needs at least one enabled card; an empty table makes this
-            ' assignment throw.
-            Entidad.SelectedIndex = 0
+            ' With no enabled card the list is empty and nothing is selected.
+            If Entidad.Items.Count > 0 Then Entidad.SelectedIndex = 0
 
         ElseIf TipoTarjeta.Text = "DEBITO" Then
 
