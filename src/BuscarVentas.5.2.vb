@@ -84,6 +84,7 @@ Partial Public Class BuscarVentas
             End If
 
             Cont = Cont + CantRenglones
+            fuente.Dispose()
             fuente = New Font("Terminal", 9, FontStyle.Regular)
             CantRenglones = 16
             Dim total As Double = 0
@@ -177,6 +178,7 @@ Partial Public Class BuscarVentas
                 e.Graphics.DrawString(unit, fuente, Brushes.Black, 240, Cont, objformat)
             End If
 
+            fuente.Dispose()
             fuente = New Font("Terminal", 11, FontStyle.Regular)
             Cont = Cont + CantRenglones + CantRenglones
             e.Graphics.DrawString("TOTAL", fuente, Brushes.Black, 0, Cont)
@@ -196,7 +198,7 @@ Partial Public Class BuscarVentas
             End Try
             Dim TipoCompro As Integer = Fdatos(5)
             dataQR.Add("ver", 1)
-            dataQR.Add("fecha", DateTime.Now.ToString("yyyy/MM/dd"))
+            dataQR.Add("fecha", DateTime.Now.ToString("yyyy-MM-dd"))
             dataQR.Add("cuit", Cuitg)
             Cuitg = DatosFiscales(8)
             dataQR.Add("ptoVta", Cuitg)
@@ -225,6 +227,7 @@ Partial Public Class BuscarVentas
             Dim UrlQR As String = Url & PARAMBASE64
 
             QrCodeImgControl1.Text = UrlQR
+            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = QrCodeImgControl1.Image.Clone()
 
             Cont = Cont + CantRenglones + CantRenglones
@@ -234,6 +237,7 @@ Partial Public Class BuscarVentas
             CantRenglones = 12
             ' AGREGA LAS LINEAS
             Cont = Cont + (CantRenglones * 6) 'RENGLONES
+            fuente.Dispose()
             fuente = New Font("Terminal", 9, FontStyle.Regular)
             Cont = Cont + CantRenglones + CantRenglones
             objformat.Alignment = StringAlignment.Far
@@ -246,6 +250,8 @@ Partial Public Class BuscarVentas
             e.Graphics.DrawString("Gracias por su compra", fuente, Brushes.Black, 120, Cont, objformat)
             Cont = Cont + CantRenglones + CantRenglones
             e.Graphics.DrawString(".", fuente, Brushes.Black, 0, Cont)
+            fuente.Dispose()
+            objformat.Dispose()
             e.HasMorePages = False
         Catch errores As Exception
             MessageBox.Show("ERROR: " & errores.Message, "Administrador", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -325,6 +331,7 @@ Partial Public Class BuscarVentas
             ComentarioMP.Text = ""
             TxtObservaciones.Text = ""
             Button14.Visible = False
+            Button15.Visible = False
         End If
     End Sub
 
@@ -401,6 +408,7 @@ Partial Public Class BuscarVentas
             ComentarioMP.Text = ""
             TxtObservaciones.Text = ""
             Button14.Visible = False
+            Button15.Visible = False
 
         End If
     End Sub
