@@ -270,7 +270,7 @@ Partial Public Class BuscarVentas
                 importe = 0
             End Try
             data.Add("ver", 1)
-            data.Add("fecha", Date.Now.ToString("yyyy/MM/dd"))
+            data.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
             data.Add("cuit", nro)
             nro = CLng(DatosFiscales(8))
             data.Add("ptoVta", nro)
