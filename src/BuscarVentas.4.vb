@@ -246,16 +246,18 @@ Partial Public Class BuscarVentas
 
             ' These slots are filled before the result is checked. Fdatos(3) and Fdatos(4) are
             ' later used for the PDF name, number and barcode text.
-            Fdatos(1) = resp.FeDetResp(0).CAE
-            Fdatos(2) = resp.FeDetResp(0).CAEFchVto
-            Fdatos(3) = resp.FeDetResp(0).CbteDesde
+            If resp.FeDetResp IsNot Nothing Then
+                Fdatos(1) = resp.FeDetResp(0).CAE
+                Fdatos(2) = resp.FeDetResp(0).CAEFchVto
+                Fdatos(3) = resp.FeDetResp(0).CbteDesde
+            End If
             Fdatos(5) = TipoFactura
             Fdatos(6) = CondVenta
             Fdatos(7) = DocCliente
             Fcontrol = True
             ' Fcontrol was set True above, and only this rejection branch or the outer Catch reset
             ' it. A failure inside the barcode Try leaves it True.
-            If resp.FeCabResp.Resultado = "A" Then
+            If resp.FeCabResp IsNot Nothing AndAlso resp.FeCabResp.Resultado = "A" Then
                 Try
 
                     Dim altbar As Single = 0
@@ -305,7 +307,7 @@ Partial Public Class BuscarVentas
             Else
                 Fcontrol = False
                 Dim salida = ""
-                If resp.FeDetResp(0).Observaciones IsNot Nothing Then
+                If resp.FeDetResp IsNot Nothing AndAlso resp.FeDetResp(0).Observaciones IsNot Nothing Then
                     For Each o As WSFE.Obs In resp.FeDetResp(0).Observaciones
                         salida = salida + String.Format("Obs: {0} ({1})", o.Msg, o.Code) & vbCrLf
                     Next
