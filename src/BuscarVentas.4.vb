@@ -93,6 +93,10 @@ Partial Public Class BuscarVentas
         End If
 
         DocCliente = FF(2)
+        If DocCliente = "" Then
+            CondVenta = "99"
+            DocCliente = "0"
+        End If
 
         Try
             ' Este es un objeto de negocios que contiene todos los datos
