@@ -488,6 +488,15 @@ Const MAX_COMMAND As Integer = 1000
                 End If
                 If Button1.Text = "Z" Then
                     g_objIFiscal.CIERREZ()
+                    ' Printer failure, or a command rejected as unknown, with invalid data or in an
+                    ' invalid state, stops here before any export.
+                    If g_objIFiscal.IF_ERROR1(3) <> 0 Or g_objIFiscal.IF_ERROR2(4) <> 0 Or _
+                       g_objIFiscal.IF_ERROR2(5) <> 0 Or g_objIFiscal.IF_ERROR2(6) <> 0 Then
+                        ReportarError()
+                        CuenReportex = g_objIFiscal.IF_CLOSE
+                        Me.Close()
+                        Exit Sub
+                    End If
                 Else
                     g_objIFiscal.CIERREX()
                 End If
@@ -580,8 +589,8 @@ Const MAX_COMMAND As Integer = 1000
 
             ' Port and speed are set before Conectar. A nonzero code from Conectar is shown as a
             ' raw number, and the Sub returns without closing the form or running the export.
-            ' Codes from the closing and from Desconectar are stored in retorno without being
-            ' shown.
+            ' A nonzero code from the closing is shown the same way and closes the form. The
+            ' code from Desconectar is stored in retorno without being shown.
             If Impresora = "EPSON 2GEN" Then
                 Dim AnswerW As New StringBuilder(MAX_ANSWER) 'Contiene la respuesta a una operación
 
@@ -598,6 +607,12 @@ Const MAX_COMMAND As Integer = 1000
                 Else
                     retorno = ImprimirCierreX()
 
+                End If
+                If retorno <> 0 Then
+                    Desconectar()
+                    MsgBox(retorno)
+                    Me.Close()
+                    Exit Sub
                 End If
                 retorno = Desconectar()
             End If
@@ -646,24 +661,28 @@ Const MAX_COMMAND As Integer = 1000
                 ' rows fill sheet rows 2 to N+1. Every value is written as text, and DBNull cells
                 ' become empty strings. With zero rows the loop never runs and even the headers
                 ' are left out.
-                For row1 = 0 To FOR1
-                    For Column1 = 0 To DataGridView1.Columns.Count - 1
-                        ' agrego encabezado, insertar titulos, nombres de columnas
-                        If row1 = 0 Then
-                            a = 1
-                            oSheet.Cells(a, Column1 + 1) = DataGridView1.Columns.Item(Column1).HeaderText
-                            a = 2
-                        End If
-                        oSheet.Cells(a, Column1 + 1) = DataGridView1.Rows.Item(row1).Cells(Column1).Value.ToString
+                Try
+                    For row1 = 0 To FOR1
+                        For Column1 = 0 To DataGridView1.Columns.Count - 1
+                            ' agrego encabezado, insertar titulos, nombres de columnas
+                            If row1 = 0 Then
+                                a = 1
+                                oSheet.Cells(a, Column1 + 1) = DataGridView1.Columns.Item(Column1).HeaderText
+                                a = 2
+                            End If
+                            oSheet.Cells(a, Column1 + 1) = DataGridView1.Rows.Item(row1).Cells(Column1).Value.ToString
+                        Next
+                        a = a + 1
                     Next
-                    a = a + 1
-                Next
 
-                ' The workbook is saved and Excel is quit before EnviarCorreo2 runs, so the
-                ' attachment is complete and no longer held by Excel.
-                oBooK.SaveAs("c:\descargas\ventas.xlsx")
-                oBooK.Close(True)
-                oExcel.Quit()
+                    ' The workbook is saved and Excel is quit before EnviarCorreo2 runs, so the
+                    ' attachment is complete and no longer held by Excel.
+                    oBooK.SaveAs("c:\descargas\ventas.xlsx")
+                Finally
+                    ' Closing without saving again also ends Excel when the export failed.
+                    oBooK.Close(False)
+                    oExcel.Quit()
+                End Try
                 ' The sales workbook is sent before the cash query replaces the grid, so each mail
                 ' carries a single attachment. Settings are read from the mailn, mailc, EnvioInfo
                 ' and mailm columns, and Licencia is appended to the text.
@@ -682,22 +701,26 @@ Const MAX_COMMAND As Integer = 1000
                 oSheet = oBooK.Worksheets.Item(1)
                 jj = DataGridView1.Columns.Count
                 FOR1 = DataGridView1.Rows.Count - 1
-                For row1 = 0 To FOR1
-                    For Column1 = 0 To DataGridView1.Columns.Count - 1
-                        ' agrego encabezado, insertar titulos, nombres de columnas
-                        If row1 = 0 Then
-                            a = 1
-                            oSheet.Cells(a, Column1 + 1) = DataGridView1.Columns.Item(Column1).HeaderText
-                            a = 2
-                        End If
-                        oSheet.Cells(a, Column1 + 1) = DataGridView1.Rows.Item(row1).Cells(Column1).Value.ToString
+                Try
+                    For row1 = 0 To FOR1
+                        For Column1 = 0 To DataGridView1.Columns.Count - 1
+                            ' agrego encabezado, insertar titulos, nombres de columnas
+                            If row1 = 0 Then
+                                a = 1
+                                oSheet.Cells(a, Column1 + 1) = DataGridView1.Columns.Item(Column1).HeaderText
+                                a = 2
+                            End If
+                            oSheet.Cells(a, Column1 + 1) = DataGridView1.Rows.Item(row1).Cells(Column1).Value.ToString
+                        Next
+                        a = a + 1
                     Next
-                    a = a + 1
-                Next
 
-                oBooK.SaveAs("c:\descargas\Caja.xlsx")
-                oBooK.Close(True)
-                oExcel.Quit()
+                    oBooK.SaveAs("c:\descargas\Caja.xlsx")
+                Finally
+                    ' Closing without saving again also ends Excel when the export failed.
+                    oBooK.Close(False)
+                    oExcel.Quit()
+                End Try
 
                 Correo.EnviarCorreo2(ds.Tables("Tabla").Rows(0).Item("mailn").ToString, ds.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo. Cierre Z numero " + z, "Caja del dia " + Date.Now.ToShortDateString + " " + ds.Tables("Tabla").Rows(0).Item("Licencia").ToString, ds.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\Caja.xlsx", True, ds.Tables("Tabla").Rows(0).Item("mailm").ToString)
 
