@@ -462,11 +462,12 @@ Public Class CajaGral
     End Sub
 
     ''' <summary>
-    ''' Only hides the panel. Its fields keep their values until another sale is opened.
+    ''' Hides the panel and refills the balances, whose Tarjeta box the sale's card payment
+    ''' overwrote. The other fields keep their values until another sale is opened.
     ''' </summary>
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         GroupBox4.Visible = False
-
+        Calcular()
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
