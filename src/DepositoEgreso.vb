@@ -49,7 +49,7 @@ Public Class DepositoEgreso
                         ' The stock check covers the quantity already in the grid plus the new
                         ' one. For example, stock 5 with 3 listed rejects adding 3 more, since 3 +
                         ' 3 = 6.
-                        If ds.Tables("Tabla").Rows(0)("CantStock").ToString < Val(DataGridView1.Item(2, a).Value) + Int(Cantidad) Then
+                        If ds.Tables("Tabla").Rows(0)("CantStock").ToString < Val(DataGridView1.Item(2, a).Value) + CDbl(Cantidad) Then
                             MsgBox("El producto seleccionado no tiene stock suficiento para dar salida")
                             Calcular()
                             TextBox1.Select()
@@ -63,7 +63,7 @@ Public Class DepositoEgreso
                 Next
             End If
             If Actualizo = False Then
-                If ds.Tables("Tabla").Rows(0)("CantStock").ToString < Int(Cantidad) Then
+                If ds.Tables("Tabla").Rows(0)("CantStock").ToString < CDbl(Cantidad) Then
                     MsgBox("El producto seleccionado no tiene stock para dar salida")
                     Calcular()
                     TextBox1.Select()

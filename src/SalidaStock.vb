@@ -54,7 +54,7 @@ Public Class SalidaStock
                     ' and 3 more requested, 6 exceeds 5, so the row is left unchanged and the
                     ' method exits.
                     If DataGridView1.Item(0, I).Value.ToString = dsProducto.Tables("Tabla").Rows(0).Item("IdProducto").ToString Then
-                        If dsProducto.Tables("Tabla").Rows(0).Item("CantStock").ToString < Val(DataGridView1.Item(2, I).Value) + Int(cant) Then
+                        If dsProducto.Tables("Tabla").Rows(0).Item("CantStock").ToString < Val(DataGridView1.Item(2, I).Value) + CDbl(cant) Then
                             MsgBox("El producto seleccionado no tiene stock suficiento para dar salida")
                             Calcular()
                             TextBox1.Select()
@@ -68,7 +68,7 @@ Public Class SalidaStock
             End If
             If FlagExist = False Then
                 ' For a product not yet listed, only the new quantity is compared with stock.
-                If dsProducto.Tables("Tabla").Rows(0).Item("CantStock").ToString < Int(cant) Then
+                If dsProducto.Tables("Tabla").Rows(0).Item("CantStock").ToString < CDbl(cant) Then
                     MsgBox("El producto seleccionado no tiene stock para dar salida")
                     Calcular()
                     TextBox1.Select()
