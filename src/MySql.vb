@@ -176,6 +176,7 @@ Public Class MySql
             ConexionMySQL.Close()
         Catch ex As Exception
             Funcionesbd.Conn.Close()
+            If ConexionMySQL IsNot Nothing Then ConexionMySQL.Close()
             MessageBox.Show(Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
