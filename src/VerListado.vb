@@ -53,43 +53,44 @@ Public Class VerListado
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
 
         Try
-            Dim SFD As New SaveFileDialog With {
-                               .Filter = "Excel Workbook (*.xlsx)|*.xlsx",
-                               .Title = "Guardar archivo Excel"
-            }
+            Using SFD As New SaveFileDialog With {
+                                   .Filter = "Excel Workbook (*.xlsx)|*.xlsx",
+                                   .Title = "Guardar archivo Excel"
+                }
 
-            If SFD.ShowDialog() = DialogResult.OK Then
-                ' Crear tabla temporal para pasar los datos
-                Dim tabla As New DataTable()
+                If SFD.ShowDialog() = DialogResult.OK Then
+                    ' Crear tabla temporal para pasar los datos
+                    Dim tabla As New DataTable()
 
-                ' Agregar columnas al DataTable
-                For Each col As DataGridViewColumn In DataGridView1.Columns
-                    ' Columns are named by header text, so two identical headers raise a
-                    ' duplicate-name error, which the Catch reports.
-                    tabla.Columns.Add(col.HeaderText)
-                Next
+                    ' Agregar columnas al DataTable
+                    For Each col As DataGridViewColumn In DataGridView1.Columns
+                        ' Columns are named by header text, so two identical headers raise a
+                        ' duplicate-name error, which the Catch reports.
+                        tabla.Columns.Add(col.HeaderText)
+                    Next
 
-                ' Agregar filas al DataTable
-                For Each row As DataGridViewRow In DataGridView1.Rows
-                    If Not row.IsNewRow Then
-                        Dim dr As DataRow = tabla.NewRow()
-                        For i As Integer = 0 To DataGridView1.Columns.Count - 1
-                            ' Values are copied by column index, not display order, and all become
-                            ' text, so Excel receives strings; Nothing becomes empty.
-                            dr(i) = If(row.Cells(i).Value IsNot Nothing, row.Cells(i).Value.ToString(), "")
-                        Next
-                        tabla.Rows.Add(dr)
-                    End If
-                Next
+                    ' Agregar filas al DataTable
+                    For Each row As DataGridViewRow In DataGridView1.Rows
+                        If Not row.IsNewRow Then
+                            Dim dr As DataRow = tabla.NewRow()
+                            For i As Integer = 0 To DataGridView1.Columns.Count - 1
+                                ' Values are copied by column index, not display order, and all become
+                                ' text, so Excel receives strings; Nothing becomes empty.
+                                dr(i) = If(row.Cells(i).Value IsNot Nothing, row.Cells(i).Value.ToString(), "")
+                            Next
+                            tabla.Rows.Add(dr)
+                        End If
+                    Next
 
-                ' Crear archivo Excel con ClosedXML
-                Using wb As New XLWorkbook()
-                    wb.Worksheets.Add(tabla, "Datos")
-                    wb.SaveAs(SFD.FileName)
-                End Using
+                    ' Crear archivo Excel con ClosedXML
+                    Using wb As New XLWorkbook()
+                        wb.Worksheets.Add(tabla, "Datos")
+                        wb.SaveAs(SFD.FileName)
+                    End Using
 
-                MessageBox.Show("Archivo exportado correctamente en: " & SFD.FileName)
-            End If
+                    MessageBox.Show("Archivo exportado correctamente en: " & SFD.FileName)
+                End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show("Error al exportar: " & ex.Message)
