@@ -59,7 +59,7 @@ Public Class StockOnline
                         ' The value runs from 0 to Count - 1, which stays within Minimum and
                         ' Maximum.
                         Me.ProgressBar1.Value = i
-                        Dim StockActual As Integer = Dtl.Tables("Tabla").Rows(i)("CantStock").ToString
+                        Dim StockActual As Integer = Val(Dtl.Tables("Tabla").Rows(i)("CantStock").ToString)
                         Dim fecha As String = Date.Now.Date
 
                         If Me.CheckBox1.Checked = True Then
