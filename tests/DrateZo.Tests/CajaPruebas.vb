@@ -172,6 +172,7 @@ Public Class CajaGralPruebas
         Assert.Equal("5|2|300,00|0,00|Fiscal|", venta())
         Programa.Ui(Sub() f.Button8.PerformClick())
         Assert.False(Programa.Ui(Function() f.GroupBox4.Visible))
+        Assert.Equal("150,00", Programa.Ui(Function() f.Tarjeta.Text))
 
         Dim archivo = Path.GetFullPath("caja.xlsx")
         File.Delete(archivo)
@@ -200,5 +201,9 @@ Public Class CajaGralPruebas
                     End Sub)
         Assert.Equal("No puede dejar campos en blanco o el importe debe ser mayor a 0 | Se Guardó Correctamente", Programa.Vistos())
         Assert.Equal($"{Hoy} Aporte Efectivo 500 0 SI Admin", Programa.Valor("select Fecha||' '||Descripcion||' '||TipoCaja||' '||printf('%g %g ', Ingreso, Egreso)||Cierre||' '||Usuario from Caja where Id > 3"))
+        ' A manual movement has no sale: its detail opens blank.
+        Programa.Ui(Sub() f.Button1.PerformClick())
+        Programa.Lanzar(f.DataGridView1, "CellDoubleClick", New DataGridViewCellEventArgs(0, 2))
+        Assert.Equal("0|", Programa.Ui(Function() f.IdVenta.Text & "|" & f.TotFinal.Text))
     End Sub
 End Class

@@ -165,6 +165,18 @@ Public Class ClienteCursosPruebas
     End Sub
 
     <Fact>
+    Sub UnaCuotaDelDia31VenceElUltimoDiaDeFebreroConImporteConComa()
+        Dim f = Cursos()
+        Programa.Ui(Sub()
+                        f.FecDesde.Value = #1/10/2024# : f.FecHasta.Value = #2/10/2024# : f.FecDia.Value = #1/31/2024#
+                        f.txtCurso.Text = "Yoga" : f.txtImporteCurso.Text = "1500,5"
+                        f.btnAgregarRango.PerformClick()
+                    End Sub)
+        Assert.Equal("2024-01-31 1500.5|2024-02-29 1500.5",
+                     String.Join("|", Programa.Consulta("select FechaVenc||' '||printf('%g', Total) from ClientesCursos order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
+    End Sub
+
+    <Fact>
     Sub AvisaItemSinDescripcionYNoEditaLoPagado()
         Dim f = Cursos("insert into ClientesCursos (CodCliente, Descripcion, FechaVenc, Importe, Bonificacion, Total, Pago) values ('7', 'Junio', '2024-06-15', 900, 0, 900, 'SI')")
         Programa.Ui(Sub()

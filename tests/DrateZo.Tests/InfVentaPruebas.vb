@@ -9,7 +9,7 @@ Public Class InfVentaPruebas
         Programa.NuevaBase()
         Dim hoy = Date.Today.ToString("yyyy-MM-dd")
         Programa.Consulta($"insert into Productos (IdProducto, Descripcion, PrecioRalvaTix, ControlaStock) values ('P1', 'Crema', 40, 'SI'), ('S1', 'Corte', 0, 'NO');
-            insert into Ventas values (1, '{hoy}', 'P1', 'Crema', 2, 100, 0, 0, 100, 'Contado', 'Admin', ''), (1, '{hoy}', 'S1', 'Corte', 1, 50, 0, 0, 50, 'Contado', 'Admin', ''),
+            insert into Ventas values (1, '{hoy}', 'P1', 'Crema', 2, 100, 10, 0, 100, 'Contado', 'Admin', ''), (1, '{hoy}', 'S1', 'Corte', 1, 50, 0, 0, 50, 'Contado', 'Admin', ''),
               (2, '{hoy}', 'P1', 'Crema', 1, 100, 0, 0, 100, 'Contado', 'Admin', '');
             insert into PagoVentas (IdVenta, Fecha, Hora, TotalVta, TotalDescuento, TotalRecargo, ImporteDescuento, ImporteRecargo, TotalFinal, PagoEfectivo, PagoMercadoPago, PagoTarjeta) values
               (1, '{hoy}', '10:00', 250, 0, 0, 0, 0, 250, 250, 0, 0), (2, '{hoy}', '11:00', 100, 0, 0, 0, 0, 100, 0, 0, 100)")
@@ -25,6 +25,8 @@ Public Class InfVentaPruebas
         Programa.Ui(Sub()
                         Assert.Equal("1 P1 2 200,00|2 P1 1 100,00", String.Join("|", {0, 1}.Select(Function(i) String.Join(" ", {0, 3, 5, 10}.Select(Function(c) f.DataGridView1.Item(c, i).Value)))))
                         Assert.Equal("350,00|3|2|250,00|100,00|181,82", String.Join("|", f.Total.Text, f.TxtCant.Text, f.TxtVentas.Text, f.TE.Text, f.TT.Text, f.TxtGan.Text))
+                        ' The 10% discount on 2 units at 100 is 20.
+                        Assert.Equal("20,00", f.DataGridView1.Rows.Cast(Of DataGridViewRow).Single(Function(r) "Descuento Total".Equals(r.Cells(4).Value)).Cells(5).Value)
                     End Sub)
         Dim archivo = Path.GetFullPath("informe.xlsx")
         File.Delete(archivo)
