@@ -85,7 +85,7 @@ Public Class ActExcel
                 If DataGridView1.Item(5, fila).Value.ToString <> "" And DataGridView1.Item(5, fila).Value.ToString <> Nothing Then
 
                     Dim dts_BD_Productos As New DataSet
-                    Dim oleDbDataAdapter_Productos As New OleDb.OleDbDataAdapter("Select * from productos where idproducto like ?", Conn)
+                    Dim oleDbDataAdapter_Productos As New OleDb.OleDbDataAdapter("Select * from productos where idproducto = ?", Conn)
                     oleDbDataAdapter_Productos.SelectCommand.Parameters.AddWithValue("?", DataGridView1.Item(5, fila).Value.ToString)
 
                     dts_BD_Productos.Tables.Add("Tabla")

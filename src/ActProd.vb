@@ -49,7 +49,7 @@ Public Class ActProd
                     precioCalculado = CDbl(productosMulti(y).PrecioProfesional) - precioCalculado
                     precioCalculado = CDbl(FormatNumber(precioCalculado, 2))
                     Dim Ds As New DataSet
-                    Dim Da As New OleDb.OleDbDataAdapter("Select * from productos where idproducto like ?", Conn)
+                    Dim Da As New OleDb.OleDbDataAdapter("Select * from productos where idproducto = ?", Conn)
                     Da.SelectCommand.Parameters.AddWithValue("?", CStr(productosMulti(y).Codigo))
                     Ds.Tables.Add("Tabla")
                     Da.Fill(Ds.Tables("Tabla"))

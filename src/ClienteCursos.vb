@@ -8,7 +8,7 @@ Public Class ClienteCursos
         Dim Datos As DataSet
         Dim DataAdapter As OleDbDataAdapter
         Datos = New DataSet
-        DataAdapter = New OleDbDataAdapter("Select * from Clientes where codcliente like ?", Conn)
+        DataAdapter = New OleDbDataAdapter("Select * from Clientes where codcliente = ?", Conn)
         DataAdapter.SelectCommand.Parameters.AddWithValue("?", Cli)
         Datos.Tables.Add("Tabla")
         DataAdapter.Fill(Datos.Tables("Tabla"))
@@ -39,7 +39,7 @@ Public Class ClienteCursos
         Datos = New DataSet
         ' This filters on CodCliente.Text, so Load must fill that box before calling here.
         ' Ordering by Id keeps rows in insertion order.
-        DataAdapter = New OleDbDataAdapter("Select * from ClientesCursos where codcliente like ? Order by Id", Conn)
+        DataAdapter = New OleDbDataAdapter("Select * from ClientesCursos where codcliente = ? Order by Id", Conn)
         DataAdapter.SelectCommand.Parameters.AddWithValue("?", CodCliente.Text)
         Datos.Tables.Add("Tabla")
         DataAdapter.Fill(Datos.Tables("Tabla"))

@@ -127,9 +127,9 @@ Public Class ControlStock
                 Exit Sub
             End If
             ' OleDb binds ? placeholders by position, so the parameter name is ignored. The code
-            ' is used as a LIKE pattern with no wildcards added. Only the first matching row is
-            ' used, and if none matches the count is dropped.
-            Dim DA As New OleDb.OleDbDataAdapter("Select * from productos where codigobarras like ?", Conn)
+            ' is compared for equality. Only the first matching row is used, and if none matches
+            ' the count is dropped.
+            Dim DA As New OleDb.OleDbDataAdapter("Select * from productos where codigobarras = ?", Conn)
             DA.SelectCommand.Parameters.AddWithValue("@codigobarras", Cod)
             Dim DS As New DataSet()
             DS.Tables.Add("Tabla")

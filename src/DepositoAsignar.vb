@@ -14,13 +14,13 @@ Public Class DepositoAsignar
         ' Scanning matches either the barcode or the product id; picking from the search list
         ' passes False and matches the id only.
         If Tip = True Then
-            Adaptador = New OleDb.OleDbDataAdapter("Select * from ProductosDeposito where codigobarras like ? or IdProducto like ?", Conn)
+            Adaptador = New OleDb.OleDbDataAdapter("Select * from ProductosDeposito where codigobarras = ? or IdProducto = ?", Conn)
             Adaptador.SelectCommand.Parameters.AddWithValue("@Cod1", Cod)
             Adaptador.SelectCommand.Parameters.AddWithValue("@Cod2", Cod)
             Tabla.Tables.Add("Tabla")
             Adaptador.Fill(Tabla.Tables("Tabla"))
         Else
-            Adaptador = New OleDb.OleDbDataAdapter("Select * from ProductosDeposito where idproducto like ?", Conn)
+            Adaptador = New OleDb.OleDbDataAdapter("Select * from ProductosDeposito where idproducto = ?", Conn)
             Adaptador.SelectCommand.Parameters.AddWithValue("@Cod", Cod)
             Tabla.Tables.Add("Tabla")
             Adaptador.Fill(Tabla.Tables("Tabla"))
@@ -132,7 +132,7 @@ Public Class DepositoAsignar
                         End If
                         Dim Tabla As New DataSet
                         Dim Adaptador As OleDb.OleDbDataAdapter
-                        Adaptador = New OleDb.OleDbDataAdapter("Select * from productosDeposito where idproducto like ?", Conn)
+                        Adaptador = New OleDb.OleDbDataAdapter("Select * from productosDeposito where idproducto = ?", Conn)
                         Adaptador.SelectCommand.Parameters.AddWithValue("@Id", DataGridView1.Item(0, e.RowIndex).Value)
                         Tabla.Tables.Add("Tabla")
                         Adaptador.Fill(Tabla.Tables("Tabla"))
@@ -206,7 +206,7 @@ Public Class DepositoAsignar
                 Dim Tabla As New DataSet
                 Dim Adaptador As OleDb.OleDbDataAdapter
                 'Obtenemos el Stock del depósito
-                Adaptador = New OleDb.OleDbDataAdapter("Select * from ProductosDeposito where idproducto like ?", Conn)
+                Adaptador = New OleDb.OleDbDataAdapter("Select * from ProductosDeposito where idproducto = ?", Conn)
                 Adaptador.SelectCommand.Parameters.AddWithValue("@Id", DataGridView1.Item(0, J).Value.ToString)
                 Tabla.Tables.Add("Tabla")
                 Adaptador.Fill(Tabla.Tables("Tabla"))
@@ -228,7 +228,7 @@ Public Class DepositoAsignar
                 Dim Tabla2 As New DataSet
                 Dim Adaptador2 As OleDb.OleDbDataAdapter
                 'Obtenemos el Stock del local
-                Adaptador2 = New OleDb.OleDbDataAdapter("Select * from Productos where idproducto like ?", Conn)
+                Adaptador2 = New OleDb.OleDbDataAdapter("Select * from Productos where idproducto = ?", Conn)
                 Adaptador2.SelectCommand.Parameters.AddWithValue("@Id", DataGridView1.Item(0, J).Value.ToString)
                 Tabla2.Tables.Add("Tabla")
                 Adaptador2.Fill(Tabla2.Tables("Tabla"))

@@ -16,13 +16,13 @@ Public Class DepositoEgreso
         Dim Cantidad As String
         If Tip = True Then
             ' With Tip True the code matches either the barcode or the product id.
-            da = New OleDbDataAdapter("Select * from ProductosDeposito where codigobarras like ? or IdProducto like ?", Conn)
+            da = New OleDbDataAdapter("Select * from ProductosDeposito where codigobarras = ? or IdProducto = ?", Conn)
             da.SelectCommand.Parameters.AddWithValue("@codigobarras", Cod)
             da.SelectCommand.Parameters.AddWithValue("@idproducto", Cod)
             ds.Tables.Add("Tabla")
             da.Fill(ds.Tables("Tabla"))
         Else
-            da = New OleDbDataAdapter("Select * from ProductosDeposito where idproducto like ?", Conn)
+            da = New OleDbDataAdapter("Select * from ProductosDeposito where idproducto = ?", Conn)
             da.SelectCommand.Parameters.AddWithValue("@idproducto", Cod)
             ds.Tables.Add("Tabla")
             da.Fill(ds.Tables("Tabla"))
@@ -129,7 +129,7 @@ Public Class DepositoEgreso
                     ' A value below 1 leaves the quantity unchanged.
                     If Cantidad < 1 Then Exit Sub
                     Dim ds As New DataSet
-                    Dim da As New OleDbDataAdapter("Select * from productosDeposito where idproducto like ?", Conn)
+                    Dim da As New OleDbDataAdapter("Select * from productosDeposito where idproducto = ?", Conn)
                     da.SelectCommand.Parameters.AddWithValue("@idproducto", Convert.ToString(DataGridView1.Item(0, e.RowIndex).Value))
                     ds.Tables.Add("Tabla")
                     da.Fill(ds.Tables("Tabla"))
@@ -199,7 +199,7 @@ Public Class DepositoEgreso
                 For a = 0 To DataGridView1.Rows.Count - 1
                     Dim Stock As Integer = 0
                     Dim ds As New DataSet
-                    Dim da As New OleDbDataAdapter("Select * from ProductosDeposito where idproducto like ?", Conn)
+                    Dim da As New OleDbDataAdapter("Select * from ProductosDeposito where idproducto = ?", Conn)
                     da.SelectCommand.Parameters.AddWithValue("@idproducto", DataGridView1.Item(0, a).Value.ToString)
                     ds.Tables.Add("Tabla")
                     da.Fill(ds.Tables("Tabla"))

@@ -21,7 +21,7 @@ Public Class DepositoIngreso
     End Sub
 
     ''' <summary>
-    ''' Cod is matched with LIKE and no wildcards, so it works as an exact match. When Tip is True,
+    ''' Cod is compared for equality, % and _ included. When Tip is True,
     ''' either the barcode or the id may match; when False, only the id is checked, as used by the
     ''' search panel. A line is added or updated only when exactly one product row comes back. Zero
     ''' or several matches both end in the error message.
@@ -30,13 +30,13 @@ Public Class DepositoIngreso
 
         Dim DS As New DataSet
         If Tip = True Then
-            Dim oleAdapter As New OleDbDataAdapter("Select * from productos where codigobarras like ? or IdProducto like ?", Conn)
+            Dim oleAdapter As New OleDbDataAdapter("Select * from productos where codigobarras = ? or IdProducto = ?", Conn)
             oleAdapter.SelectCommand.Parameters.AddWithValue("?", Cod)
             oleAdapter.SelectCommand.Parameters.AddWithValue("?", Cod)
             DS.Tables.Add("Tabla")
             oleAdapter.Fill(DS.Tables("Tabla"))
         Else
-            Dim oleAdapter As New OleDbDataAdapter("Select * from productos where idproducto like ?", Conn)
+            Dim oleAdapter As New OleDbDataAdapter("Select * from productos where idproducto = ?", Conn)
             oleAdapter.SelectCommand.Parameters.AddWithValue("?", Cod)
             DS.Tables.Add("Tabla")
             oleAdapter.Fill(DS.Tables("Tabla"))
@@ -219,12 +219,12 @@ Public Class DepositoIngreso
                 For i As Integer = 0 To DataGridView1.Rows.Count - 1 Step 1
                     Dim NuevoStock As Integer = 0
                     Dim DS As New DataSet
-                    Dim oleAdapter As New OleDbDataAdapter("Select * from Productos where idproducto like ?", Conn)
+                    Dim oleAdapter As New OleDbDataAdapter("Select * from Productos where idproducto = ?", Conn)
                     oleAdapter.SelectCommand.Parameters.AddWithValue("?", DataGridView1.Item(0, i).Value.ToString())
                     DS.Tables.Add("Tabla")
                     oleAdapter.Fill(DS.Tables("Tabla"))
                     Dim DSA As New DataSet
-                    Dim Adap As New OleDbDataAdapter("Select * from ProductosDeposito where idproducto like ?", Conn)
+                    Dim Adap As New OleDbDataAdapter("Select * from ProductosDeposito where idproducto = ?", Conn)
                     Adap.SelectCommand.Parameters.AddWithValue("?", DataGridView1.Item(0, i).Value.ToString())
                     DSA.Tables.Add("Tabla")
                     Adap.Fill(DSA.Tables("Tabla"))

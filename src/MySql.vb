@@ -120,7 +120,7 @@ Public Class MySql
             If dataSet1.Tables("Tabla").Rows.Count > 0 Then
                 For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
                     Dim dataSet2 As New DataSet()
-                    Dim da2 As New OleDb.OleDbDataAdapter("Select * from productos where idproducto like ?", Funcionesbd.Conn)
+                    Dim da2 As New OleDb.OleDbDataAdapter("Select * from productos where idproducto = ?", Funcionesbd.Conn)
                     da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("Codigo").ToString)
                     dataSet2.Tables.Add("Tabla")
                     da2.Fill(dataSet2.Tables("Tabla"))

@@ -20,9 +20,8 @@ Public Class StockyPrecio
     Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             Dim ds2 As New DataSet
-            Dim da As New OleDb.OleDbDataAdapter("Select Idproducto from productos where codigobarras like ?", Funcionesbd.Conn)
-            ' The parameter has no wildcards, so LIKE acts as an exact match unless the scanned
-            ' text holds % or _.
+            Dim da As New OleDb.OleDbDataAdapter("Select Idproducto from productos where codigobarras = ?", Funcionesbd.Conn)
+            ' The scanned text is compared for equality, % and _ included.
             da.SelectCommand.Parameters.AddWithValue("?", TextBox1.Text)
             ds2.Tables.Add("Tabla")
             da.Fill(ds2.Tables("Tabla"))
@@ -41,7 +40,7 @@ Public Class StockyPrecio
     End Sub
     Sub Ingresar(ByVal Dat As String)
         Dim ds2 As New DataSet
-        Dim da As New OleDb.OleDbDataAdapter("Select * from productos where idproducto like ?", Funcionesbd.Conn)
+        Dim da As New OleDb.OleDbDataAdapter("Select * from productos where idproducto = ?", Funcionesbd.Conn)
         da.SelectCommand.Parameters.AddWithValue("?", Dat)
         ds2.Tables.Add("Tabla")
         da.Fill(ds2.Tables("Tabla"))
@@ -64,7 +63,7 @@ Public Class StockyPrecio
         DataGridView2.Item(0, DataGridView2.Rows.Count - 1).Value = "Precio Profesional"
         DataGridView2.Item(1, DataGridView2.Rows.Count - 1).Value = "$ " & FormatNumber(ds2.Tables("Tabla").Rows(0)("PrecioProfesional").ToString, 2)
         Dim ds3 As New DataSet
-        Dim da2 As New OleDb.OleDbDataAdapter("Select idventa,fecha from ventas where idproducto like ? order by idventa", Funcionesbd.Conn)
+        Dim da2 As New OleDb.OleDbDataAdapter("Select idventa,fecha from ventas where idproducto = ? order by idventa", Funcionesbd.Conn)
         da2.SelectCommand.Parameters.AddWithValue("?", Dat)
         ds3.Tables.Add("Tabla")
         da2.Fill(ds3.Tables("Tabla"))
