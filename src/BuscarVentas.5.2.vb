@@ -185,42 +185,42 @@ Partial Public Class BuscarVentas
             objformat.Alignment = StringAlignment.Far
             e.Graphics.DrawString(TotFinal.Text, fuente, Brushes.Black, 240, Cont, objformat)
 
-            Dim dataQR As New Dictionary(Of String, Object) '     Declaro Datos Para Hacer el QR                                                   '
-            Dim cuit1 As String = DatosFiscales(1)
-            If cuit1 = "" Then cuit1 = "1"
-            cuit1 = cuit1.Replace("-", "")
-            Dim Cuitg As Int64 = cuit1          '                        Ok cuit de la empresa
+            Dim datosQR As New Dictionary(Of String, Object) '     Declaro Datos Para Hacer el QR                                                   '
+            Dim nroTexto As String = DatosFiscales(1)
+            If nroTexto = "" Then nroTexto = "1"
+            nroTexto = nroTexto.Replace("-", "")
+            Dim nro As Int64 = nroTexto          '                        Ok cuit de la empresa
             Dim Importe As Double
             Try
                 Importe = CDbl(TotFinal.Text)  '         parameter $Importe del Monto 
             Catch ex As Exception
                 Importe = 0
             End Try
-            Dim TipoCompro As Integer = Fdatos(5)
-            dataQR.Add("ver", 1)
-            dataQR.Add("fecha", DateTime.Now.ToString("yyyy-MM-dd"))
-            dataQR.Add("cuit", Cuitg)
-            Cuitg = DatosFiscales(8)
-            dataQR.Add("ptoVta", Cuitg)
-            dataQR.Add("tipoCmp", TipoCompro)
-            Cuitg = Fdatos(3)
-            dataQR.Add("nroCmp", Cuitg)
-            dataQR.Add("importe", Importe)
-            dataQR.Add("moneda", "PES")
-            dataQR.Add("ctz", 1)
-            dataQR.Add("tipoDocRec", TipoDoc)
-            Cuitg = 1
+            Dim TipoCmp As Integer = Fdatos(5)
+            datosQR.Add("ver", 1)
+            datosQR.Add("fecha", DateTime.Now.ToString("yyyy-MM-dd"))
+            datosQR.Add("cuit", nro)
+            nro = DatosFiscales(8)
+            datosQR.Add("ptoVta", nro)
+            datosQR.Add("tipoCmp", TipoCmp)
+            nro = Fdatos(3)
+            datosQR.Add("nroCmp", nro)
+            datosQR.Add("importe", Importe)
+            datosQR.Add("moneda", "PES")
+            datosQR.Add("ctz", 1)
+            datosQR.Add("tipoDocRec", TipoDoc)
+            nro = 1
             If FF(2) <> "1" Then
-                cuit1 = FF(2)
-                If cuit1 = "" Then cuit1 = "1"
-                cuit1 = cuit1.Replace("-", "")
-                Cuitg = cuit1           ' Cuit del Cliente
+                nroTexto = FF(2)
+                If nroTexto = "" Then nroTexto = "1"
+                nroTexto = nroTexto.Replace("-", "")
+                nro = nroTexto           ' Cuit del Cliente
             End If
 
-            dataQR.Add("nroDocRec", Cuitg)
-            dataQR.Add("tipoCodAut", "E")
-            dataQR.Add("codAut", Fdatos(1))
-            Dim serialized As String = JsonConvert.SerializeObject(dataQR)
+            datosQR.Add("nroDocRec", nro)
+            datosQR.Add("tipoCodAut", "E")
+            datosQR.Add("codAut", Fdatos(1))
+            Dim serialized As String = JsonConvert.SerializeObject(datosQR)
             Dim bytes2 As Byte() = System.Text.Encoding.ASCII.GetBytes(serialized)
             Dim PARAMBASE64 As String = System.Convert.ToBase64String(bytes2)    ' este es el parameter al final de la url que es la info comprimida en base 64
             Dim Url As String = "https://www.afip.gob.ar/fe/qr/?p="

@@ -22,7 +22,7 @@ Partial Public Class BuscarVentas
             Dim Pv As String
 
             Dim Pf As String
-            Dim Nferq As Integer
+            Dim TipoDoc As Integer
 
             Dim SubT As Double
 
@@ -35,7 +35,7 @@ Partial Public Class BuscarVentas
 
             'uso la 25 Mazo de Cartas, para mantener los datos en la tabla y por si hubiera que cambiar el rubro el dia de mañana
 
-            Dim Codigo_Afip_Comprobante As Integer
+            Dim TipoCmp As Integer
 
             Linea = Linea + Reng
             Gr.DrawString(DatosFiscales(2), MiFuente, Brushes.Black, 0, Linea)
@@ -64,7 +64,7 @@ Partial Public Class BuscarVentas
 
             ' Resp Inscripto gets invoice A (type 1, receiver document type 80); every other
             ' condition, Monotributista too, gets invoice B (type 6, type 80 replaced by 96), the
-            ' type FactAfip2 authorizes. Nferq and Codigo_Afip_Comprobante feed the QR.
+            ' type FactAfip2 authorizes. TipoDoc and TipoCmp feed the QR.
             If FF(0) = "Resp Inscripto" Then
                 Linea = Linea + Reng
                 Gr.DrawString("A IVA RESPONSABLE INSCRIPTO", MiFuente, Brushes.Black, 0, Linea)
@@ -80,8 +80,8 @@ Partial Public Class BuscarVentas
                 Linea = Linea + Reng + 5
                 Gr.DrawString("Original (Cod.001)", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
-                Nferq = 80
-                Codigo_Afip_Comprobante = 1
+                TipoDoc = 80
+                TipoCmp = 1
             ElseIf FF(0) = "Monotributista" Then
                 Linea = Linea + Reng
                 Gr.DrawString("A IVA MONOTRIBUTO", MiFuente, Brushes.Black, 0, Linea)
@@ -97,8 +97,8 @@ Partial Public Class BuscarVentas
                 Linea = Linea + Reng + 5
                 Gr.DrawString("Original (Cod.006)", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
-                Nferq = 96
-                Codigo_Afip_Comprobante = 6
+                TipoDoc = 96
+                TipoCmp = 6
 
             Else
 
@@ -117,8 +117,8 @@ Partial Public Class BuscarVentas
                 Gr.DrawString("Original (Cod.006)", MiFuente, Brushes.Black, 140, Linea, StrFormat)
 
 
-                Nferq = 96
-                Codigo_Afip_Comprobante = 6
+                TipoDoc = 96
+                TipoCmp = 6
 
             End If
 
@@ -324,58 +324,58 @@ Partial Public Class BuscarVentas
 
             End If
 
-            Dim objAfip As New Dictionary(Of String, Object)
-            Dim cuitvendedor As Long
-            Dim Leer As String
-            Leer = DatosFiscales(1)
+            Dim datosQR As New Dictionary(Of String, Object)
+            Dim nro As Long
+            Dim nroTexto As String
+            nroTexto = DatosFiscales(1)
             ' An empty CUIT becomes "1" so CLng does not throw, and dashes are removed because
             ' CLng accepts digits only, e.g. 11-22-33 becomes 112233.
-            If Leer = "" Then
-                Leer = "1"
+            If nroTexto = "" Then
+                nroTexto = "1"
             End If
-            Leer = Leer.Replace("-", "")
-            cuitvendedor = CLng(Leer)
-            Dim cuittotimporte As Double
+            nroTexto = nroTexto.Replace("-", "")
+            nro = CLng(nroTexto)
+            Dim total As Double
             ' A total that does not parse puts 0 in the QR instead of stopping the print.
             Try
-                cuittotimporte = CDbl(TotFinal.Text)
+                total = CDbl(TotFinal.Text)
             Catch ex As Exception
-                cuittotimporte = 0
+                total = 0
             End Try
-            objAfip.Add("ver", 1) 'Versión del formato de los datos (1: Por defecto)
-            objAfip.Add("fecha", CDate(Fecha.Text).ToString("yyyy-MM-dd")) 'Fecha de emisión del comprobante
-            objAfip.Add("cuit", cuitvendedor)      'Cuit del Vendedor
+            datosQR.Add("ver", 1) 'Versión del formato de los datos (1: Por defecto)
+            datosQR.Add("fecha", CDate(Fecha.Text).ToString("yyyy-MM-dd")) 'Fecha de emisión del comprobante
+            datosQR.Add("cuit", nro)      'Cuit del Vendedor
             ' One Long variable is reused for the point of sale, invoice number and receiver
             ' document; each Add boxes a copy, so later assignments do not change entries already
             ' stored.
-            cuitvendedor = CLng(DatosFiscales(8)) 'Punto la Venta
-            objAfip.Add("ptoVta", cuitvendedor)     'Punto de venta
-            objAfip.Add("tipoCmp", Codigo_Afip_Comprobante) 'Tipo de Comprobante
-            cuitvendedor = CLng(Fdatos(3))
-            objAfip.Add("nroCmp", cuitvendedor)       'Número de comprobante
-            objAfip.Add("importe", cuittotimporte)    'Importe del comprobante expresado en pesos (en Reclibo X) 
-            objAfip.Add("moneda", "PES")  'Código de la moneda del importe expresado.
-            objAfip.Add("ctz", 1)         'Cotización de la moneda
+            nro = CLng(DatosFiscales(8)) 'Punto la Venta
+            datosQR.Add("ptoVta", nro)     'Punto de venta
+            datosQR.Add("tipoCmp", TipoCmp) 'Tipo de Comprobante
+            nro = CLng(Fdatos(3))
+            datosQR.Add("nroCmp", nro)       'Número de comprobante
+            datosQR.Add("importe", total)    'Importe del comprobante expresado en pesos (en Reclibo X) 
+            datosQR.Add("moneda", "PES")  'Código de la moneda del importe expresado.
+            datosQR.Add("ctz", 1)         'Cotización de la moneda
 
-            objAfip.Add("tipoDocRec", Nferq)    'Código de documento del receptor
-            cuitvendedor = 1
+            datosQR.Add("tipoDocRec", TipoDoc)    'Código de documento del receptor
+            nro = 1
             ' With no identified customer the receiver document goes into the QR as 1.
             If FF(2) <> "1" Then
-                Leer = FF(2)
-                If Leer = "" Then
-                    Leer = "1"
+                nroTexto = FF(2)
+                If nroTexto = "" Then
+                    nroTexto = "1"
                 End If
-                Leer = Leer.Replace("-", "")
-                cuitvendedor = CLng(Leer)
+                nroTexto = nroTexto.Replace("-", "")
+                nro = CLng(nroTexto)
             End If
-            objAfip.Add("nroDocRec", cuitvendedor)  'Número de documento del receptor
+            datosQR.Add("nroDocRec", nro)  'Número de documento del receptor
 
-            objAfip.Add("tipoCodAut", "E")  'Código del tipo de emisión del comprobante (E: CAE ó autorizacionDelComprobante)
-            objAfip.Add("codAut", Fdatos(1)) 'CAE
+            datosQR.Add("tipoCodAut", "E")  'Código del tipo de emisión del comprobante (E: CAE ó autorizacionDelComprobante)
+            datosQR.Add("codAut", Fdatos(1)) 'CAE
 
-            ' The QR payload is the JSON of objAfip, ASCII encoded and Base64 appended to the AFIP
+            ' The QR payload is the JSON of datosQR, ASCII encoded and Base64 appended to the AFIP
             ' QR URL; any non-ASCII character in a value would turn into "?".
-            Dim strFromDic As String = JsonConvert.SerializeObject(objAfip)
+            Dim strFromDic As String = JsonConvert.SerializeObject(datosQR)
             Dim enBytes As Byte() = System.Text.Encoding.ASCII.GetBytes(strFromDic)
             Dim AFIPtoBase64 As String = Convert.ToBase64String(enBytes)
             Dim URLAFIP As String = "https://www.afip.gob.ar/fe/qr/?p="

@@ -255,7 +255,7 @@ Partial Public Class BuscarVentas
             ImpFactura.ImpresionFiscal(TipoFact, Fdatos(1), Fdatos(2))
             ImpFactura.Cb.EndText()
 
-            Dim data = New Dictionary(Of String, Object)
+            Dim datosQR = New Dictionary(Of String, Object)
             Dim nroTexto As String = DatosFiscales(1)
             ' An empty value becomes 1, so CLng never gets an empty string. Dashes are removed
             ' because the payload needs a plain number.
@@ -269,18 +269,18 @@ Partial Public Class BuscarVentas
             Catch ex As Exception
                 importe = 0
             End Try
-            data.Add("ver", 1)
-            data.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
-            data.Add("cuit", nro)
+            datosQR.Add("ver", 1)
+            datosQR.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
+            datosQR.Add("cuit", nro)
             nro = CLng(DatosFiscales(8))
-            data.Add("ptoVta", nro)
-            data.Add("tipoCmp", tipoCmp)
+            datosQR.Add("ptoVta", nro)
+            datosQR.Add("tipoCmp", tipoCmp)
             nro = CLng(Fdatos(3))
-            data.Add("nroCmp", nro)
-            data.Add("importe", importe)
-            data.Add("moneda", "PES")
-            data.Add("ctz", 1)
-            data.Add("tipoDocRec", tipoDoc)
+            datosQR.Add("nroCmp", nro)
+            datosQR.Add("importe", importe)
+            datosQR.Add("moneda", "PES")
+            datosQR.Add("ctz", 1)
+            datosQR.Add("tipoDocRec", tipoDoc)
             ' Without a customer document, nroDocRec stays 1.
             nro = 1
             If FF(2) <> "1" Then
@@ -289,13 +289,13 @@ Partial Public Class BuscarVentas
                 nroTexto = nroTexto.Replace("-", "")
                 nro = CLng(nroTexto)
             End If
-            data.Add("nroDocRec", nro)
-            data.Add("tipoCodAut", "E")
-            data.Add("codAut", Fdatos(1))
+            datosQR.Add("nroDocRec", nro)
+            datosQR.Add("tipoCodAut", "E")
+            datosQR.Add("codAut", Fdatos(1))
 
-            Dim jason As String = JsonConvert.SerializeObject(data)
+            Dim json As String = JsonConvert.SerializeObject(datosQR)
             ' The JSON is turned into base64 and appended as the p parameter of the QR URL.
-            Dim plainTextBytes As Byte() = System.Text.Encoding.ASCII.GetBytes(jason)
+            Dim plainTextBytes As Byte() = System.Text.Encoding.ASCII.GetBytes(json)
             Dim base64String As String = System.Convert.ToBase64String(plainTextBytes)
 
             Dim direc = "https://www.afip.gob.ar/fe/qr/?p="

@@ -39,8 +39,8 @@ Partial Public Class BuscarVentas
             End If
 
             '''DE FACTURA (022)
-            Dim codigotipocomprobante As Integer
-            Dim tipodocumentomonotributo As Integer
+            Dim TipoCmp As Integer
+            Dim TipoDoc As Integer
             ' FF(0) decides the letter and the codes. A "Monotributista" customer gets FACTURA B,
             ' the type FactAfip2 authorizes for anyone but "Resp Inscripto", so its amounts print
             ' with VAT included.
@@ -58,11 +58,10 @@ Partial Public Class BuscarVentas
                 Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("Original (Cod.001)", Fuente, Brushes.Black, 140, Altura, Formato)
-                tipodocumentomonotributo = 80
-                ' codigotipocomprobante matches the code printed above (1 for Cod.001, 6 for
-                ' Cod.006) and goes to the QR as tipoCmp. tipodocumentomonotributo goes as
-                ' tipoDocRec.
-                codigotipocomprobante = 1
+                TipoDoc = 80
+                ' TipoCmp matches the code printed above (1 for Cod.001, 6 for Cod.006) and goes
+                ' to the QR as tipoCmp. TipoDoc goes as tipoDocRec.
+                TipoCmp = 1
 
             ElseIf FF(0) = "Monotributista" Then
                 Altura = Altura + AltoLinea
@@ -78,8 +77,8 @@ Partial Public Class BuscarVentas
                 Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("Original (Cod.006)", Fuente, Brushes.Black, 140, Altura, Formato)
-                tipodocumentomonotributo = 96
-                codigotipocomprobante = 6
+                TipoDoc = 96
+                TipoCmp = 6
             Else
                 Altura = Altura + AltoLinea
                 e.Graphics.DrawString("A CONSUMIDOR FINAL", Fuente, Brushes.Black, 0, Altura)
@@ -94,8 +93,8 @@ Partial Public Class BuscarVentas
                 Fuente = New System.Drawing.Font("Terminal", 9, FontStyle.Regular)
                 Altura = Altura + AltoLinea + 5
                 e.Graphics.DrawString("Original (Cod.006)", Fuente, Brushes.Black, 140, Altura, Formato)
-                tipodocumentomonotributo = 96
-                codigotipocomprobante = 6
+                TipoDoc = 96
+                TipoCmp = 6
             End If
 
             ' Padding gives fixed widths: "125" becomes "00000125" and a point of sale "3" becomes
@@ -309,16 +308,16 @@ Partial Public Class BuscarVentas
             End If
 
             '''CODIGO QR 2da Gen)
-            Dim request As New Dictionary(Of String, Object)
-            Dim CUIT As String = DatosFiscales(1)
+            Dim datosQR As New Dictionary(Of String, Object)
+            Dim nroTexto As String = DatosFiscales(1)
             ' An empty CUIT becomes 1 so CLng does not fail. Dashes are removed, but any other
             ' non-digit still throws.
-            If CUIT = "" Then
-                CUIT = "1"
+            If nroTexto = "" Then
+                nroTexto = "1"
             End If
-            CUIT = CUIT.Replace("-", "")
-            Dim ncuit As Long
-            ncuit = CLng(CUIT)
+            nroTexto = nroTexto.Replace("-", "")
+            Dim nro As Long
+            nro = CLng(nroTexto)
 
 
             Dim total As Double
@@ -329,41 +328,41 @@ Partial Public Class BuscarVentas
             End Try
 
 
-            request.Add("ver", 1)
-            request.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
-            request.Add("cuit", ncuit)
-            ' ncuit is reused for ptoVta and nroCmp, so DatosFiscales(8) and Fdatos(3) must be
+            datosQR.Add("ver", 1)
+            datosQR.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
+            datosQR.Add("cuit", nro)
+            ' nro is reused for ptoVta and nroCmp, so DatosFiscales(8) and Fdatos(3) must be
             ' plain integers.
-            ncuit = CLng(DatosFiscales(8))
-            request.Add("ptoVta", ncuit)
-            request.Add("tipoCmp", codigotipocomprobante)
-            ncuit = CLng(Fdatos(3))
-            request.Add("nroCmp", ncuit)
-            request.Add("importe", total)
-            request.Add("moneda", "PES")
-            request.Add("ctz", 1)
-            request.Add("tipoDocRec", tipodocumentomonotributo)
-            ncuit = 1
+            nro = CLng(DatosFiscales(8))
+            datosQR.Add("ptoVta", nro)
+            datosQR.Add("tipoCmp", TipoCmp)
+            nro = CLng(Fdatos(3))
+            datosQR.Add("nroCmp", nro)
+            datosQR.Add("importe", total)
+            datosQR.Add("moneda", "PES")
+            datosQR.Add("ctz", 1)
+            datosQR.Add("tipoDocRec", TipoDoc)
+            nro = 1
             If FF(2) <> "1" Then
-                CUIT = FF(2)
-                If CUIT = "" Then
-                    CUIT = "1"
+                nroTexto = FF(2)
+                If nroTexto = "" Then
+                    nroTexto = "1"
                 End If
-                CUIT = CUIT.Replace("-", "")
+                nroTexto = nroTexto.Replace("-", "")
 
-                ncuit = CLng(CUIT)
+                nro = CLng(nroTexto)
             End If
-            request.Add("nroDocRec", ncuit)
-            request.Add("tipoCodAut", "E")
-            request.Add("codAut", Fdatos(1))
-            Dim json As String = Newtonsoft.Json.JsonConvert.SerializeObject(request)
+            datosQR.Add("nroDocRec", nro)
+            datosQR.Add("tipoCodAut", "E")
+            datosQR.Add("codAut", Fdatos(1))
+            Dim json As String = Newtonsoft.Json.JsonConvert.SerializeObject(datosQR)
             ' ASCII encoding turns non-ASCII characters into '?', so every value in the JSON must
             ' be ASCII before Base64.
             Dim jsonBytes As Byte() = System.Text.Encoding.ASCII.GetBytes(json)
             Dim jsonBase64 As String = System.Convert.ToBase64String(jsonBytes)
             Dim url As String = "https://www.afip.gob.ar/fe/qr/?p="
-            Dim data As String = url + jsonBase64
-            QrCodeImgControl1.Text = data
+            Dim urlQR As String = url + jsonBase64
+            QrCodeImgControl1.Text = urlQR
             ' The control renders the QR from its Text. The image is cloned into PictureBox1
             ' before drawing.
             Dim imagenAnterior As System.Drawing.Image = PictureBox1.Image
