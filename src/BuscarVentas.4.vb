@@ -398,173 +398,173 @@ Partial Public Class BuscarVentas
         ' throw if that file is open elsewhere.
         Dim fs As New FileStream(Carpeta, FileMode.Create, FileAccess.Write, FileShare.None)
         Try
-        ImpFactura.Pdfw = PdfWriter.GetInstance(doc, fs)
-        doc.Open()
+            ImpFactura.Pdfw = PdfWriter.GetInstance(doc, fs)
+            doc.Open()
 
-        ImpFactura.Cb = ImpFactura.Pdfw.DirectContent
-        For i = 1 To PagTotal
-            doc.NewPage()
-            ImpFactura.ImpresionLineas()
-            ImpFactura.ImpresionTabla(i)
+            ImpFactura.Cb = ImpFactura.Pdfw.DirectContent
+            For i = 1 To PagTotal
+                doc.NewPage()
+                ImpFactura.ImpresionLineas()
+                ImpFactura.ImpresionTabla(i)
 
-            'CUERPO DE FACTURA
-            Dim bandera As Integer = 1
-            Dim iPosition As Integer
-            Dim fPosition As Integer
-            ' Slot indices past the last grid row are the reserved adjustment rows. The item loop
-            ' skips them, and they are printed on the last page.
-            iPosition = (i * 22)
-            fPosition = (i - 1) * 22
-            Dim IngProductos As Integer
+                'CUERPO DE FACTURA
+                Dim bandera As Integer = 1
+                Dim iPosition As Integer
+                Dim fPosition As Integer
+                ' Slot indices past the last grid row are the reserved adjustment rows. The item loop
+                ' skips them, and they are printed on the last page.
+                iPosition = (i * 22)
+                fPosition = (i - 1) * 22
+                Dim IngProductos As Integer
 
-            If iPosition < (DataGridView2.Rows.Count + Descuento) Then
-                IngProductos = iPosition
-            Else
-                IngProductos = DataGridView2.Rows.Count + Descuento
-            End If
-            Dim Neto As String
-            Dim Impiva As String
+                If iPosition < (DataGridView2.Rows.Count + Descuento) Then
+                    IngProductos = iPosition
+                Else
+                    IngProductos = DataGridView2.Rows.Count + Descuento
+                End If
+                Dim Neto As String
+                Dim Impiva As String
 
-            For j = fPosition To IngProductos - 1
-                If j <= (DataGridView2.Rows.Count - 1) Then
-                    ' Rows with a quantity (column 4) of zero or less are not printed and do not
-                    ' count toward Unitario.
-                    If DataGridView2.Item(4, j).Value.ToString > 0 Then
-                        If FF(0) = "Resp Inscripto" Then
-                            ' Resp Inscripto customers see prices net of 21% VAT. Unitario always
-                            ' accumulates gross price times quantity across pages.
-                            itemPrecio = FormatNumber(DataGridView2.Item(8, j).Value.ToString / 1.21, 2)
-                            itemPrecioUnitario = FormatNumber(CDbl(DataGridView2.Item(8, j).Value.ToString) * CDbl(DataGridView2.Item(4, j).Value.ToString) / 1.21, 2)
-                        Else
-                            itemPrecio = FormatNumber(DataGridView2.Item(8, j).Value.ToString, 2)
-                            itemPrecioUnitario = FormatNumber(CDbl(DataGridView2.Item(8, j).Value.ToString) * CDbl(DataGridView2.Item(4, j).Value.ToString), 2)
+                For j = fPosition To IngProductos - 1
+                    If j <= (DataGridView2.Rows.Count - 1) Then
+                        ' Rows with a quantity (column 4) of zero or less are not printed and do not
+                        ' count toward Unitario.
+                        If DataGridView2.Item(4, j).Value.ToString > 0 Then
+                            If FF(0) = "Resp Inscripto" Then
+                                ' Resp Inscripto customers see prices net of 21% VAT. Unitario always
+                                ' accumulates gross price times quantity across pages.
+                                itemPrecio = FormatNumber(DataGridView2.Item(8, j).Value.ToString / 1.21, 2)
+                                itemPrecioUnitario = FormatNumber(CDbl(DataGridView2.Item(8, j).Value.ToString) * CDbl(DataGridView2.Item(4, j).Value.ToString) / 1.21, 2)
+                            Else
+                                itemPrecio = FormatNumber(DataGridView2.Item(8, j).Value.ToString, 2)
+                                itemPrecioUnitario = FormatNumber(CDbl(DataGridView2.Item(8, j).Value.ToString) * CDbl(DataGridView2.Item(4, j).Value.ToString), 2)
+                            End If
+                            ImpFactura.ImpresionTablaItem(Microsoft.VisualBasic.Left(DataGridView2.Item(3, j).Value.ToString, 80), DataGridView2.Item(2, j).Value.ToString, DataGridView2.Item(4, j).Value.ToString, itemPrecio, itemPrecioUnitario, "Unidades")
+                            Unitario = Unitario + (CDbl(DataGridView2.Item(8, j).Value.ToString) * CDbl(DataGridView2.Item(4, j).Value.ToString))
                         End If
-                        ImpFactura.ImpresionTablaItem(Microsoft.VisualBasic.Left(DataGridView2.Item(3, j).Value.ToString, 80), DataGridView2.Item(2, j).Value.ToString, DataGridView2.Item(4, j).Value.ToString, itemPrecio, itemPrecioUnitario, "Unidades")
-                        Unitario = Unitario + (CDbl(DataGridView2.Item(8, j).Value.ToString) * CDbl(DataGridView2.Item(4, j).Value.ToString))
+
                     End If
+                Next
+
+                ' Adjustments are printed only on the last page and applied in this order, so each one
+                ' works on the amount left by the previous one. With 1000, 10% discount and 10%
+                ' surcharge: 1000 gives 900, then 990.
+                If i = PagTotal Then
+                    If Desc.Text <> 0 Then
+                        itemTotal = Unitario * Desc.Text / 100
+                        Unitario = Unitario - itemTotal
+                        If FF(0) = "Resp Inscripto" Then
+                            itemPrecio = FormatNumber(itemTotal / 1.21, 2)
+                        Else
+                            itemPrecio = FormatNumber(itemTotal, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + itemPrecio, "")
+                    End If
+                    If Recarg.Text <> 0 Then
+                        itemTotal = Unitario * Recarg.Text / 100
+                        Unitario = Unitario + itemTotal
+
+                        If FF(0) = "Resp Inscripto" Then
+                            itemPrecio = FormatNumber(itemTotal / 1.21, 2)
+                        Else
+                            itemPrecio = FormatNumber(itemTotal, 2)
+                        End If
+
+                        ImpFactura.ImpresionTablaItem("Recargo", "", "", "", itemPrecio, "")
+                    End If
+                    If ImpDesc.Text <> 0 Then
+                        itemTotal = ImpDesc.Text
+                        Unitario = Unitario - itemTotal
+
+                        If FF(0) = "Resp Inscripto" Then
+                            itemPrecio = FormatNumber(itemTotal / 1.21, 2)
+                        Else
+                            itemPrecio = FormatNumber(itemTotal, 2)
+                        End If
+
+                        ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + itemPrecio, "")
+                    End If
+                    If ImpRec.Text <> 0 Then
+                        itemTotal = ImpRec.Text
+                        Unitario = Unitario + itemTotal
+                        If FF(0) = "Resp Inscripto" Then
+                            itemPrecio = FormatNumber(itemTotal / 1.21, 2)
+                        Else
+                            itemPrecio = FormatNumber(itemTotal, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Recargo", "", "", "", itemPrecio, "")
+                    End If
+                    ' Any gap between the form's total and the recomputed amount is printed as
+                    ' "Redondeo", so the printed lines add up to TotFinal.
+                    If TotFinal.Text <> Unitario Then
+                        itemPrecio = FormatNumber(TotFinal.Text - Unitario, 2)
+                        If FF(0) = "Resp Inscripto" Then
+                            itemPrecio = FormatNumber(itemPrecio / 1.21, 2)
+                        Else
+                            itemPrecio = FormatNumber(itemPrecio, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Redondeo", "", "", "", itemPrecio, "")
+                    End If
+                End If
+
+                'Fin de tabla datos
+                ImpFactura.FinTabla()
+                'Impresion de datos Cliente
+                Dim Numero As String
+                ImpFactura.Cb.BeginText()
+                ImpFactura.Cb.SetColorFill(BaseColor.BLACK)
+                ' A document of "1" means an anonymous consumer, so no customer data is printed.
+                If FF(2) <> "1" Then
+                    If FF(0) = "Resp Inscripto" Then
+                        ImpFactura.ImpresionCliente("CUIT", FF(1), "", "Responsable Inscripto", FF(2), "", "", "")
+                    Else
+                        ImpFactura.ImpresionCliente("DNI", FF(1), "", "Consumidor Final", FF(2), "", "", "")
+                    End If
+                Else
+
+                    'Imprimo Comprobante 
+                    ImpFactura.ImpresionCliente("DNI", "", "", "Consumidor Final", "", "", "", "")
 
                 End If
+
+                Numero = Fdatos(3)
+                Numero = Numero.PadLeft(8, "0")
+
+                ' Computed as in FactAfip2, so the printed totals match what was authorized.
+                Neto = FormatNumber(TotFinal.Text / 1.21, 2)
+                Impiva = FormatNumber(TotFinal.Text - Neto, 2)
+                If Velocidad = "Monotributo" Then
+                    ImpFactura.ImpresionEncabezado("Factura C", "011", Numero, System.DateTime.Now.ToShortDateString.ToString())
+                    If i = PagTotal Then ImpFactura.ImpresionTotales("Factura C", Neto, Impiva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                Else
+                    If FF(0) = "Resp Inscripto" Then
+                        ImpFactura.ImpresionEncabezado("Factura A", "001", Numero, System.DateTime.Now.ToShortDateString.ToString())
+                        If i = PagTotal Then ImpFactura.ImpresionTotales("Factura A", Neto, Impiva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                    Else
+                        ImpFactura.ImpresionEncabezado("Factura B", "006", Numero, System.DateTime.Now.ToShortDateString.ToString())
+                        If i = PagTotal Then ImpFactura.ImpresionTotales("Factura B", Neto, Impiva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                    End If
+                End If
+                Numero = Fdatos(4).Replace("*", "")
+                ImpFactura.ImpresionBaja(i, PagTotal, "")
+                ImpFactura.ImpresionFiscal(Numero, Fdatos(1), Fdatos(2))
+
+                ImpFactura.Cb.EndText()
+                ' The barcode image is re-encoded as JPEG and placed on every page at 100% scale,
+                ' 40,60 points from the lower left.
+                Dim jpg1_aux As New MemoryStream
+                PictureBox1.Image.Save(jpg1_aux, System.Drawing.Imaging.ImageFormat.Jpeg)
+                Dim bytes_jpg1() As Byte
+                bytes_jpg1 = jpg1_aux.GetBuffer()
+                Dim jpg1 As iTextSharp.text.Image
+                jpg1 = iTextSharp.text.Image.GetInstance(bytes_jpg1)
+                jpg1.ScalePercent(100)
+                jpg1.SetAbsolutePosition(40, 60)
+                doc.Add(jpg1)
+                ImpFactura.Pdfw.Flush()
             Next
 
-            ' Adjustments are printed only on the last page and applied in this order, so each one
-            ' works on the amount left by the previous one. With 1000, 10% discount and 10%
-            ' surcharge: 1000 gives 900, then 990.
-            If i = PagTotal Then
-                If Desc.Text <> 0 Then
-                    itemTotal = Unitario * Desc.Text / 100
-                    Unitario = Unitario - itemTotal
-                    If FF(0) = "Resp Inscripto" Then
-                        itemPrecio = FormatNumber(itemTotal / 1.21, 2)
-                    Else
-                        itemPrecio = FormatNumber(itemTotal, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + itemPrecio, "")
-                End If
-                If Recarg.Text <> 0 Then
-                    itemTotal = Unitario * Recarg.Text / 100
-                    Unitario = Unitario + itemTotal
-
-                    If FF(0) = "Resp Inscripto" Then
-                        itemPrecio = FormatNumber(itemTotal / 1.21, 2)
-                    Else
-                        itemPrecio = FormatNumber(itemTotal, 2)
-                    End If
-
-                    ImpFactura.ImpresionTablaItem("Recargo", "", "", "", itemPrecio, "")
-                End If
-                If ImpDesc.Text <> 0 Then
-                    itemTotal = ImpDesc.Text
-                    Unitario = Unitario - itemTotal
-
-                    If FF(0) = "Resp Inscripto" Then
-                        itemPrecio = FormatNumber(itemTotal / 1.21, 2)
-                    Else
-                        itemPrecio = FormatNumber(itemTotal, 2)
-                    End If
-
-                    ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + itemPrecio, "")
-                End If
-                If ImpRec.Text <> 0 Then
-                    itemTotal = ImpRec.Text
-                    Unitario = Unitario + itemTotal
-                    If FF(0) = "Resp Inscripto" Then
-                        itemPrecio = FormatNumber(itemTotal / 1.21, 2)
-                    Else
-                        itemPrecio = FormatNumber(itemTotal, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Recargo", "", "", "", itemPrecio, "")
-                End If
-                ' Any gap between the form's total and the recomputed amount is printed as
-                ' "Redondeo", so the printed lines add up to TotFinal.
-                If TotFinal.Text <> Unitario Then
-                    itemPrecio = FormatNumber(TotFinal.Text - Unitario, 2)
-                    If FF(0) = "Resp Inscripto" Then
-                        itemPrecio = FormatNumber(itemPrecio / 1.21, 2)
-                    Else
-                        itemPrecio = FormatNumber(itemPrecio, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Redondeo", "", "", "", itemPrecio, "")
-                End If
-            End If
-
-            'Fin de tabla datos
-            ImpFactura.FinTabla()
-            'Impresion de datos Cliente
-            Dim Numero As String
-            ImpFactura.Cb.BeginText()
-            ImpFactura.Cb.SetColorFill(BaseColor.BLACK)
-            ' A document of "1" means an anonymous consumer, so no customer data is printed.
-            If FF(2) <> "1" Then
-                If FF(0) = "Resp Inscripto" Then
-                    ImpFactura.ImpresionCliente("CUIT", FF(1), "", "Responsable Inscripto", FF(2), "", "", "")
-                Else
-                    ImpFactura.ImpresionCliente("DNI", FF(1), "", "Consumidor Final", FF(2), "", "", "")
-                End If
-            Else
-
-                'Imprimo Comprobante 
-                ImpFactura.ImpresionCliente("DNI", "", "", "Consumidor Final", "", "", "", "")
-
-            End If
-
-            Numero = Fdatos(3)
-            Numero = Numero.PadLeft(8, "0")
-
-            ' Computed as in FactAfip2, so the printed totals match what was authorized.
-            Neto = FormatNumber(TotFinal.Text / 1.21, 2)
-            Impiva = FormatNumber(TotFinal.Text - Neto, 2)
-            If Velocidad = "Monotributo" Then
-                ImpFactura.ImpresionEncabezado("Factura C", "011", Numero, System.DateTime.Now.ToShortDateString.ToString())
-                If i = PagTotal Then ImpFactura.ImpresionTotales("Factura C", Neto, Impiva, TotFinal.Text, LeyIB, Leyenda, Ley147)
-            Else
-                If FF(0) = "Resp Inscripto" Then
-                    ImpFactura.ImpresionEncabezado("Factura A", "001", Numero, System.DateTime.Now.ToShortDateString.ToString())
-                    If i = PagTotal Then ImpFactura.ImpresionTotales("Factura A", Neto, Impiva, TotFinal.Text, LeyIB, Leyenda, Ley147)
-                Else
-                    ImpFactura.ImpresionEncabezado("Factura B", "006", Numero, System.DateTime.Now.ToShortDateString.ToString())
-                    If i = PagTotal Then ImpFactura.ImpresionTotales("Factura B", Neto, Impiva, TotFinal.Text, LeyIB, Leyenda, Ley147)
-                End If
-            End If
-            Numero = Fdatos(4).Replace("*", "")
-            ImpFactura.ImpresionBaja(i, PagTotal, "")
-            ImpFactura.ImpresionFiscal(Numero, Fdatos(1), Fdatos(2))
-
-            ImpFactura.Cb.EndText()
-            ' The barcode image is re-encoded as JPEG and placed on every page at 100% scale,
-            ' 40,60 points from the lower left.
-            Dim jpg1_aux As New MemoryStream
-            PictureBox1.Image.Save(jpg1_aux, System.Drawing.Imaging.ImageFormat.Jpeg)
-            Dim bytes_jpg1() As Byte
-            bytes_jpg1 = jpg1_aux.GetBuffer()
-            Dim jpg1 As iTextSharp.text.Image
-            jpg1 = iTextSharp.text.Image.GetInstance(bytes_jpg1)
-            jpg1.ScalePercent(100)
-            jpg1.SetAbsolutePosition(40, 60)
-            doc.Add(jpg1)
-            ImpFactura.Pdfw.Flush()
-        Next
-
-        doc.Close()
+            doc.Close()
         Catch
             fs.Close()
             Throw

@@ -355,159 +355,159 @@ Partial Public Class BuscarVentas
         Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 72.0F, 72.0F, 72.0F, 72.0F)
         Dim fs As New FileStream(NombreCompleto, FileMode.Create, FileAccess.Write, FileShare.None)
         Try
-        ImpFactura.Pdfw = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
-        doc.Open()
-        ImpFactura.Cb = ImpFactura.Pdfw.DirectContent
-        For k As Integer = 1 To hojas
-            doc.NewPage()
-            ImpFactura.ImpresionLineas()
-            ImpFactura.ImpresionTabla(k)
-            Dim Orden As Integer
-            Dim Hasta As Integer
-            Orden = 1
-            Dim desde As Integer
-            desde = k * 22
-            Dim Fin As Integer
-            Fin = (k - 1) * 22
-            ' Row positions past the grid count are the slots reserved for the summary lines. They
-            ' are skipped here, and the summary lines are printed after the items on the last
-            ' page.
-            If desde < DataGridView2.Rows.Count + Tres Then
-                Hasta = desde
-            Else
-                Hasta = DataGridView2.Rows.Count + Tres
-            End If
-            For Fila As Integer = Fin To Hasta - 1
-                If Fila <= DataGridView2.Rows.Count - 1 Then
-                    ' Rows with a zero quantity in column 4 are not printed and are not counted in
-                    ' tot.
-                    If DataGridView2.Item(4, Fila).Value.ToString > 0 Then
-                        If FF(0) = "Resp Inscripto" Then
-                            ' Resp Inscripto customers see prices without IVA (/1.21), while
-                            ' others see the final price. tot always accumulates final prices.
-                            Subtot = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString / 1.21, 2)
-                            Impneto = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString * DataGridView2.Item(4, Fila).Value.ToString / 1.21, 2)
-                        Else
-                            Subtot = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString, 2)
-                            Impneto = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString * DataGridView2.Item(4, Fila).Value.ToString, 2)
+            ImpFactura.Pdfw = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
+            doc.Open()
+            ImpFactura.Cb = ImpFactura.Pdfw.DirectContent
+            For k As Integer = 1 To hojas
+                doc.NewPage()
+                ImpFactura.ImpresionLineas()
+                ImpFactura.ImpresionTabla(k)
+                Dim Orden As Integer
+                Dim Hasta As Integer
+                Orden = 1
+                Dim desde As Integer
+                desde = k * 22
+                Dim Fin As Integer
+                Fin = (k - 1) * 22
+                ' Row positions past the grid count are the slots reserved for the summary lines. They
+                ' are skipped here, and the summary lines are printed after the items on the last
+                ' page.
+                If desde < DataGridView2.Rows.Count + Tres Then
+                    Hasta = desde
+                Else
+                    Hasta = DataGridView2.Rows.Count + Tres
+                End If
+                For Fila As Integer = Fin To Hasta - 1
+                    If Fila <= DataGridView2.Rows.Count - 1 Then
+                        ' Rows with a zero quantity in column 4 are not printed and are not counted in
+                        ' tot.
+                        If DataGridView2.Item(4, Fila).Value.ToString > 0 Then
+                            If FF(0) = "Resp Inscripto" Then
+                                ' Resp Inscripto customers see prices without IVA (/1.21), while
+                                ' others see the final price. tot always accumulates final prices.
+                                Subtot = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString / 1.21, 2)
+                                Impneto = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString * DataGridView2.Item(4, Fila).Value.ToString / 1.21, 2)
+                            Else
+                                Subtot = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString, 2)
+                                Impneto = FormatNumber(DataGridView2.Item(8, Fila).Value.ToString * DataGridView2.Item(4, Fila).Value.ToString, 2)
+                            End If
+                            ImpFactura.ImpresionTablaItem(Strings.Left(DataGridView2.Item(3, Fila).Value.ToString, 80), DataGridView2.Item(2, Fila).Value.ToString, DataGridView2.Item(4, Fila).Value.ToString, Subtot, Impneto, "Unidades")
+                            tot = tot + DataGridView2.Item(8, Fila).Value.ToString * DataGridView2.Item(4, Fila).Value.ToString
                         End If
-                        ImpFactura.ImpresionTablaItem(Strings.Left(DataGridView2.Item(3, Fila).Value.ToString, 80), DataGridView2.Item(2, Fila).Value.ToString, DataGridView2.Item(4, Fila).Value.ToString, Subtot, Impneto, "Unidades")
-                        tot = tot + DataGridView2.Item(8, Fila).Value.ToString * DataGridView2.Item(4, Fila).Value.ToString
                     End If
-                End If
-            Next
-            If k = hojas Then
-                ' The order matters: the percentage surcharge applies to the already discounted
-                ' total, and the fixed amounts come last. For example, 1000 with 10% off and 5%
-                ' extra gives 900, then 945.
-                If Desc.Text <> 0 Then
-                    ImpDescRec = (tot * Desc.Text) / 100
-                    tot = tot - ImpDescRec
-                    If FF(0) = "Resp Inscripto" Then
-                        Subtot = FormatNumber(ImpDescRec / 1.21, 2)
-                    Else
-                        Subtot = FormatNumber(ImpDescRec, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + Subtot, "")
-                End If
-                If Recarg.Text <> 0 Then
-                    ImpDescRec = (tot * Recarg.Text) / 100
-                    tot = tot + ImpDescRec
-                    If FF(0) = "Resp Inscripto" Then
-                        Subtot = FormatNumber(ImpDescRec / 1.21, 2)
-                    Else
-                        Subtot = FormatNumber(ImpDescRec, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Recargo", "", "", "", Subtot, "")
-                End If
-                If ImpDesc.Text <> 0 Then
-                    ImpDescRec = ImpDesc.Text
-                    tot = tot - ImpDescRec
-                    If FF(0) = "Resp Inscripto" Then
-                        Subtot = FormatNumber(ImpDescRec / 1.21, 2)
-                    Else
-                        Subtot = FormatNumber(ImpDescRec, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + Subtot, "")
-                End If
-                If ImpRec.Text <> 0 Then
-                    ImpDescRec = ImpRec.Text
-                    tot = tot + ImpDescRec
-                    If FF(0) = "Resp Inscripto" Then
-                        Subtot = FormatNumber(ImpDescRec / 1.21, 2)
-                    Else
-                        Subtot = FormatNumber(ImpDescRec, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Recargo", "", "", "", Subtot, "")
-                End If
-                ' The Redondeo line carries whatever separates the entered TotFinal from the
-                ' computed tot, so the printed lines add up to the authorised total.
-                If TotFinal.Text <> tot Then
-                    Subtot = FormatNumber(TotFinal.Text - tot, 2)
-                    If FF(0) = "Resp Inscripto" Then
-                        Subtot = FormatNumber(Subtot / 1.21, 2)
-                    Else
-                        Subtot = FormatNumber(Subtot, 2)
-                    End If
-                    ImpFactura.ImpresionTablaItem("Redondeo", "", "", "", Subtot, "")
-                End If
-
-            End If
-            ImpFactura.FinTabla()
-            ImpFactura.Cb.BeginText()
-            ImpFactura.Cb.SetColorFill(iTextSharp.text.BaseColor.BLACK)
-            ' The document number "1" is treated as an anonymous consumer, so no name or document
-            ' is printed.
-            If FF(2) <> "1" Then
-                If FF(0) = "Resp Inscripto" Then
-                    ImpFactura.ImpresionCliente("CUIT", FF(1), "", "Responsable Inscripto", FF(2), "", "", "")
-                Else
-                    ImpFactura.ImpresionCliente("DNI", FF(1), "", "Consumidor Final", FF(2), "", "", "")
-                End If
-            Else
-                ImpFactura.ImpresionCliente("DNI", "", "", "Consumidor Final", "", "", "", "")
-            End If
-            NroFact = Fdatos(3)
-            NroFact = NroFact.PadLeft(8, "0")
-            ' The totals repeat the same 1.21 split that FactAfip2 sent to the service.
-            Impneto = FormatNumber(TotFinal.Text / 1.21, 2)
-            Iva = FormatNumber(TotFinal.Text - Impneto, 2)
-            If Velocidad = "Monotributo" Then
-                ImpFactura.ImpresionEncabezado("Factura C", "011", NroFact, Date.Now.ToShortDateString.ToString())
+                Next
                 If k = hojas Then
-                    ImpFactura.ImpresionTotales("Factura C", Impneto, Iva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                    ' The order matters: the percentage surcharge applies to the already discounted
+                    ' total, and the fixed amounts come last. For example, 1000 with 10% off and 5%
+                    ' extra gives 900, then 945.
+                    If Desc.Text <> 0 Then
+                        ImpDescRec = (tot * Desc.Text) / 100
+                        tot = tot - ImpDescRec
+                        If FF(0) = "Resp Inscripto" Then
+                            Subtot = FormatNumber(ImpDescRec / 1.21, 2)
+                        Else
+                            Subtot = FormatNumber(ImpDescRec, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + Subtot, "")
+                    End If
+                    If Recarg.Text <> 0 Then
+                        ImpDescRec = (tot * Recarg.Text) / 100
+                        tot = tot + ImpDescRec
+                        If FF(0) = "Resp Inscripto" Then
+                            Subtot = FormatNumber(ImpDescRec / 1.21, 2)
+                        Else
+                            Subtot = FormatNumber(ImpDescRec, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Recargo", "", "", "", Subtot, "")
+                    End If
+                    If ImpDesc.Text <> 0 Then
+                        ImpDescRec = ImpDesc.Text
+                        tot = tot - ImpDescRec
+                        If FF(0) = "Resp Inscripto" Then
+                            Subtot = FormatNumber(ImpDescRec / 1.21, 2)
+                        Else
+                            Subtot = FormatNumber(ImpDescRec, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Descuento", "", "", "", "-" + Subtot, "")
+                    End If
+                    If ImpRec.Text <> 0 Then
+                        ImpDescRec = ImpRec.Text
+                        tot = tot + ImpDescRec
+                        If FF(0) = "Resp Inscripto" Then
+                            Subtot = FormatNumber(ImpDescRec / 1.21, 2)
+                        Else
+                            Subtot = FormatNumber(ImpDescRec, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Recargo", "", "", "", Subtot, "")
+                    End If
+                    ' The Redondeo line carries whatever separates the entered TotFinal from the
+                    ' computed tot, so the printed lines add up to the authorised total.
+                    If TotFinal.Text <> tot Then
+                        Subtot = FormatNumber(TotFinal.Text - tot, 2)
+                        If FF(0) = "Resp Inscripto" Then
+                            Subtot = FormatNumber(Subtot / 1.21, 2)
+                        Else
+                            Subtot = FormatNumber(Subtot, 2)
+                        End If
+                        ImpFactura.ImpresionTablaItem("Redondeo", "", "", "", Subtot, "")
+                    End If
+
                 End If
-            Else
-                If FF(0) = "Resp Inscripto" Then
-                    ImpFactura.ImpresionEncabezado("Factura A", "001", NroFact, Date.Now.ToShortDateString.ToString())
-                    If k = hojas Then
-                        ImpFactura.ImpresionTotales("Factura A", Impneto, Iva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                ImpFactura.FinTabla()
+                ImpFactura.Cb.BeginText()
+                ImpFactura.Cb.SetColorFill(iTextSharp.text.BaseColor.BLACK)
+                ' The document number "1" is treated as an anonymous consumer, so no name or document
+                ' is printed.
+                If FF(2) <> "1" Then
+                    If FF(0) = "Resp Inscripto" Then
+                        ImpFactura.ImpresionCliente("CUIT", FF(1), "", "Responsable Inscripto", FF(2), "", "", "")
+                    Else
+                        ImpFactura.ImpresionCliente("DNI", FF(1), "", "Consumidor Final", FF(2), "", "", "")
                     End If
                 Else
-                    ImpFactura.ImpresionEncabezado("Factura B", "006", NroFact, Date.Now.ToShortDateString.ToString())
+                    ImpFactura.ImpresionCliente("DNI", "", "", "Consumidor Final", "", "", "", "")
+                End If
+                NroFact = Fdatos(3)
+                NroFact = NroFact.PadLeft(8, "0")
+                ' The totals repeat the same 1.21 split that FactAfip2 sent to the service.
+                Impneto = FormatNumber(TotFinal.Text / 1.21, 2)
+                Iva = FormatNumber(TotFinal.Text - Impneto, 2)
+                If Velocidad = "Monotributo" Then
+                    ImpFactura.ImpresionEncabezado("Factura C", "011", NroFact, Date.Now.ToShortDateString.ToString())
                     If k = hojas Then
-                        ImpFactura.ImpresionTotales("Factura B", Impneto, Iva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                        ImpFactura.ImpresionTotales("Factura C", Impneto, Iva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                    End If
+                Else
+                    If FF(0) = "Resp Inscripto" Then
+                        ImpFactura.ImpresionEncabezado("Factura A", "001", NroFact, Date.Now.ToShortDateString.ToString())
+                        If k = hojas Then
+                            ImpFactura.ImpresionTotales("Factura A", Impneto, Iva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                        End If
+                    Else
+                        ImpFactura.ImpresionEncabezado("Factura B", "006", NroFact, Date.Now.ToShortDateString.ToString())
+                        If k = hojas Then
+                            ImpFactura.ImpresionTotales("Factura B", Impneto, Iva, TotFinal.Text, LeyIB, Leyenda, Ley147)
+                        End If
                     End If
                 End If
-            End If
-            Dim codigo As String
-            codigo = Fdatos(4).Replace("*", "")
-            ImpFactura.ImpresionBaja(k, hojas, "")
-            ImpFactura.ImpresionFiscal(codigo, Fdatos(1), Fdatos(2))
-            ImpFactura.Cb.EndText()
-            ' The barcode is re-encoded as JPEG and placed at the same position on every page.
-            Dim ms As New MemoryStream()
-            PictureBox1.Image.Save(ms, Imaging.ImageFormat.Jpeg)
-            Dim byteImage() As Byte = ms.GetBuffer()
-            Dim Imagen As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(byteImage)
-            Imagen.ScalePercent(100)
-            Imagen.SetAbsolutePosition(40, 60)
-            doc.Add(Imagen)
-            ImpFactura.Pdfw.Flush()
-        Next
-        doc.Close()
-        ImpFactura.Pdfw = Nothing
-        doc = Nothing
+                Dim codigo As String
+                codigo = Fdatos(4).Replace("*", "")
+                ImpFactura.ImpresionBaja(k, hojas, "")
+                ImpFactura.ImpresionFiscal(codigo, Fdatos(1), Fdatos(2))
+                ImpFactura.Cb.EndText()
+                ' The barcode is re-encoded as JPEG and placed at the same position on every page.
+                Dim ms As New MemoryStream()
+                PictureBox1.Image.Save(ms, Imaging.ImageFormat.Jpeg)
+                Dim byteImage() As Byte = ms.GetBuffer()
+                Dim Imagen As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(byteImage)
+                Imagen.ScalePercent(100)
+                Imagen.SetAbsolutePosition(40, 60)
+                doc.Add(Imagen)
+                ImpFactura.Pdfw.Flush()
+            Next
+            doc.Close()
+            ImpFactura.Pdfw = Nothing
+            doc = Nothing
         Finally
             fs.Dispose()
         End Try

@@ -69,159 +69,159 @@ Public Class CITIVentas
                 Dim objWriter2 As StreamWriter
                 objWriter2 = New StreamWriter(sRuta & sArchivo2)
                 Try
-                Dim Fecha As Date
-                Dim TextoAEscribir As String
-                Dim singuino As String
-                For ii = 0 To tabla.Rows.Count - 1
-                    ' The date goes through ToString and CDate, so it relies on the current
-                    ' culture parsing its own output.
-                    Fecha = CDate(tabla.Rows(ii).Item("Fecha").ToString)
+                    Dim Fecha As Date
+                    Dim TextoAEscribir As String
+                    Dim singuino As String
+                    For ii = 0 To tabla.Rows.Count - 1
+                        ' The date goes through ToString and CDate, so it relies on the current
+                        ' culture parsing its own output.
+                        Fecha = CDate(tabla.Rows(ii).Item("Fecha").ToString)
 
 
-                    FActura.TipoComprobante = tabla.Rows(ii).Item("TipoComp").ToString
-                    ' PadLeft never truncates, so a value longer than the width makes the line
-                    ' longer and moves every field after it. The same holds for every
-                    ' PadLeft/PadRight below.
-                    FActura.TipoComprobante = FActura.TipoComprobante.PadLeft(3, "0")
+                        FActura.TipoComprobante = tabla.Rows(ii).Item("TipoComp").ToString
+                        ' PadLeft never truncates, so a value longer than the width makes the line
+                        ' longer and moves every field after it. The same holds for every
+                        ' PadLeft/PadRight below.
+                        FActura.TipoComprobante = FActura.TipoComprobante.PadLeft(3, "0")
 
-                    ' Impresora comes from the Parametros row read at Load. The alicuota loop
-                    ' applies the same remap, so rows in both files keep matching codes.
-                    If Impresora = "EPSON 1GEN" Then
-                        If FActura.TipoComprobante = "083" Then
-                            FActura.TipoComprobante = "082"
+                        ' Impresora comes from the Parametros row read at Load. The alicuota loop
+                        ' applies the same remap, so rows in both files keep matching codes.
+                        If Impresora = "EPSON 1GEN" Then
+                            If FActura.TipoComprobante = "083" Then
+                                FActura.TipoComprobante = "082"
+                            End If
                         End If
-                    End If
 
 
-                    FActura.PuntoVentas = tabla.Rows(ii).Item("PuntoVta").ToString
-                    FActura.PuntoVentas = FActura.PuntoVentas.PadLeft(5, "0")
+                        FActura.PuntoVentas = tabla.Rows(ii).Item("PuntoVta").ToString
+                        FActura.PuntoVentas = FActura.PuntoVentas.PadLeft(5, "0")
 
-                    FActura.NumeroComprobante = tabla.Rows(ii).Item("NumeroComp").ToString
-                    FActura.NumeroComprobante = FActura.NumeroComprobante.PadLeft(20, "0")
+                        FActura.NumeroComprobante = tabla.Rows(ii).Item("NumeroComp").ToString
+                        FActura.NumeroComprobante = FActura.NumeroComprobante.PadLeft(20, "0")
 
-                    FActura.CodDocumento = Val(tabla.Rows(ii).Item("TipoDoc").ToString)
-                    ' Val turns an empty value into 0. Left keeps at most two characters, and
-                    ' nothing pads a one-digit code.
-                    FActura.CodDocumento = Strings.Left(FActura.CodDocumento, 2)
+                        FActura.CodDocumento = Val(tabla.Rows(ii).Item("TipoDoc").ToString)
+                        ' Val turns an empty value into 0. Left keeps at most two characters, and
+                        ' nothing pads a one-digit code.
+                        FActura.CodDocumento = Strings.Left(FActura.CodDocumento, 2)
 
-                    FActura.NumDocumento = tabla.Rows(ii).Item("NumDoc").ToString
-                    ' An empty document number becomes "1", padded to 19 zeros and a 1.
-                    If FActura.NumDocumento = "" Then
-                        FActura.NumDocumento = "1"
-                    End If
-                    FActura.NumDocumento = FActura.NumDocumento.PadLeft(20, "0")
-                    ' This must run after the NumDocumento padding, because it overwrites the
-                    ' number and the document code for nameless buyers.
-                    If tabla.Rows(ii).Item("ApellidoyNombre").ToString = "" Then
-                        FActura.ApellidoyNombre = "Consumidor Final"
-                        FActura.NumDocumento = "00000000000"
+                        FActura.NumDocumento = tabla.Rows(ii).Item("NumDoc").ToString
+                        ' An empty document number becomes "1", padded to 19 zeros and a 1.
+                        If FActura.NumDocumento = "" Then
+                            FActura.NumDocumento = "1"
+                        End If
                         FActura.NumDocumento = FActura.NumDocumento.PadLeft(20, "0")
-                        FActura.CodDocumento = "99"
-                    Else
-                        ' The name is cut to 30 before the letter swaps. Each swap is one
-                        ' character for one, so PadRight below always yields exactly 30.
-                        FActura.ApellidoyNombre = Strings.Left(tabla.Rows(ii).Item("ApellidoyNombre").ToString, 30)
-                    End If
-                    ' StreamWriter writes UTF-8, and any character left outside ASCII takes more
-                    ' than one byte, widening the line in bytes.
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Ñ", "N")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("ñ", "n")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("á", "a")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("é", "e")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("í", "i")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("ó", "o")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("ú", "u")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Á", "A")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("É", "E")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Í", "I")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Ó", "O")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Ú", "U")
-                    FActura.ApellidoyNombre = FActura.ApellidoyNombre.PadRight(30, " ")
-
-                    ' FormatNumber fixes two decimals, and stripping both "." and "," leaves whole
-                    ' cents whatever separators the culture uses: 1234.5 becomes "1,234.50", then
-                    ' "123450", then "000000000123450".
-                    FActura.TotalFinal = FormatNumber(tabla.Rows(ii).Item("Total").ToString, 2)
-                    FActura.TotalFinal = FActura.TotalFinal.Replace(".", "")
-                    FActura.TotalFinal = FActura.TotalFinal.Replace(",", "")
-                    FActura.TotalFinal = FActura.TotalFinal.PadLeft(15, "0")
-
-                    ' Fifteen zeros stand for a zero amount in each unused amount field; seven go
-                    ' here and one more after the constants.
-                    singuino = "000000000000000"
-                    TextoAEscribir = Fecha.ToString("yyyyMMdd")
-                    TextoAEscribir += FActura.TipoComprobante
-                    TextoAEscribir += FActura.PuntoVentas
-                    TextoAEscribir += FActura.NumeroComprobante
-                    ' The same 20-digit number fills two consecutive fields; dropping one shifts
-                    ' every later column.
-                    TextoAEscribir += FActura.NumeroComprobante
-                    TextoAEscribir += FActura.CodDocumento
-                    TextoAEscribir += FActura.NumDocumento
-                    TextoAEscribir += FActura.ApellidoyNombre
-                    TextoAEscribir += FActura.TotalFinal
-                    TextoAEscribir += singuino
-                    TextoAEscribir += singuino
-                    TextoAEscribir += singuino
-                    TextoAEscribir += singuino
-                    TextoAEscribir += singuino
-                    TextoAEscribir += singuino
-                    TextoAEscribir += singuino
-                    TextoAEscribir += "PES"
-                    TextoAEscribir += "0001000000"
-                    TextoAEscribir += "1"
-                    TextoAEscribir += "0"
-                    TextoAEscribir += singuino
-                    ' A voucher remapped to "082" above still falls in this set and gets eight
-                    ' zeros instead of a date.
-                    If FActura.TipoComprobante = "081" Or FActura.TipoComprobante = "082" Or FActura.TipoComprobante = "083" Or FActura.TipoComprobante = "110" Then
-                        TextoAEscribir += "00000000"
-                    Else
-                        TextoAEscribir += Fecha.ToString("yyyyMMdd")
-                    End If
-                    objWriter.WriteLine(TextoAEscribir)
-                Next
-                objWriter.Close()
-                ' This loop walks the same rows in the same order as the first, so alicuota line i
-                ' belongs to voucher line i.
-                For i = 0 To tabla.Rows.Count - 1
-
-                    FActura.TipoComprobante = tabla.Rows(i).Item("TipoComp").ToString
-                    FActura.TipoComprobante = FActura.TipoComprobante.PadLeft(3, "0")
-
-                    If Impresora = "EPSON 1GEN" Then
-                        If FActura.TipoComprobante = "083" Then
-                            FActura.TipoComprobante = "082"
+                        ' This must run after the NumDocumento padding, because it overwrites the
+                        ' number and the document code for nameless buyers.
+                        If tabla.Rows(ii).Item("ApellidoyNombre").ToString = "" Then
+                            FActura.ApellidoyNombre = "Consumidor Final"
+                            FActura.NumDocumento = "00000000000"
+                            FActura.NumDocumento = FActura.NumDocumento.PadLeft(20, "0")
+                            FActura.CodDocumento = "99"
+                        Else
+                            ' The name is cut to 30 before the letter swaps. Each swap is one
+                            ' character for one, so PadRight below always yields exactly 30.
+                            FActura.ApellidoyNombre = Strings.Left(tabla.Rows(ii).Item("ApellidoyNombre").ToString, 30)
                         End If
-                    End If
+                        ' StreamWriter writes UTF-8, and any character left outside ASCII takes more
+                        ' than one byte, widening the line in bytes.
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Ñ", "N")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("ñ", "n")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("á", "a")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("é", "e")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("í", "i")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("ó", "o")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("ú", "u")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Á", "A")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("É", "E")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Í", "I")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Ó", "O")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.Replace("Ú", "U")
+                        FActura.ApellidoyNombre = FActura.ApellidoyNombre.PadRight(30, " ")
 
-                    FActura.PuntoVentas = tabla.Rows(i).Item("PuntoVta").ToString
-                    FActura.PuntoVentas = FActura.PuntoVentas.PadLeft(5, "0")
+                        ' FormatNumber fixes two decimals, and stripping both "." and "," leaves whole
+                        ' cents whatever separators the culture uses: 1234.5 becomes "1,234.50", then
+                        ' "123450", then "000000000123450".
+                        FActura.TotalFinal = FormatNumber(tabla.Rows(ii).Item("Total").ToString, 2)
+                        FActura.TotalFinal = FActura.TotalFinal.Replace(".", "")
+                        FActura.TotalFinal = FActura.TotalFinal.Replace(",", "")
+                        FActura.TotalFinal = FActura.TotalFinal.PadLeft(15, "0")
 
-                    FActura.NumeroComprobante = tabla.Rows(i).Item("NumeroComp").ToString
-                    FActura.NumeroComprobante = FActura.NumeroComprobante.PadLeft(20, "0")
+                        ' Fifteen zeros stand for a zero amount in each unused amount field; seven go
+                        ' here and one more after the constants.
+                        singuino = "000000000000000"
+                        TextoAEscribir = Fecha.ToString("yyyyMMdd")
+                        TextoAEscribir += FActura.TipoComprobante
+                        TextoAEscribir += FActura.PuntoVentas
+                        TextoAEscribir += FActura.NumeroComprobante
+                        ' The same 20-digit number fills two consecutive fields; dropping one shifts
+                        ' every later column.
+                        TextoAEscribir += FActura.NumeroComprobante
+                        TextoAEscribir += FActura.CodDocumento
+                        TextoAEscribir += FActura.NumDocumento
+                        TextoAEscribir += FActura.ApellidoyNombre
+                        TextoAEscribir += FActura.TotalFinal
+                        TextoAEscribir += singuino
+                        TextoAEscribir += singuino
+                        TextoAEscribir += singuino
+                        TextoAEscribir += singuino
+                        TextoAEscribir += singuino
+                        TextoAEscribir += singuino
+                        TextoAEscribir += singuino
+                        TextoAEscribir += "PES"
+                        TextoAEscribir += "0001000000"
+                        TextoAEscribir += "1"
+                        TextoAEscribir += "0"
+                        TextoAEscribir += singuino
+                        ' A voucher remapped to "082" above still falls in this set and gets eight
+                        ' zeros instead of a date.
+                        If FActura.TipoComprobante = "081" Or FActura.TipoComprobante = "082" Or FActura.TipoComprobante = "083" Or FActura.TipoComprobante = "110" Then
+                            TextoAEscribir += "00000000"
+                        Else
+                            TextoAEscribir += Fecha.ToString("yyyyMMdd")
+                        End If
+                        objWriter.WriteLine(TextoAEscribir)
+                    Next
+                    objWriter.Close()
+                    ' This loop walks the same rows in the same order as the first, so alicuota line i
+                    ' belongs to voucher line i.
+                    For i = 0 To tabla.Rows.Count - 1
 
-                    FActura.Neto = FormatNumber(tabla.Rows(i).Item("Neto").ToString, 2)
-                    FActura.Neto = FActura.Neto.Replace(".", "")
-                    FActura.Neto = FActura.Neto.Replace(",", "")
-                    FActura.Neto = FActura.Neto.PadLeft(15, "0")
+                        FActura.TipoComprobante = tabla.Rows(i).Item("TipoComp").ToString
+                        FActura.TipoComprobante = FActura.TipoComprobante.PadLeft(3, "0")
 
-                    FActura.Iva = FormatNumber(tabla.Rows(i).Item("Iva").ToString, 2)
-                    FActura.Iva = FActura.Iva.Replace(".", "")
-                    FActura.Iva = FActura.Iva.Replace(",", "")
-                    FActura.Iva = FActura.Iva.PadLeft(15, "0")
+                        If Impresora = "EPSON 1GEN" Then
+                            If FActura.TipoComprobante = "083" Then
+                                FActura.TipoComprobante = "082"
+                            End If
+                        End If
 
-                    TextoAEscribir = FActura.TipoComprobante
-                    TextoAEscribir += FActura.PuntoVentas
-                    TextoAEscribir += FActura.NumeroComprobante
-                    TextoAEscribir += FActura.Neto
-                    ' Every rate line carries the same code and one line per voucher is written.
-                    TextoAEscribir += "0005"
-                    TextoAEscribir += FActura.Iva
-                    objWriter2.WriteLine(TextoAEscribir)
+                        FActura.PuntoVentas = tabla.Rows(i).Item("PuntoVta").ToString
+                        FActura.PuntoVentas = FActura.PuntoVentas.PadLeft(5, "0")
 
-                Next
-                objWriter2.Close()
+                        FActura.NumeroComprobante = tabla.Rows(i).Item("NumeroComp").ToString
+                        FActura.NumeroComprobante = FActura.NumeroComprobante.PadLeft(20, "0")
+
+                        FActura.Neto = FormatNumber(tabla.Rows(i).Item("Neto").ToString, 2)
+                        FActura.Neto = FActura.Neto.Replace(".", "")
+                        FActura.Neto = FActura.Neto.Replace(",", "")
+                        FActura.Neto = FActura.Neto.PadLeft(15, "0")
+
+                        FActura.Iva = FormatNumber(tabla.Rows(i).Item("Iva").ToString, 2)
+                        FActura.Iva = FActura.Iva.Replace(".", "")
+                        FActura.Iva = FActura.Iva.Replace(",", "")
+                        FActura.Iva = FActura.Iva.PadLeft(15, "0")
+
+                        TextoAEscribir = FActura.TipoComprobante
+                        TextoAEscribir += FActura.PuntoVentas
+                        TextoAEscribir += FActura.NumeroComprobante
+                        TextoAEscribir += FActura.Neto
+                        ' Every rate line carries the same code and one line per voucher is written.
+                        TextoAEscribir += "0005"
+                        TextoAEscribir += FActura.Iva
+                        objWriter2.WriteLine(TextoAEscribir)
+
+                    Next
+                    objWriter2.Close()
                 Finally
                     objWriter.Close()
                     objWriter2.Close()

@@ -440,24 +440,24 @@ Public Class CierreZ
                 Dim exHoja As Excel.Worksheet
                 Dim Columnas As Integer = DataGridView1.Columns.Count
                 Try
-                exLibro = exApp.Workbooks.Add
-                exHoja = exLibro.Worksheets(1)
-                'cabeceras
-                For x As Integer = 0 To DataGridView1.Rows.Count - 1
-                    For y As Integer = 0 To DataGridView1.Columns.Count - 1
-                        If x = 0 Then
-                            f = 1
-                            exHoja.Cells(f, y + 1) = DataGridView1.Columns(y).HeaderText
-                            f = 2
-                        End If
-                        ' Empty database fields arrive as DBNull, whose ToString is an empty
-                        ' string, so they become blank cells.
-                        exHoja.Cells(f, y + 1) = DataGridView1.Rows(x).Cells(y).Value.ToString
+                    exLibro = exApp.Workbooks.Add
+                    exHoja = exLibro.Worksheets(1)
+                    'cabeceras
+                    For x As Integer = 0 To DataGridView1.Rows.Count - 1
+                        For y As Integer = 0 To DataGridView1.Columns.Count - 1
+                            If x = 0 Then
+                                f = 1
+                                exHoja.Cells(f, y + 1) = DataGridView1.Columns(y).HeaderText
+                                f = 2
+                            End If
+                            ' Empty database fields arrive as DBNull, whose ToString is an empty
+                            ' string, so they become blank cells.
+                            exHoja.Cells(f, y + 1) = DataGridView1.Rows(x).Cells(y).Value.ToString
+                        Next
+                        f = f + 1
                     Next
-                    f = f + 1
-                Next
-                exLibro.SaveAs("c:\descargas\ventas.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
-                exLibro.Close(True)
+                    exLibro.SaveAs("c:\descargas\ventas.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
+                    exLibro.Close(True)
                 Finally
                     LiberarExcel(exApp, exLibro, exHoja)
                 End Try
@@ -481,25 +481,25 @@ Public Class CierreZ
                 ' Each spreadsheet gets its own Excel instance, which is quit after saving.
                 exApp = New Excel.Application
                 Try
-                exLibro = exApp.Workbooks.Add
-                exHoja = exLibro.Worksheets(1)
-                Columnas = DataGridView1.Columns.Count
-                'cabeceras
-                For x As Integer = 0 To DataGridView1.Rows.Count - 1
-                    For y As Integer = 0 To DataGridView1.Columns.Count - 1
-                        If x = 0 Then
-                            f = 1
-                            exHoja.Cells(f, y + 1) = DataGridView1.Columns(y).HeaderText
-                            f = 2
-                        End If
-                        exHoja.Cells(f, y + 1) = DataGridView1.Rows(x).Cells(y).Value.ToString
+                    exLibro = exApp.Workbooks.Add
+                    exHoja = exLibro.Worksheets(1)
+                    Columnas = DataGridView1.Columns.Count
+                    'cabeceras
+                    For x As Integer = 0 To DataGridView1.Rows.Count - 1
+                        For y As Integer = 0 To DataGridView1.Columns.Count - 1
+                            If x = 0 Then
+                                f = 1
+                                exHoja.Cells(f, y + 1) = DataGridView1.Columns(y).HeaderText
+                                f = 2
+                            End If
+                            exHoja.Cells(f, y + 1) = DataGridView1.Rows(x).Cells(y).Value.ToString
+                        Next
+                        f = f + 1
                     Next
-                    f = f + 1
-                Next
 
 
-                exLibro.SaveAs("c:\descargas\Caja.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
-                exLibro.Close(True)
+                    exLibro.SaveAs("c:\descargas\Caja.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
+                    exLibro.Close(True)
                 Finally
                     LiberarExcel(exApp, exLibro, exHoja)
                 End Try

@@ -200,55 +200,55 @@ Public Class MySql
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Try
-        'Se crea el objeto DataSet 
-        Dim dataSet1 As New DataSet()
-        Dim da As New OleDb.OleDbDataAdapter("Select * from ZActProductos", Funcionesbd.Conn)
-        dataSet1.Tables.Add("Tabla")
-
-        ' Se recorre el DataAdapter para leer los datos 
-        da.Fill(dataSet1.Tables("Tabla"))
-
-        For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
             'Se crea el objeto DataSet 
-            Dim dataSet2 As New DataSet()
-            Dim da2 As New OleDb.OleDbDataAdapter("Select * from ActProductos where codigo = ?", Funcionesbd.Conn)
-            da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
-            dataSet2.Tables.Add("Tabla")
-            da2.Fill(dataSet2.Tables("Tabla"))
-            If dataSet2.Tables("Tabla").Rows.Count > 0 Then
-                Funcionesbd.SQL = "UPDATE ActProductos SET "
-                Funcionesbd.SQL += "PrecioPublico = ? "
-                Funcionesbd.SQL += "WHERE codigo = ?"
-                Parametros(dataSet1.Tables("Tabla").Rows(i).Item("Precio").ToString, dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+            Dim dataSet1 As New DataSet()
+            Dim da As New OleDb.OleDbDataAdapter("Select * from ZActProductos", Funcionesbd.Conn)
+            dataSet1.Tables.Add("Tabla")
 
-                Funcionesbd.Conn.Open()
-                With Funcionesbd.cmd
-                    .CommandType = CommandType.Text
-                    .Connection = Funcionesbd.Conn
-                    .CommandText = Funcionesbd.SQL
-                    .ExecuteNonQuery()
-                    .Parameters.Clear()
-                End With
-                Funcionesbd.Conn.Close()
+            ' Se recorre el DataAdapter para leer los datos 
+            da.Fill(dataSet1.Tables("Tabla"))
 
-                ' The delete follows the update, so if the update fails, the pending row is still
-                ' there for the next run.
-                Funcionesbd.SQL = "delete from ZActProductos "
-                Funcionesbd.SQL += "where codigo = ?"
-                Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+            For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
+                'Se crea el objeto DataSet 
+                Dim dataSet2 As New DataSet()
+                Dim da2 As New OleDb.OleDbDataAdapter("Select * from ActProductos where codigo = ?", Funcionesbd.Conn)
+                da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+                dataSet2.Tables.Add("Tabla")
+                da2.Fill(dataSet2.Tables("Tabla"))
+                If dataSet2.Tables("Tabla").Rows.Count > 0 Then
+                    Funcionesbd.SQL = "UPDATE ActProductos SET "
+                    Funcionesbd.SQL += "PrecioPublico = ? "
+                    Funcionesbd.SQL += "WHERE codigo = ?"
+                    Parametros(dataSet1.Tables("Tabla").Rows(i).Item("Precio").ToString, dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
 
-                Funcionesbd.Conn.Open()
-                With Funcionesbd.cmd
-                    .CommandType = CommandType.Text
-                    .Connection = Funcionesbd.Conn
-                    .CommandText = Funcionesbd.SQL
-                    .ExecuteNonQuery()
-                    .Parameters.Clear()
-                End With
-                Funcionesbd.Conn.Close()
-            End If
+                    Funcionesbd.Conn.Open()
+                    With Funcionesbd.cmd
+                        .CommandType = CommandType.Text
+                        .Connection = Funcionesbd.Conn
+                        .CommandText = Funcionesbd.SQL
+                        .ExecuteNonQuery()
+                        .Parameters.Clear()
+                    End With
+                    Funcionesbd.Conn.Close()
 
-        Next
+                    ' The delete follows the update, so if the update fails, the pending row is still
+                    ' there for the next run.
+                    Funcionesbd.SQL = "delete from ZActProductos "
+                    Funcionesbd.SQL += "where codigo = ?"
+                    Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+
+                    Funcionesbd.Conn.Open()
+                    With Funcionesbd.cmd
+                        .CommandType = CommandType.Text
+                        .Connection = Funcionesbd.Conn
+                        .CommandText = Funcionesbd.SQL
+                        .ExecuteNonQuery()
+                        .Parameters.Clear()
+                    End With
+                    Funcionesbd.Conn.Close()
+                End If
+
+            Next
         Finally
             Funcionesbd.Conn.Close()
         End Try
@@ -265,54 +265,54 @@ Public Class MySql
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Try
-        'Se crea el objeto DataSet 
-        Dim dataSet1 As New DataSet()
-        Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
-        dataSet1.Tables.Add("Tabla")
-
-        ' Se recorre el DataAdapter para leer los datos 
-        da.Fill(dataSet1.Tables("Tabla"))
-
-        For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
             'Se crea el objeto DataSet 
-            Dim dataSet2 As New DataSet()
-            Dim da2 As New OleDb.OleDbDataAdapter("Select * from Productos where IdProducto = ?", Funcionesbd.Conn)
-            da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
-            dataSet2.Tables.Add("Tabla")
-            da2.Fill(dataSet2.Tables("Tabla"))
-            If dataSet2.Tables("Tabla").Rows.Count > 0 Then
-                Funcionesbd.SQL = "UPDATE productos SET "
-                Funcionesbd.SQL += "CantStock = ? "
-                Funcionesbd.SQL += "WHERE IdProducto = ?"
-                Parametros(dataSet1.Tables("Tabla").Rows(i).Item("cantidad").ToString, dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+            Dim dataSet1 As New DataSet()
+            Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
+            dataSet1.Tables.Add("Tabla")
 
-                Funcionesbd.Conn.Open()
-                With Funcionesbd.cmd
-                    .CommandType = CommandType.Text
-                    .Connection = Funcionesbd.Conn
-                    .CommandText = Funcionesbd.SQL
-                    .ExecuteNonQuery()
-                    .Parameters.Clear()
-                End With
-                Funcionesbd.Conn.Close()
+            ' Se recorre el DataAdapter para leer los datos 
+            da.Fill(dataSet1.Tables("Tabla"))
 
-                ' Removing the row only after the stock update keeps it pending if the update
-                ' throws.
-                Funcionesbd.SQL = "Delete * from zstock where codigo = ?"
-                Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+            For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
+                'Se crea el objeto DataSet 
+                Dim dataSet2 As New DataSet()
+                Dim da2 As New OleDb.OleDbDataAdapter("Select * from Productos where IdProducto = ?", Funcionesbd.Conn)
+                da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+                dataSet2.Tables.Add("Tabla")
+                da2.Fill(dataSet2.Tables("Tabla"))
+                If dataSet2.Tables("Tabla").Rows.Count > 0 Then
+                    Funcionesbd.SQL = "UPDATE productos SET "
+                    Funcionesbd.SQL += "CantStock = ? "
+                    Funcionesbd.SQL += "WHERE IdProducto = ?"
+                    Parametros(dataSet1.Tables("Tabla").Rows(i).Item("cantidad").ToString, dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
 
-                Funcionesbd.Conn.Open()
-                With Funcionesbd.cmd
-                    .CommandType = CommandType.Text
-                    .Connection = Funcionesbd.Conn
-                    .CommandText = Funcionesbd.SQL
-                    .ExecuteNonQuery()
-                    .Parameters.Clear()
-                End With
-                Funcionesbd.Conn.Close()
-            End If
-        Next
-        MsgBox("Se actualizó correctamente")
+                    Funcionesbd.Conn.Open()
+                    With Funcionesbd.cmd
+                        .CommandType = CommandType.Text
+                        .Connection = Funcionesbd.Conn
+                        .CommandText = Funcionesbd.SQL
+                        .ExecuteNonQuery()
+                        .Parameters.Clear()
+                    End With
+                    Funcionesbd.Conn.Close()
+
+                    ' Removing the row only after the stock update keeps it pending if the update
+                    ' throws.
+                    Funcionesbd.SQL = "Delete * from zstock where codigo = ?"
+                    Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+
+                    Funcionesbd.Conn.Open()
+                    With Funcionesbd.cmd
+                        .CommandType = CommandType.Text
+                        .Connection = Funcionesbd.Conn
+                        .CommandText = Funcionesbd.SQL
+                        .ExecuteNonQuery()
+                        .Parameters.Clear()
+                    End With
+                    Funcionesbd.Conn.Close()
+                End If
+            Next
+            MsgBox("Se actualizó correctamente")
         Finally
             Funcionesbd.Conn.Close()
         End Try
@@ -359,89 +359,25 @@ Public Class MySql
     ''' </summary>
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Try
-        'Se crea el objeto DataSet 
-        Dim dataSet1 As New DataSet()
-        Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
-        dataSet1.Tables.Add("Tabla")
-
-        ' Se recorre el DataAdapter para leer los datos 
-        da.Fill(dataSet1.Tables("Tabla"))
-
-        For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
             'Se crea el objeto DataSet 
-            Dim dataSet2 As New DataSet()
-            Dim da2 As New OleDb.OleDbDataAdapter("Select * from Productos where IdProducto = ?", Funcionesbd.Conn)
-            da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
-            dataSet2.Tables.Add("Tabla")
-            da2.Fill(dataSet2.Tables("Tabla"))
-            If dataSet2.Tables("Tabla").Rows.Count > 0 Then
-                Funcionesbd.SQL = "UPDATE productos SET "
-                Funcionesbd.SQL += "PrecioPublico = '0' "
-                Funcionesbd.SQL += "WHERE IdProducto = ?"
-                Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+            Dim dataSet1 As New DataSet()
+            Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
+            dataSet1.Tables.Add("Tabla")
 
-                Funcionesbd.Conn.Open()
-                With Funcionesbd.cmd
-                    .CommandType = CommandType.Text
-                    .Connection = Funcionesbd.Conn
-                    .CommandText = Funcionesbd.SQL
-                    .ExecuteNonQuery()
-                    .Parameters.Clear()
-                End With
-                Funcionesbd.Conn.Close()
+            ' Se recorre el DataAdapter para leer los datos 
+            da.Fill(dataSet1.Tables("Tabla"))
 
-                Funcionesbd.SQL = "Delete * from zstock where codigo = ?"
-                Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
-
-                Funcionesbd.Conn.Open()
-                With Funcionesbd.cmd
-                    .CommandType = CommandType.Text
-                    .Connection = Funcionesbd.Conn
-                    .CommandText = Funcionesbd.SQL
-                    .ExecuteNonQuery()
-                    .Parameters.Clear()
-                End With
-                Funcionesbd.Conn.Close()
-            End If
-        Next
-        MsgBox("Se actualizó correctamente")
-        Finally
-            Funcionesbd.Conn.Close()
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' Removes a product listed in Zstock only when no Ventas row references its code. Products
-    ''' with sales, and codes that have no product, keep their Zstock row.
-    ''' </summary>
-    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
-        Try
-        'Se crea el objeto DataSet 
-        Dim dataSet1 As New DataSet()
-        Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
-        dataSet1.Tables.Add("Tabla")
-
-        ' Se recorre el DataAdapter para leer los datos 
-        da.Fill(dataSet1.Tables("Tabla"))
-
-        For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
-            'Se crea el objeto DataSet 
-            Dim dataSet2 As New DataSet()
-            Dim da2 As New OleDb.OleDbDataAdapter("Select * from Productos where IdProducto = ?", Funcionesbd.Conn)
-            da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
-            dataSet2.Tables.Add("Tabla")
-            da2.Fill(dataSet2.Tables("Tabla"))
-            If dataSet2.Tables("Tabla").Rows.Count > 0 Then
-                Dim dataSet3 As New DataSet()
-                Dim da3 As New OleDb.OleDbDataAdapter("Select * from Ventas where IdProducto = ?", Funcionesbd.Conn)
-                da3.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
-                dataSet3.Tables.Add("Tabla")
-                da3.Fill(dataSet3.Tables("Tabla"))
-                If dataSet3.Tables("Tabla").Rows.Count = 0 Then
-                    ' The product is deleted before its Zstock row. If the second delete fails,
-                    ' the code stays in Zstock, and the next run finds no product for it, so it
-                    ' leaves the code there.
-                    Funcionesbd.SQL = "Delete * from Productos where IdProducto = ?"
+            For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
+                'Se crea el objeto DataSet 
+                Dim dataSet2 As New DataSet()
+                Dim da2 As New OleDb.OleDbDataAdapter("Select * from Productos where IdProducto = ?", Funcionesbd.Conn)
+                da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+                dataSet2.Tables.Add("Tabla")
+                da2.Fill(dataSet2.Tables("Tabla"))
+                If dataSet2.Tables("Tabla").Rows.Count > 0 Then
+                    Funcionesbd.SQL = "UPDATE productos SET "
+                    Funcionesbd.SQL += "PrecioPublico = '0' "
+                    Funcionesbd.SQL += "WHERE IdProducto = ?"
                     Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
 
                     Funcionesbd.Conn.Open()
@@ -467,9 +403,73 @@ Public Class MySql
                     End With
                     Funcionesbd.Conn.Close()
                 End If
-            End If
-        Next
-        MsgBox("Se actualizó correctamente")
+            Next
+            MsgBox("Se actualizó correctamente")
+        Finally
+            Funcionesbd.Conn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Removes a product listed in Zstock only when no Ventas row references its code. Products
+    ''' with sales, and codes that have no product, keep their Zstock row.
+    ''' </summary>
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
+        Try
+            'Se crea el objeto DataSet 
+            Dim dataSet1 As New DataSet()
+            Dim da As New OleDb.OleDbDataAdapter("Select * from Zstock", Funcionesbd.Conn)
+            dataSet1.Tables.Add("Tabla")
+
+            ' Se recorre el DataAdapter para leer los datos 
+            da.Fill(dataSet1.Tables("Tabla"))
+
+            For i As Integer = 0 To dataSet1.Tables("Tabla").Rows.Count - 1
+                'Se crea el objeto DataSet 
+                Dim dataSet2 As New DataSet()
+                Dim da2 As New OleDb.OleDbDataAdapter("Select * from Productos where IdProducto = ?", Funcionesbd.Conn)
+                da2.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+                dataSet2.Tables.Add("Tabla")
+                da2.Fill(dataSet2.Tables("Tabla"))
+                If dataSet2.Tables("Tabla").Rows.Count > 0 Then
+                    Dim dataSet3 As New DataSet()
+                    Dim da3 As New OleDb.OleDbDataAdapter("Select * from Ventas where IdProducto = ?", Funcionesbd.Conn)
+                    da3.SelectCommand.Parameters.AddWithValue("?", dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+                    dataSet3.Tables.Add("Tabla")
+                    da3.Fill(dataSet3.Tables("Tabla"))
+                    If dataSet3.Tables("Tabla").Rows.Count = 0 Then
+                        ' The product is deleted before its Zstock row. If the second delete fails,
+                        ' the code stays in Zstock, and the next run finds no product for it, so it
+                        ' leaves the code there.
+                        Funcionesbd.SQL = "Delete * from Productos where IdProducto = ?"
+                        Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+
+                        Funcionesbd.Conn.Open()
+                        With Funcionesbd.cmd
+                            .CommandType = CommandType.Text
+                            .Connection = Funcionesbd.Conn
+                            .CommandText = Funcionesbd.SQL
+                            .ExecuteNonQuery()
+                            .Parameters.Clear()
+                        End With
+                        Funcionesbd.Conn.Close()
+
+                        Funcionesbd.SQL = "Delete * from zstock where codigo = ?"
+                        Parametros(dataSet1.Tables("Tabla").Rows(i).Item("codigo").ToString)
+
+                        Funcionesbd.Conn.Open()
+                        With Funcionesbd.cmd
+                            .CommandType = CommandType.Text
+                            .Connection = Funcionesbd.Conn
+                            .CommandText = Funcionesbd.SQL
+                            .ExecuteNonQuery()
+                            .Parameters.Clear()
+                        End With
+                        Funcionesbd.Conn.Close()
+                    End If
+                End If
+            Next
+            MsgBox("Se actualizó correctamente")
         Finally
             Funcionesbd.Conn.Close()
         End Try

@@ -49,33 +49,33 @@ Public Class VerListado
             .Filter = "Excel Workbook (*.xlsx)|*.xlsx",
             .Title = "Guardar archivo Excel"
         }
-            If sfd.ShowDialog() = DialogResult.OK Then
-                Dim dt As New DataTable()
+                If sfd.ShowDialog() = DialogResult.OK Then
+                    Dim dt As New DataTable()
 
-                For Each col As DataGridViewColumn In DataGridView1.Columns
-                    ' Columns are named by header text; a repeated header throws and ends in the
-                    ' error message below.
-                    dt.Columns.Add(col.HeaderText)
-                Next
+                    For Each col As DataGridViewColumn In DataGridView1.Columns
+                        ' Columns are named by header text; a repeated header throws and ends in the
+                        ' error message below.
+                        dt.Columns.Add(col.HeaderText)
+                    Next
 
-                For Each row As DataGridViewRow In DataGridView1.Rows
-                    If Not row.IsNewRow Then
-                        Dim dr As DataRow = dt.NewRow()
-                        For i As Integer = 0 To DataGridView1.Columns.Count - 1
-                            ' Null cells export as empty text; every exported value is a string.
-                            dr(i) = If(row.Cells(i).Value IsNot Nothing, row.Cells(i).Value.ToString(), "")
-                        Next
-                        dt.Rows.Add(dr)
-                    End If
-                Next
+                    For Each row As DataGridViewRow In DataGridView1.Rows
+                        If Not row.IsNewRow Then
+                            Dim dr As DataRow = dt.NewRow()
+                            For i As Integer = 0 To DataGridView1.Columns.Count - 1
+                                ' Null cells export as empty text; every exported value is a string.
+                                dr(i) = If(row.Cells(i).Value IsNot Nothing, row.Cells(i).Value.ToString(), "")
+                            Next
+                            dt.Rows.Add(dr)
+                        End If
+                    Next
 
-                Using wb As New XLWorkbook()
-                    wb.Worksheets.Add(dt, "Datos")
-                    wb.SaveAs(sfd.FileName)
-                End Using
+                    Using wb As New XLWorkbook()
+                        wb.Worksheets.Add(dt, "Datos")
+                        wb.SaveAs(sfd.FileName)
+                    End Using
 
-                MessageBox.Show("Archivo exportado correctamente en: " & sfd.FileName)
-            End If
+                    MessageBox.Show("Archivo exportado correctamente en: " & sfd.FileName)
+                End If
             End Using
         Catch ex As Exception
             MessageBox.Show("Error al exportar: " & ex.Message)
