@@ -3,7 +3,8 @@ Imports MySql.Data.MySqlClient
 Imports System.Data
 Module Conexion
     Public ConexionMySQL As MySqlConnection
-    Public ConexionCadena As String = "Server=db.example;Database=app_db;Uid=app_user;Pwd=<password>"
+    ' The MySQL server, user and password come from the connection string "MySql" in the program's .config file.
+    Public ConexionCadena As String = Configuration.ConfigurationManager.ConnectionStrings("MySql").ConnectionString
     Public Comando As MySqlCommand
     Public adaptador As MySqlDataAdapter
     Public da As MySqlDataAdapter

@@ -1,6 +1,6 @@
--- The shop's MySQL server (Conexion.ConexionCadena: db.example, database app_db, user app_user), as
--- MariaDB on this machine: the database, its user and the tables the built code uses (the MySql
--- screen). Run as root through the unix socket: mariadb < stubs/MySql/schema.sql
+-- The shop's MySQL server (the connection string MySql in src/app.config: db.example, database
+-- app_db, user app_user), as MariaDB on this machine: the database, its user and the tables the
+-- built code uses (the MySql screen). Run as root through the unix socket: mariadb < stubs/MySql/schema.sql
 -- The code sends every value as text in the shop's culture ('150,5') and reads prices back with
 -- CDbl, so prices are kept as text.
 -- MySql.Data (6.9) cannot read the NULL collation ids MariaDB 10.10+ lists; this keeps them out
