@@ -475,10 +475,13 @@ Partial Public Class BuscarVentas
         Grilla.Tables.Add("Tabla")
         Recordset_Grilla.Fill(Grilla.Tables("Tabla"))
         Conn.Close()
-        ' When no CompAfip row exists, Fdatos keeps the CAE and due date it already held.
+        ' When no CompAfip row exists, the sale has no CAE or due date.
         If Grilla.Tables("Tabla").Rows.Count > 0 Then
             Fdatos(1) = Grilla.Tables("Tabla").Rows(0).Item("CAE").ToString
             Fdatos(2) = Grilla.Tables("Tabla").Rows(0).Item("VencCAE").ToString
+        Else
+            Fdatos(1) = ""
+            Fdatos(2) = ""
         End If
 
         Dim pd As New Printing.PrintDocument

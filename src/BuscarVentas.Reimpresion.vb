@@ -461,11 +461,16 @@ Partial Public Class BuscarVentas
         dt333.Tables.Add("Tabla")
         da333.Fill(dt333.Tables("Tabla"))
         Funcionesbd.Conn.Close()
-        ' If no CompAfip row exists for the sale, Fdatos keeps the values it already had.
+        ' If no CompAfip row exists for the sale, it has no CAE, and the QR takes the sale's own
+        ' number, the one the header prints.
         If dt333.Tables("Tabla").Rows.Count > 0 Then
             Fdatos(1) = dt333.Tables("Tabla").Rows(0).Item("CAE").ToString
             Fdatos(2) = dt333.Tables("Tabla").Rows(0).Item("VencCAE").ToString
             Fdatos(3) = dt333.Tables("Tabla").Rows(0).Item("NumeroComp").ToString
+        Else
+            Fdatos(1) = ""
+            Fdatos(2) = ""
+            Fdatos(3) = NroFact.Text
         End If
 
         Dim myDoc As New PrintDocument

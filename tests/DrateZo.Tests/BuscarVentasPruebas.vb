@@ -183,9 +183,18 @@ Public Class BuscarVentasPruebas
     Sub ReimprimeElTiqueFiscal()
         Dim f = Detalle(Pantalla("AFIP ELECTRONICA"), "Admin", 0)
         Assert.True(Programa.Ui(Function() f.Button15.Visible))
-        Programa.Ui(Sub() f.Button15.PerformClick())
-        Dim qr = Programa.Ui(Function() f.QrCodeImgControl1.Text)
-        Assert.StartsWith("https://www.afip.gob.ar/fe/qr/?p=", qr)
-        Assert.Contains("""codAut"":""75123456789012""", Text.Encoding.ASCII.GetString(Convert.FromBase64String(qr.Substring(33))))
+        Dim reimprimir = Function()
+                             Programa.Ui(Sub() f.Button15.PerformClick())
+                             Dim qr = Programa.Ui(Function() f.QrCodeImgControl1.Text)
+                             Assert.StartsWith("https://www.afip.gob.ar/fe/qr/?p=", qr)
+                             Return Text.Encoding.ASCII.GetString(Convert.FromBase64String(qr.Substring(33)))
+                         End Function
+        Assert.Contains("""codAut"":""75123456789012""", reimprimir())
+        ' A fiscal sale with no CompAfip row has no CAE of its own: the one reprinted before is not carried over.
+        Programa.Consulta("update PagoVentas set TipoFact = 'Fiscal', NumeroFact = '16' where IdVenta = 2")
+        Detalle(f, "Vend", 0)
+        Dim datos = reimprimir()
+        Assert.Contains("""nroCmp"":16,", datos)
+        Assert.Contains("""codAut"":""""", datos)
     End Sub
 End Class
