@@ -629,9 +629,9 @@ Public Class Caja
                     End If
                 Next
 
-                ' From here to the end of the procedure, any error is skipped. The success message
-                ' below appears whether or not the save or the send worked.
-                On Error Resume Next
+                ' From here to the end of the procedure, any error jumps to the handler at the end,
+                ' which reports it instead of the success message. A failed send shows its own error.
+                On Error GoTo ErrorHandler
                 Dim k As Integer = 1
 
                 Dim appExcel As Microsoft.Office.Interop.Excel.Application
@@ -741,15 +741,16 @@ Public Class Caja
                 appExcel.Quit()
 
                 ' Attaches the file saved just above, so this call must come after SaveAs.
-                EnviarCorreo2(DS7.Tables("Tabla").Rows(0).Item("mailn").ToString, DS7.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo", "Cierre Caja del Día " & Date.Now.ToShortDateString & " " & DS7.Tables("Tabla").Rows(0).Item("Licencia").ToString, DS7.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\CierreCaja.xlsx", True, DS7.Tables("Tabla").Rows(0).Item("mailm").ToString)
-                MsgBox("Envío de información correcto")
+                If EnviarCorreo2(DS7.Tables("Tabla").Rows(0).Item("mailn").ToString, DS7.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo", "Cierre Caja del Día " & Date.Now.ToShortDateString & " " & DS7.Tables("Tabla").Rows(0).Item("Licencia").ToString, DS7.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\CierreCaja.xlsx", True, DS7.Tables("Tabla").Rows(0).Item("mailm").ToString) Then
+                    MsgBox("Envío de información correcto")
+                End If
 
             Else
 
                 ' Reuses Resp, where 6 again means Yes.
                 Resp = MsgBox("Desea exportar información a un archivo de Excel?", vbYesNo, "Cierre de Caja")
                 If Resp = 6 Then
-                    On Error Resume Next
+                    On Error GoTo ErrorHandler
                     Dim k As Integer = 1
 
                     Dim D As New SaveFileDialog
@@ -817,7 +818,9 @@ Public Class Caja
             End If
 
         End If
-
+        Exit Sub
+ErrorHandler:
+        MsgBox("Se presento un problema al exportar: " & Err.Description, vbCritical, "Error")
 
 
 

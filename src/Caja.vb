@@ -584,10 +584,10 @@ Public Class Caja
                         End If
                     Next
 
-                    ' From here to the end of the procedure, a failing statement is skipped and
-                    ' execution carries on with the next one. This covers the Excel calls, the
-                    ' email and the success message.
-                    On Error Resume Next
+                    ' From here to the end of the procedure, a failing statement jumps to the
+                    ' handler at the end, which reports it instead of the success message. This
+                    ' covers the Excel calls and the file; a failed email shows its own error.
+                    On Error GoTo ErrorHandler
                     Dim FILA As Integer
                     FILA = 1
                     Dim appExcel As New Excel.Application
@@ -700,8 +700,9 @@ Public Class Caja
                     ' The arguments come from Parametros: the addresses from mailn, mailc and
                     ' mailm, the EnvioInfo value, and Licencia, which is appended to a subject
                     ' carrying today's short date. The saved file path is passed as well.
-                    Correo.EnviarCorreo2(DS6.Tables("Tabla").Rows(0)("mailn").ToString, DS6.Tables("Tabla").Rows(0)("mailc").ToString, "Envio Automatico DrateZo", "Cierre Caja del Día " & Date.Now.ToShortDateString & " " & DS6.Tables("Tabla").Rows(0)("Licencia").ToString, DS6.Tables("Tabla").Rows(0)("EnvioInfo").ToString, "c:\descargas\CierreCaja.xlsx", True, DS6.Tables("Tabla").Rows(0)("mailm").ToString)
-                    MsgBox("Envío de información correcto")
+                    If Correo.EnviarCorreo2(DS6.Tables("Tabla").Rows(0)("mailn").ToString, DS6.Tables("Tabla").Rows(0)("mailc").ToString, "Envio Automatico DrateZo", "Cierre Caja del Día " & Date.Now.ToShortDateString & " " & DS6.Tables("Tabla").Rows(0)("Licencia").ToString, DS6.Tables("Tabla").Rows(0)("EnvioInfo").ToString, "c:\descargas\CierreCaja.xlsx", True, DS6.Tables("Tabla").Rows(0)("mailm").ToString) Then
+                        MsgBox("Envío de información correcto")
+                    End If
                 Else
                     ' Without automatic sending, the export is optional and goes to a path the
                     ' user picks. This sheet has only the breakdown columns, without the column D
@@ -709,9 +710,9 @@ Public Class Caja
                     Respuesta = MsgBox("Desea exportar información a un archivo de Excel?", MsgBoxStyle.YesNo, "Cierre de Caja")
                     If Respuesta = vbYes Then
 
-                        ' Errors in the export are skipped in the same way, so a failed save still
-                        ' reaches the success message.
-                        On Error Resume Next
+                        ' Errors in the export go to the same handler, so a failed save does not
+                        ' reach the success message.
+                        On Error GoTo ErrorHandler
                         Dim FILA As Integer = 1
                         Dim SaveFileDialog1 As New SaveFileDialog() With {.Filter = "Excel (*.xls)|*.xls"}
                         ' Cancelling the file dialog skips the export without any message.
@@ -769,7 +770,9 @@ Public Class Caja
 
             End If
         End If
-
+        Exit Sub
+ErrorHandler:
+        MsgBox("Se presento un problema al exportar: " & Err.Description, vbCritical, "Error")
     End Sub
 
     ''' <summary>

@@ -461,7 +461,7 @@ Public Class CierreZ
                 Finally
                     LiberarExcel(exApp, exLibro, exHoja)
                 End Try
-                Call EnviarCorreo2(Ds.Tables("Tabla").Rows(0)("mailn").ToString, _
+                Dim enviado As Boolean = EnviarCorreo2(Ds.Tables("Tabla").Rows(0)("mailn").ToString, _
                                    Ds.Tables("Tabla").Rows(0)("mailc").ToString, _
                                    "Envio Automatico DrateZo", _
                                    "Ventas del dia " & Date.Now.ToShortDateString & " " & _
@@ -504,15 +504,18 @@ Public Class CierreZ
                     LiberarExcel(exApp, exLibro, exHoja)
                 End Try
                 ' Only this second mail carries the Z number in its subject.
-                Call EnviarCorreo2(Ds.Tables("Tabla").Rows(0)("mailn").ToString, _
+                enviado = EnviarCorreo2(Ds.Tables("Tabla").Rows(0)("mailn").ToString, _
                                    Ds.Tables("Tabla").Rows(0)("mailc").ToString, _
                                    "Envio Automatico DrateZo. Cierre Z numero " & cierrez, _
                                    "Caja del dia " & Date.Now.ToShortDateString & " " & _
                                    Ds.Tables("Tabla").Rows(0)("Licencia").ToString, _
                                    Ds.Tables("Tabla").Rows(0)("EnvioInfo").ToString, _
                                    "c:\descargas\Caja.xlsx", True, _
-                                   Ds.Tables("Tabla").Rows(0)("mailm").ToString)
-                MsgBox("Envío de información correcto")
+                                   Ds.Tables("Tabla").Rows(0)("mailm").ToString) And enviado
+                ' A failed mail shows its own error, and then this message is not shown.
+                If enviado Then
+                    MsgBox("Envío de información correcto")
+                End If
             End If
             Me.Close()
         Else

@@ -686,7 +686,7 @@ Const MAX_COMMAND As Integer = 1000
                 ' The sales workbook is sent before the cash query replaces the grid, so each mail
                 ' carries a single attachment. Settings are read from the mailn, mailc, EnvioInfo
                 ' and mailm columns, and Licencia is appended to the text.
-                Correo.EnviarCorreo2(ds.Tables("Tabla").Rows(0).Item("mailn").ToString, ds.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo", "Ventas del dia " + Date.Now.ToShortDateString + " " + ds.Tables("Tabla").Rows(0).Item("Licencia").ToString, ds.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\ventas.xlsx", True, ds.Tables("Tabla").Rows(0).Item("mailm").ToString)
+                Dim enviado As Boolean = Correo.EnviarCorreo2(ds.Tables("Tabla").Rows(0).Item("mailn").ToString, ds.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo", "Ventas del dia " + Date.Now.ToShortDateString + " " + ds.Tables("Tabla").Rows(0).Item("Licencia").ToString, ds.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\ventas.xlsx", True, ds.Tables("Tabla").Rows(0).Item("mailm").ToString)
 
                 ' Same export pattern for the Caja table. The row counter and the Excel objects
                 ' are set again because the first Excel instance has already quit.
@@ -722,12 +722,15 @@ Const MAX_COMMAND As Integer = 1000
                     oExcel.Quit()
                 End Try
 
-                Correo.EnviarCorreo2(ds.Tables("Tabla").Rows(0).Item("mailn").ToString, ds.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo. Cierre Z numero " + z, "Caja del dia " + Date.Now.ToShortDateString + " " + ds.Tables("Tabla").Rows(0).Item("Licencia").ToString, ds.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\Caja.xlsx", True, ds.Tables("Tabla").Rows(0).Item("mailm").ToString)
+                enviado = Correo.EnviarCorreo2(ds.Tables("Tabla").Rows(0).Item("mailn").ToString, ds.Tables("Tabla").Rows(0).Item("mailc").ToString, "Envio Automatico DrateZo. Cierre Z numero " + z, "Caja del dia " + Date.Now.ToShortDateString + " " + ds.Tables("Tabla").Rows(0).Item("Licencia").ToString, ds.Tables("Tabla").Rows(0).Item("EnvioInfo").ToString, "c:\descargas\Caja.xlsx", True, ds.Tables("Tabla").Rows(0).Item("mailm").ToString) And enviado
 
 
-                ' Nothing in this handler catches exceptions from the queries, Excel or mail, so
-                ' any failure there escapes before this message is shown.
-                MsgBox("Envío de información correcto")
+                ' Nothing in this handler catches exceptions from the queries or Excel, so any
+                ' failure there escapes before this message is shown. A failed mail shows its own
+                ' error, and then this message is not shown.
+                If enviado Then
+                    MsgBox("Envío de información correcto")
+                End If
 
             End If
             Me.Close()

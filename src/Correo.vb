@@ -62,9 +62,10 @@ Module Correo
     End Sub
 
     ''' <summary>
-    ''' Attaches a sales or cash spreadsheet and shows no confirmation on success.
+    ''' Attaches a sales or cash spreadsheet and shows no confirmation on success. Returns whether
+    ''' the message was sent; a failure shows its error here.
     ''' </summary>
-    Public Sub EnviarCorreo2(emisor As String, password As String, mensaje As String, asunto As String, destinatario As String, File As String, Arch As Boolean, Mostrar As String)
+    Public Function EnviarCorreo2(emisor As String, password As String, mensaje As String, asunto As String, destinatario As String, File As String, Arch As Boolean, Mostrar As String) As Boolean
         Dim attachment As System.Net.Mail.Attachment = Nothing
         Try
             correos.To.Clear()
@@ -100,15 +101,17 @@ Module Correo
             envios.Port = 587
             envios.EnableSsl = True
             envios.Send(correos)
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Mensajeria 1.0 vb.net ®", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         Finally
             correos.Attachments.Clear()
             ' Disposing releases the file that the Attachment constructor opened.
             If attachment IsNot Nothing Then attachment.Dispose()
         End Try
 
-    End Sub
+    End Function
     Public Sub EnviarCorreoFact(emisor As String, password As String, mensaje As String, asunto As String, destinatario As String, File As String, Arch As Boolean, Mostrar As String)
         Dim attachment As System.Net.Mail.Attachment = Nothing
         Try

@@ -113,6 +113,16 @@ Public Class CajaPruebas
     End Sub
 
     <Fact>
+    Sub UnCorreoQueNoSaleNoSeDaPorEnviado()
+        Dim f = Caja()
+        Programa.Consulta("update Parametros set EnvioInfo = 'jefe@example.com', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda'")
+        Cierre(f) ' no mail server answers
+        Dim vistos = Programa.Vistos()
+        Assert.Contains("Se realizó el cierre de caja | ", vistos)
+        Assert.DoesNotContain("Envío de información correcto", vistos)
+    End Sub
+
+    <Fact>
     Sub CierraYOfreceExportar()
         Dim f = Caja()
         Dim archivo = Path.GetFullPath("cierre.xls")
