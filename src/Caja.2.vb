@@ -735,7 +735,7 @@ Public Class Caja
                     .Interior.ColorIndex = 16
                 End With
 
-                libroExcel.SaveAs("c:\descargas\CierreCaja.xlsx", Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal)
+                libroExcel.SaveAs("c:\descargas\CierreCaja.xlsx", Microsoft.Office.Interop.Excel.XlFileFormat.xlOpenXMLWorkbook)
 
                 libroExcel.Close(True)
                 appExcel.Quit()

@@ -693,7 +693,7 @@ Public Class Caja
 
                     ' The workbook is closed and Excel is quit after saving, so the Excel instance
                     ' started here does not stay open.
-                    libro.SaveAs("c:\descargas\CierreCaja.xlsx", Excel.XlFileFormat.xlWorkbookNormal)
+                    libro.SaveAs("c:\descargas\CierreCaja.xlsx", Excel.XlFileFormat.xlOpenXMLWorkbook)
                     libro.Close(True)
                     appExcel.Quit()
 

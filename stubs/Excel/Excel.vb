@@ -1,8 +1,8 @@
 ' Stand-in for Microsoft Excel's interop (Microsoft.Office.Interop.Excel). Excel is a host
 ' program that cannot be had here, so these classes keep the names and shapes of the members
 ' that ControlStock, Caja and CierreZ call, and write the workbook with ClosedXML instead.
-' SaveAs always writes an .xlsx workbook to the given path, whatever the file format argument
-' or the file's extension says.
+' SaveAs always writes an .xlsx workbook to the given path; as Excel does, it refuses a file format
+' argument that the file's extension does not fit.
 Imports System.IO
 Imports ClosedXML.Excel
 
@@ -10,6 +10,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
     Public Enum XlFileFormat
         xlWorkbookNormal = -4143
+        xlOpenXMLWorkbook = 51
     End Enum
 
     ''' <summary>An "Excel instance": only the workbooks it has opened.</summary>
@@ -52,8 +53,12 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Worksheets As Sheets
 
-        ''' <summary>Writes the workbook as .xlsx to Filename. The format argument is accepted and ignored.</summary>
+        ''' <summary>Writes the workbook as .xlsx to Filename. A format given with the other format's
+        ''' extension (.xlsx for xlWorkbookNormal, .xls for xlOpenXMLWorkbook) is refused, as Excel does.</summary>
         Public Sub SaveAs(Filename As Object, Optional FileFormat As Object = Nothing)
+            If FileFormat IsNot Nothing AndAlso LCase(Path.GetExtension(CStr(Filename))) = If(CInt(FileFormat) = XlFileFormat.xlWorkbookNormal, ".xlsx", ".xls") Then
+                Throw New Global.System.Runtime.InteropServices.COMException("This extension can not be used with the selected file type.")
+            End If
             _Libro.SaveAs(_Temporal)
             File.Copy(_Temporal, CStr(Filename), True)
             _Ruta = CStr(Filename)

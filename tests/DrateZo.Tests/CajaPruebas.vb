@@ -113,13 +113,18 @@ Public Class CajaPruebas
     End Sub
 
     <Fact>
-    Sub UnCorreoQueNoSaleNoSeDaPorEnviado()
+    Sub UnCorreoQueNoSaleOUnLibroQueNoSeGuardaNoSeDanPorBuenos()
         Dim f = Caja()
         Programa.Consulta("update Parametros set EnvioInfo = 'jefe@example.com', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda'")
         Cierre(f) ' no mail server answers
         Dim vistos = Programa.Vistos()
         Assert.Contains("Se realizó el cierre de caja | ", vistos)
         Assert.DoesNotContain("Envío de información correcto", vistos)
+        ' The export is offered as .xls: a name typed with .xlsx does not fit the format, and Excel refuses it.
+        f = Caja()
+        Programa.Archivo = Path.GetFullPath("cierre.xlsx")
+        Cierre(f)
+        Assert.EndsWith("Desea exportar información a un archivo de Excel? | Se presento un problema al exportar: This extension can not be used with the selected file type.", Programa.Vistos())
     End Sub
 
     <Fact>
