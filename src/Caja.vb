@@ -1036,8 +1036,8 @@ ErrorHandler:
 
     ''' <summary>
     ''' Opens the sale panel for the clicked row, using the IdVenta in cell 1. Double-clicking a
-    ''' header gives RowIndex -1 and is ignored. PagoVentas must hold a row for that id, because
-    ''' Rows(0) is read without a count check; manual movements carry IdVenta 0.
+    ''' header gives RowIndex -1 and is ignored. Manual movements carry IdVenta 0 and have no
+    ''' PagoVentas row: their panel opens blank, as the next and previous buttons leave it.
     ''' </summary>
     Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         If e.RowIndex < 0 Then Exit Sub
@@ -1058,26 +1058,47 @@ ErrorHandler:
         DA.Fill(DS.Tables("Tabla"))
         Funcionesbd.Conn.Close()
 
-        Fecha.Text = (Format(DS.Tables("Tabla").Rows(0)("Fecha").ToString, "Short Date").ToString)
-        Hora.Text = DS.Tables("Tabla").Rows(0)("Hora").ToString
-        TotVta.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("TotalVta").ToString, 2)
-        ' Discount and surcharge are shown as stored, while the money fields around them are
-        ' formatted to two decimals.
-        Desc.Text = DS.Tables("Tabla").Rows(0)("TotalDescuento").ToString
-        Recarg.Text = DS.Tables("Tabla").Rows(0)("TotalRecargo").ToString
-        ImpDesc.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("ImporteDescuento").ToString, 2)
-        ImpRec.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("ImporteRecargo").ToString, 2)
-        TotFinal.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("TotalFinal").ToString, 2)
-        Efect.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("PagoEfectivo").ToString, 2)
-        Tarjeta2.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("PagoTarjeta").ToString, 2)
-        MP.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("PagoMercadoPago").ToString, 2)
-        TipoTarj.Text = DS.Tables("Tabla").Rows(0)("TipoTarjeta").ToString
-        TipoFact.Text = DS.Tables("Tabla").Rows(0)("TipoFact").ToString
-        NroFact.Text = DS.Tables("Tabla").Rows(0)("NumeroFact").ToString
-        EntidadTarj.Text = DS.Tables("Tabla").Rows(0)("EntidadTarjeta").ToString
-        CuponTarj.Text = DS.Tables("Tabla").Rows(0)("CuponTarjeta").ToString
-        CuotasTarj.Text = DS.Tables("Tabla").Rows(0)("CuotasTarjeta").ToString
-        ComentarioMP.Text = DS.Tables("Tabla").Rows(0)("ComentariosMP").ToString
+        If DS.Tables("Tabla").Rows.Count > 0 Then
+            Fecha.Text = (Format(DS.Tables("Tabla").Rows(0)("Fecha").ToString, "Short Date").ToString)
+            Hora.Text = DS.Tables("Tabla").Rows(0)("Hora").ToString
+            TotVta.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("TotalVta").ToString, 2)
+            ' Discount and surcharge are shown as stored, while the money fields around them are
+            ' formatted to two decimals.
+            Desc.Text = DS.Tables("Tabla").Rows(0)("TotalDescuento").ToString
+            Recarg.Text = DS.Tables("Tabla").Rows(0)("TotalRecargo").ToString
+            ImpDesc.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("ImporteDescuento").ToString, 2)
+            ImpRec.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("ImporteRecargo").ToString, 2)
+            TotFinal.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("TotalFinal").ToString, 2)
+            Efect.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("PagoEfectivo").ToString, 2)
+            Tarjeta2.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("PagoTarjeta").ToString, 2)
+            MP.Text = FormatNumber(DS.Tables("Tabla").Rows(0)("PagoMercadoPago").ToString, 2)
+            TipoTarj.Text = DS.Tables("Tabla").Rows(0)("TipoTarjeta").ToString
+            TipoFact.Text = DS.Tables("Tabla").Rows(0)("TipoFact").ToString
+            NroFact.Text = DS.Tables("Tabla").Rows(0)("NumeroFact").ToString
+            EntidadTarj.Text = DS.Tables("Tabla").Rows(0)("EntidadTarjeta").ToString
+            CuponTarj.Text = DS.Tables("Tabla").Rows(0)("CuponTarjeta").ToString
+            CuotasTarj.Text = DS.Tables("Tabla").Rows(0)("CuotasTarjeta").ToString
+            ComentarioMP.Text = DS.Tables("Tabla").Rows(0)("ComentariosMP").ToString
+        Else
+            Fecha.Text = ""
+            Hora.Text = ""
+            TotVta.Text = ""
+            Desc.Text = ""
+            Recarg.Text = ""
+            ImpDesc.Text = ""
+            ImpRec.Text = ""
+            TotFinal.Text = ""
+            Efect.Text = ""
+            Tarjeta2.Text = ""
+            MP.Text = ""
+            TipoTarj.Text = ""
+            TipoFact.Text = ""
+            NroFact.Text = ""
+            EntidadTarj.Text = ""
+            CuponTarj.Text = ""
+            CuotasTarj.Text = ""
+            ComentarioMP.Text = ""
+        End If
 
     End Sub
 

@@ -72,6 +72,16 @@ Public Class CajaPruebas
         Assert.Equal("5|2|300,00|300,00|0,00|Fiscal|", venta())
         Programa.Ui(Sub() f.Button14.PerformClick())
         Assert.False(Programa.Ui(Function() f.GroupBox6.Visible))
+        ' A manual movement has no sale: its panel opens blank.
+        Programa.Ui(Sub()
+                        f.Button1.PerformClick()
+                        f.TxtDescrip.Text = "Cambio"
+                        f.TxtImporte.Text = "50"
+                        f.Button11.PerformClick()
+                        f.Button9.PerformClick()
+                    End Sub)
+        Programa.Lanzar(f.DataGridView1, "CellDoubleClick", New DataGridViewCellEventArgs(0, 2))
+        Assert.Equal("0|0|||||", venta())
     End Sub
 
     Private Sub Cierre(f As Caja)
