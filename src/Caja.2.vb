@@ -1083,24 +1083,46 @@ ErrorHandler:
         DA2.Fill(DS2.Tables("Tabla"))
         Conn.Close()
 
-        Fecha.Text = Format(DS2.Tables("Tabla").Rows(0)("Fecha").ToString, "Short Date").ToString
-        Hora.Text = DS2.Tables("Tabla").Rows(0)("Hora").ToString
-        TotVta.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("TotalVta").ToString, 2)
-        Desc.Text = DS2.Tables("Tabla").Rows(0)("TotalDescuento").ToString
-        Recarg.Text = DS2.Tables("Tabla").Rows(0)("TotalRecargo").ToString
-        ImpDesc.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("ImporteDescuento").ToString, 2)
-        ImpRec.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("ImporteRecargo").ToString, 2)
-        TotFinal.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("TotalFinal").ToString, 2)
-        Efect.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("PagoEfectivo").ToString, 2)
-        Tarjeta2.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("PagoTarjeta").ToString, 2)
-        MP.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("PagoMercadoPago").ToString, 2)
-        TipoTarj.Text = DS2.Tables("Tabla").Rows(0)("TipoTarjeta").ToString
-        TipoFact.Text = DS2.Tables("Tabla").Rows(0)("TipoFact").ToString
-        NroFact.Text = DS2.Tables("Tabla").Rows(0)("NumeroFact").ToString
-        EntidadTarj.Text = DS2.Tables("Tabla").Rows(0)("EntidadTarjeta").ToString
-        CuponTarj.Text = DS2.Tables("Tabla").Rows(0)("CuponTarjeta").ToString
-        CuotasTarj.Text = DS2.Tables("Tabla").Rows(0)("CuotasTarjeta").ToString
-        ComentarioMP.Text = DS2.Tables("Tabla").Rows(0)("ComentariosMP").ToString
+        ' A manual movement (IdVenta 0) has no PagoVentas row: its panel opens blank.
+        If DS2.Tables("Tabla").Rows.Count > 0 Then
+            Fecha.Text = Format(DS2.Tables("Tabla").Rows(0)("Fecha").ToString, "Short Date").ToString
+            Hora.Text = DS2.Tables("Tabla").Rows(0)("Hora").ToString
+            TotVta.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("TotalVta").ToString, 2)
+            Desc.Text = DS2.Tables("Tabla").Rows(0)("TotalDescuento").ToString
+            Recarg.Text = DS2.Tables("Tabla").Rows(0)("TotalRecargo").ToString
+            ImpDesc.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("ImporteDescuento").ToString, 2)
+            ImpRec.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("ImporteRecargo").ToString, 2)
+            TotFinal.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("TotalFinal").ToString, 2)
+            Efect.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("PagoEfectivo").ToString, 2)
+            Tarjeta2.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("PagoTarjeta").ToString, 2)
+            MP.Text = FormatNumber(DS2.Tables("Tabla").Rows(0)("PagoMercadoPago").ToString, 2)
+            TipoTarj.Text = DS2.Tables("Tabla").Rows(0)("TipoTarjeta").ToString
+            TipoFact.Text = DS2.Tables("Tabla").Rows(0)("TipoFact").ToString
+            NroFact.Text = DS2.Tables("Tabla").Rows(0)("NumeroFact").ToString
+            EntidadTarj.Text = DS2.Tables("Tabla").Rows(0)("EntidadTarjeta").ToString
+            CuponTarj.Text = DS2.Tables("Tabla").Rows(0)("CuponTarjeta").ToString
+            CuotasTarj.Text = DS2.Tables("Tabla").Rows(0)("CuotasTarjeta").ToString
+            ComentarioMP.Text = DS2.Tables("Tabla").Rows(0)("ComentariosMP").ToString
+        Else
+            Fecha.Text = ""
+            Hora.Text = ""
+            TotVta.Text = ""
+            Desc.Text = ""
+            Recarg.Text = ""
+            ImpDesc.Text = ""
+            ImpRec.Text = ""
+            TotFinal.Text = ""
+            Efect.Text = ""
+            Tarjeta2.Text = ""
+            MP.Text = ""
+            TipoTarj.Text = ""
+            TipoFact.Text = ""
+            NroFact.Text = ""
+            EntidadTarj.Text = ""
+            CuponTarj.Text = ""
+            CuotasTarj.Text = ""
+            ComentarioMP.Text = ""
+        End If
 
     End Sub
 
