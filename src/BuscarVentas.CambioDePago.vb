@@ -68,7 +68,13 @@ Partial Public Class BuscarVentas
             Tarjeta = Tarjeta + CDbl(DataGridView3.Item(1, i).Value)
         Next
         TImporte.Text = FormatNumber(Tarjeta, 2)
-        TxtResto.Text = TotFinal.Text - TxtEfect.Text - Tarjeta - MImporte.Text
+        ' A cash or wallet amount that is not a number leaves no balance, so the change cannot be
+        ' applied until it is corrected.
+        If IsNumeric(TxtEfect.Text) And IsNumeric(MImporte.Text) Then
+            TxtResto.Text = TotFinal.Text - TxtEfect.Text - Tarjeta - MImporte.Text
+        Else
+            TxtResto.Text = ""
+        End If
     End Sub
 
 

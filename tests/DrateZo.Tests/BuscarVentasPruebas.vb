@@ -127,6 +127,11 @@ Public Class BuscarVentasPruebas
         Assert.Equal("El resto tiene q ser 0", Programa.Vistos())
         Assert.Equal("200", Programa.Valor("select PagoEfectivo from PagoVentas where IdVenta = 1"))
         Programa.Ui(Sub()
+                        f.MImporte.Text = "20x"
+                        f.Button9.PerformClick()
+                    End Sub)
+        Assert.Equal("El resto tiene q ser 0", Programa.Vistos())
+        Programa.Ui(Sub()
                         f.MImporte.Text = "20"
                         f.Button9.PerformClick()
                     End Sub)
