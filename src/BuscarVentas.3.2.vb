@@ -362,6 +362,8 @@ Partial Public Class BuscarVentas
                             x_RetValue = g_objIFiscal.FACTCIERRA("M", "B", "FINAL")
 
                             F.NumeroComprobante = g_objIFiscal.IF_READ(3)
+                            ' The port is closed again, for the next document or the Z close.
+                            x_RetValue = g_objIFiscal.IF_CLOSE()
                             F.TipoComprobante = "110"
                             F.NumDocumento = "1"
                             F.CodDocumento = "96"

@@ -267,6 +267,8 @@ Partial Public Class BuscarVentas
                         lngRta = g_objIFiscal.FACTCIERRA("M", "B", "FINAL")
                         'Obtengo.      
                         F.NumeroComprobante = CType(g_objIFiscal, FiscalNET.DriverFiscal).IF_READ(3)
+                        'Cierro el puerto, para el próximo comprobante o el cierre Z:
+                        lngRta = CType(g_objIFiscal, FiscalNET.DriverFiscal).IF_CLOSE()
                         F.TipoComprobante = "110"
                         F.NumDocumento = "1"
                         F.CodDocumento = "96"
