@@ -232,7 +232,7 @@ Partial Public Class BuscarVentas
             End Try
 
             postData.Add("ver", 1)
-            postData.Add("fecha", Date.Now.ToString("yyyy/MM/dd"))
+            postData.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
             postData.Add("cuit", Docu)
             Docu = CType(DatosFiscales(8), Int64)
             postData.Add("ptoVta", Docu)

@@ -305,7 +305,7 @@ Partial Public Class BuscarVentas
             End Try
 
             jsonData.Add("ver", 1)
-            jsonData.Add("fecha", Date.Now.ToString("yyyy/MM/dd"))
+            jsonData.Add("fecha", Date.Now.ToString("yyyy-MM-dd"))
             jsonData.Add("cuit", Cuit)
             ' Cuit is reused for ptoVta and nroCmp. Each Long is boxed into the dictionary when
             ' added, so reassigning it does not change the earlier entries.
