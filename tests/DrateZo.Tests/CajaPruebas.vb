@@ -84,6 +84,9 @@ Public Class CajaPruebas
         Assert.Equal("0|0|||||", venta())
     End Sub
 
+    ''' <summary>Automatic sending of the close, from the shop's Gmail account.</summary>
+    Const EnvioAutomatico = "update Parametros set EnvioInfo = 'jefe@example.com', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda'"
+
     Private Sub Cierre(f As Caja)
         Programa.Ui(Sub() f.Button3.PerformClick())
         Assert.Equal("2", Programa.Valor("select CierreCaja from Numeradores"))
@@ -94,7 +97,7 @@ Public Class CajaPruebas
     <Fact>
     Sub CierraYEnviaElExcelPorMail()
         Dim f = Caja()
-        Programa.Consulta("update Parametros set EnvioInfo = 'jefe@example.com', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda'")
+        Programa.Consulta(EnvioAutomatico)
         Dim carpeta = Path.GetFullPath("correo")
         If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
         Dim servidor As New SmtpServer.SmtpStandIn(587, SmtpServer.SmtpStandIn.DefaultPfx(), "tienda@gmail.com", "secreta", carpeta)
@@ -125,7 +128,7 @@ Public Class CajaPruebas
     <Fact>
     Sub UnCorreoQueNoSaleOUnLibroQueNoSeGuardaNoSeDanPorBuenos()
         Dim f = Caja()
-        Programa.Consulta("update Parametros set EnvioInfo = 'jefe@example.com', mailn = 'tienda@gmail.com', mailc = 'secreta', mailm = 'Tienda'")
+        Programa.Consulta(EnvioAutomatico)
         Cierre(f) ' no mail server answers
         Dim vistos = Programa.Vistos()
         Assert.Contains("Se realizó el cierre de caja | ", vistos)

@@ -6,7 +6,7 @@ Public Class MySqlPruebas
 
     ''' <summary>Runs SQL on the MySQL database as the program connects to it; rows as "a|b;c|d".</summary>
     Private Shared Function EnMySql(sql As String) As String
-        Using cn As New MySqlConnection("Server=db.example;Database=app_db;Uid=app_user;Pwd=<password>")
+        Using cn As New MySqlConnection(Conexion.ConexionCadena)
             Dim t As New DataTable
             Using a As New MySqlDataAdapter(sql, cn)
                 a.Fill(t)
